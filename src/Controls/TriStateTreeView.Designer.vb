@@ -1,0 +1,36 @@
+Namespace Controls
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class TriStateTreeView : Inherits System.Windows.Forms.TreeView
+
+  ''' <summary>
+  ''' Required by the Component Designer
+  ''' </summary>
+  Private components As System.ComponentModel.IContainer
+
+  ''' <summary>
+  ''' overloaded function Dispose
+  ''' </summary>
+  <System.Diagnostics.DebuggerNonUserCode()> _
+  Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+    Try
+      If disposing AndAlso Components IsNot Nothing Then
+        Components.Dispose()
+      End If
+    Finally
+      MyBase.Dispose(disposing)
+    End Try
+  End Sub
+
+  ''' <summary>
+  ''' Required by the Component Designer
+  ''' </summary>
+  ''' <remarks>Modification is done in code editor</remarks>
+  <System.Diagnostics.DebuggerStepThrough()> _
+  Private Sub InitializeComponent()
+    Components = New System.ComponentModel.Container
+  End Sub
+
+End Class
+
+End Namespace

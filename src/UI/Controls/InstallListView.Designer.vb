@@ -1,0 +1,42 @@
+Namespace UI.Controls
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class InstallListView
+  Inherits System.Windows.Forms.ListView
+
+  'UserControl overrides dispose to clean up the component list.
+  <System.Diagnostics.DebuggerNonUserCode()> _
+  Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+    Try
+      If disposing AndAlso components IsNot Nothing Then
+        components.Dispose()
+      End If
+    Finally
+      MyBase.Dispose(disposing)
+    End Try
+  End Sub
+
+  'Required by the Windows Form Designer
+  Private components As System.ComponentModel.IContainer
+
+  'NOTE: The following procedure is required by the Windows Form Designer
+  'It can be modified using the Windows Form Designer.  
+  'Do not modify it using the code editor.
+  <System.Diagnostics.DebuggerStepThrough()> _
+  Private Sub InitializeComponent()
+    Me.components = New System.ComponentModel.Container()
+    '
+    'InstallListView
+    '
+    Me.View = System.Windows.Forms.View.Details
+    Me.GridLines = False
+    Me.FullRowSelect = True
+    Me.HideSelection = True
+    Me.MultiSelect = False
+    Me.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.None
+    Me.Columns.Add("Program", 520)
+    Me.Columns.Add("Status", 150, HorizontalAlignment.Right)
+
+  End Sub
+
+End Class
+End Namespace

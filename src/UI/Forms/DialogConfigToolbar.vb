@@ -1,0 +1,50 @@
+Imports Siemens.Automation.Setup.RaSetup.Main
+Imports Siemens.Automation.Setup.RaSetup.StaticClasses
+Imports System.Windows.Forms
+
+Namespace UI.Forms
+Friend Class DialogConfigToolbar
+
+    Inherits Form
+
+    Dim _mainTemplate As MainTemplate
+
+    ''' <summary>
+    ''' Must be set before SelectAllProductsToInstall runs, which reads _mainTemplate without a
+    ''' Nothing check.
+    ''' </summary>
+    Public WriteOnly Property MainTemplate() As MainTemplate
+        Set(value As MainTemplate)
+            _mainTemplate = value
+        End Set
+    End Property
+
+    Public Sub mnuCreateDumpSelAll_Click(eventSender As Object, eventArgs As EventArgs) Handles mnuCreateDumpSelAll.Click
+    End Sub
+
+    Private Sub cmdKillApplication_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdKillApplication.Click
+        CommonFunction.KillApplication(0)
+    End Sub
+
+    Private Sub SelectAllProductsToInstall()
+        Dim ssfProducts2 = _mainTemplate.MainTemplateData.SsfMain.SsfProducts2
+
+        For Each ssfParams In ssfProducts2.ListSsfParams.Values
+            ssfParams.Selected = True
+        Next
+
+        ' Built only after every entry in ListSsfParams is marked selected, so the action list
+        ' sees the full selection.
+        _mainTemplate.MainTemplateData.SsfMain.ActionList = ssfProducts2.SelectItemsToInstall(True)
+    End Sub
+
+    Private Sub cmdConfig_Click(sender As Object, e As EventArgs) Handles cmdConfig.Click
+        ' Forms shown with ShowDialog are not disposed on close; Using releases it.
+        Using form As New Global.Siemens.Automation.Setup.RaSetup.Data.Editor.BundleXmlEditor()
+            form.ShowDialog()
+        End Using
+    End Sub
+
+End Class
+
+End Namespace
