@@ -812,7 +812,7 @@ Namespace Converter
         Private Sub CreateSectionNotStartOnEnd()
             Dim sec As IniFile2.IniSection
             Try
-                sec = _iniFile2.AddSection("NOT_START_ON_END", "Valid:{List of exe files}. Old name: NOTSTARTONEND")
+                sec = _iniFile2.AddSection("NotStartOnEnd", "Valid:{List of exe files}. Old name: NOTSTARTONEND")
                 For Each item As String In _setupsIni.ListNotStartOnEnd.GetList
                     sec.AddKey(item, "", False, True)
                 Next

@@ -1,4 +1,4 @@
-Namespace DialogControls
+Namespace UI.DialogControls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class DcDone
     Inherits System.Windows.Forms.UserControl
 #Region "Windows Form Designer generated code "

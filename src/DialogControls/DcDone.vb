@@ -1,16 +1,17 @@
 Imports Siemens.Automation.Setup.RaSetup.ParameterFiles
-Imports Siemens.Automation.Setup.RaSetup.DialogBL
-Imports Siemens.Automation.Setup.RaSetup.Interfaces
+Imports Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles
+Imports Siemens.Automation.Setup.RaSetup.UI.DialogBL
+Imports Siemens.Automation.Setup.RaSetup.DialogControls
 Imports Siemens.Automation.Setup.RaSetup.StaticClasses
 Imports Siemens.Automation.Setup.RaSetup.Main
 
-Namespace DialogControls
+Namespace UI.DialogControls
 
 ''' <summary>
 ''' Final wizard page. The navigation actions return False in every case, and it raises
 ''' CallLicenseNeed when a license is still required.
 ''' </summary>
-Friend Class DcDone
+Public Class DcDone
     Implements IDialogUserControl
 
 #Region "Properties"
@@ -62,7 +63,7 @@ Friend Class DcDone
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return Resources.ResourceId.None
         End Get

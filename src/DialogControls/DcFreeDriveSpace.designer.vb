@@ -1,4 +1,4 @@
-Namespace DialogControls
+Namespace UI.DialogControls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class DcFreeDriveSpace
     Inherits System.Windows.Forms.UserControl

@@ -1,30 +1,30 @@
-Namespace DialogControls
+Namespace UI.DialogControls
 ''' <summary>
 ''' Wizard page that lists the fixed drives with total size and free space. Its navigation actions
 ''' return False and leave the decision to the caller.
 ''' </summary>
-Friend NotInheritable Class DcFreeDriveSpace
-	Implements Siemens.Automation.Setup.RaSetup.Interfaces.IDialogUserControl
-	Dim _resources As ParameterFiles.Resources
+Public NotInheritable Class DcFreeDriveSpace
+	Implements Siemens.Automation.Setup.RaSetup.DialogControls.IDialogUserControl
+	Dim _resources As ParameterFiles.IniFiles.Resources
 	Dim _mainTemplateData As Main.MainTemplateData
 	Dim _isInitialized As Boolean
-	Public Function CancelDialogAction() As Boolean Implements Interfaces.IDialogUserControl.CancelDialogAction
+	Public Function CancelDialogAction() As Boolean Implements RaSetup.DialogControls.IDialogUserControl.CancelDialogAction
 		Return False
 	End Function
-    Public Function PreviousDialogAction() As Boolean Implements Interfaces.IDialogUserControl.PreviousDialogAction
+    Public Function PreviousDialogAction() As Boolean Implements RaSetup.DialogControls.IDialogUserControl.PreviousDialogAction
 		Return False
 	End Function
-    Public Function NextDialogAction() As Boolean Implements Interfaces.IDialogUserControl.NextDialogAction
+    Public Function NextDialogAction() As Boolean Implements RaSetup.DialogControls.IDialogUserControl.NextDialogAction
 		Return False
 	End Function
-    Public ReadOnly Property DialogSubTitle() As ParameterFiles.Resources.ResourceId Implements Interfaces.IDialogUserControl.DialogSubTitle
+    Public ReadOnly Property DialogSubTitle() As ParameterFiles.IniFiles.Resources.ResourceId Implements RaSetup.DialogControls.IDialogUserControl.DialogSubTitle
 		Get
-			DialogSubTitle = ParameterFiles.Resources.ResourceId.Freedriveinstructions2
+			DialogSubTitle = ParameterFiles.IniFiles.Resources.ResourceId.Freedriveinstructions2
 		End Get
 	End Property
-    Public ReadOnly Property DialogTitle() As ParameterFiles.Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As ParameterFiles.IniFiles.Resources.ResourceId Implements RaSetup.DialogControls.IDialogUserControl.DialogTitle
 		Get
-			DialogTitle = ParameterFiles.Resources.ResourceId.Freedriveinstructions
+			DialogTitle = ParameterFiles.IniFiles.Resources.ResourceId.Freedriveinstructions
 		End Get
 	End Property
     Public Function Initialize(ByRef mainTemplateData As Main.MainTemplateData) As Boolean
@@ -57,7 +57,7 @@ Friend NotInheritable Class DcFreeDriveSpace
     End Function
 
     Private Sub FillList()
-        Dim FileDisk As New SystemClass.FileDisk
+        Dim FileDisk As New SystemClasses.FileDisk
         Try
             ' GetAllFixedDrives returns names separated by ";". A trailing separator gives an
             ' empty entry, which the check below skips.
@@ -65,9 +65,9 @@ Friend NotInheritable Class DcFreeDriveSpace
             Dim i As Integer
             Dim item As ListViewItem
 
-            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.Resources.ResourceId.Drivelabel), 120)
-            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.Resources.ResourceId.Disksize), 120, HorizontalAlignment.Right)
-            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.Resources.ResourceId.Diskfree), 120, HorizontalAlignment.Right)
+            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.IniFiles.Resources.ResourceId.Drivelabel), 120)
+            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.IniFiles.Resources.ResourceId.Disksize), 120, HorizontalAlignment.Right)
+            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.IniFiles.Resources.ResourceId.Diskfree), 120, HorizontalAlignment.Right)
 
             For i = 0 To drives.Length - 1
                 If (String.IsNullOrEmpty(Trim(drives(i))) = False) Then
@@ -75,8 +75,8 @@ Friend NotInheritable Class DcFreeDriveSpace
                     item = New ListViewItem
                     ' Entries hold only the drive name, so the colon is appended for display.
                     item.Text = drives(i) + ":"
-                    item.SubItems.Add(FileDisk.GetDiskSpaceFormat((FileDisk.GetDriveCapacity(drives(i), SystemClass.FileDisk.SpaceMeasurement.SpaceInMb)), _resources))
-                    item.SubItems.Add(FileDisk.GetDiskSpaceFormat((FileDisk.GetFreeSpace(drives(i), SystemClass.FileDisk.SpaceMeasurement.SpaceInMb)), _resources))
+                    item.SubItems.Add(FileDisk.GetDiskSpaceFormat((FileDisk.GetDriveCapacity(drives(i), SystemClasses.FileDisk.SpaceMeasurement.SpaceInMb)), _resources))
+                    item.SubItems.Add(FileDisk.GetDiskSpaceFormat((FileDisk.GetFreeSpace(drives(i), SystemClasses.FileDisk.SpaceMeasurement.SpaceInMb)), _resources))
                     ListView1.Items.Add(item)
                 End If
             Next
@@ -119,9 +119,9 @@ Friend NotInheritable Class DcFreeDriveSpace
                 End If
             Loop
 
-            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.Resources.ResourceId.Drivelabel), 120)
-            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.Resources.ResourceId.Disksize), 120, HorizontalAlignment.Right)
-            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.Resources.ResourceId.Diskfree), 120, HorizontalAlignment.Right)
+            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.IniFiles.Resources.ResourceId.Drivelabel), 120)
+            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.IniFiles.Resources.ResourceId.Disksize), 120, HorizontalAlignment.Right)
+            ListView1.Columns.Add(_resources.GetResource(ParameterFiles.IniFiles.Resources.ResourceId.Diskfree), 120, HorizontalAlignment.Right)
 
             For i = 0 To driveArray.Count - 1
                 If (String.IsNullOrEmpty(Trim(driveArray(i))) = False) Then

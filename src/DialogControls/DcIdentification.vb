@@ -1,29 +1,29 @@
-Namespace DialogControls
+Namespace UI.DialogControls
 ''' <summary>
 ''' Page that collects the user name, organisation and serial number. All decisions belong to
 ''' BlIdentification. The label and text box properties let that logic read and set the controls.
 ''' </summary>
-Friend Class DcIdentification
+Public Class DcIdentification
     Inherits System.Windows.Forms.UserControl
-    Implements Siemens.Automation.Setup.RaSetup.Interfaces.IDialogUserControl
+    Implements Siemens.Automation.Setup.RaSetup.DialogControls.IDialogUserControl
 	Private _bl As DialogBL.BlIdentification
 	
-	Public Function CancelDialogAction() As Boolean Implements Interfaces.IDialogUserControl.CancelDialogAction
+	Public Function CancelDialogAction() As Boolean Implements RaSetup.DialogControls.IDialogUserControl.CancelDialogAction
 		Return False
 	End Function
-    Public Function PreviousDialogAction() As Boolean Implements Interfaces.IDialogUserControl.PreviousDialogAction
+    Public Function PreviousDialogAction() As Boolean Implements RaSetup.DialogControls.IDialogUserControl.PreviousDialogAction
 		Return False
 	End Function
-    Public Function NextDialogAction() As Boolean Implements Interfaces.IDialogUserControl.NextDialogAction
+    Public Function NextDialogAction() As Boolean Implements RaSetup.DialogControls.IDialogUserControl.NextDialogAction
 		' Whether the wizard may move on is decided by the business logic.
 		Return _bl.NextDialogAction()
 	End Function
-    Public ReadOnly Property DialogSubTitle() As ParameterFiles.Resources.ResourceId Implements Interfaces.IDialogUserControl.DialogSubTitle
+    Public ReadOnly Property DialogSubTitle() As ParameterFiles.IniFiles.Resources.ResourceId Implements RaSetup.DialogControls.IDialogUserControl.DialogSubTitle
 		Get
 			DialogSubTitle = _bl.DialogSubTitle
 		End Get
 	End Property
-    Public ReadOnly Property DialogTitle() As ParameterFiles.Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As ParameterFiles.IniFiles.Resources.ResourceId Implements RaSetup.DialogControls.IDialogUserControl.DialogTitle
 		Get
 			DialogTitle = _bl.DialogTitle
 		End Get

@@ -1,4 +1,4 @@
-Namespace DialogControls
+Namespace UI.DialogControls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class DcLicense
 #Region "Windows Form Designer generated code "

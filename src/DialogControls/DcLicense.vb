@@ -5,13 +5,14 @@ Imports System.Runtime.InteropServices
 
 Imports Siemens.Automation.Setup.RaSetup.Main
 Imports Siemens.Automation.Setup.RaSetup.ParameterFiles
-Imports Siemens.Automation.Setup.RaSetup.DialogBL
-Imports Siemens.Automation.Setup.RaSetup.Interfaces
+Imports Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles
+Imports Siemens.Automation.Setup.RaSetup.UI.DialogBL
+Imports Siemens.Automation.Setup.RaSetup.DialogControls
 Imports Siemens.Automation.Setup.RaSetup.StaticClasses
 
-Namespace DialogControls
+Namespace UI.DialogControls
 
-Partial Friend Class DcLicense
+Partial Public Class DcLicense
     Inherits System.Windows.Forms.UserControl
     Implements IDialogUserControl
 
@@ -47,7 +48,7 @@ Partial Friend Class DcLicense
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
         Get
             DialogTitle = _bl.DialogTitle
         End Get

@@ -1,16 +1,17 @@
 #Region "Imports"
 
 Imports Siemens.Automation.Setup.RaSetup.ParameterFiles
+Imports Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles
 Imports Siemens.Automation.Setup.RaSetup.Main
 Imports Siemens.Automation.Setup.RaSetup.StaticClasses
 Imports System.IO
-Imports Siemens.Automation.Setup.RaSetup.DialogBL
-Imports Siemens.Automation.Setup.RaSetup.Interfaces
+Imports Siemens.Automation.Setup.RaSetup.UI.DialogBL
+Imports Siemens.Automation.Setup.RaSetup.DialogControls
 
 #End Region
 
-Namespace DialogControls
-Partial Friend Class DcLicenseNeeded
+Namespace UI.DialogControls
+Partial Public Class DcLicenseNeeded
     Inherits System.Windows.Forms.UserControl
     Implements IDialogUserControl
 
@@ -44,7 +45,7 @@ Partial Friend Class DcLicenseNeeded
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
         Get
             DialogTitle = Resources.ResourceId.Licenseneeded
         End Get

@@ -1,4 +1,4 @@
-Namespace DialogControls
+Namespace UI.DialogControls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class DcPackages
     Inherits System.Windows.Forms.UserControl
 
@@ -30,7 +30,7 @@ Namespace DialogControls
         Me.txtDescription = New System.Windows.Forms.TextBox()
         Me.StateImageList = New System.Windows.Forms.ImageList(Me.components)
         Me.IconsImageList = New System.Windows.Forms.ImageList(Me.components)
-        Me.TriStateTreeView1 = New Siemens.Automation.Setup.RaSetup.Controls.TriStateTreeView()
+        Me.TriStateTreeView1 = New Siemens.Automation.Setup.RaSetup.UI.Controls.TriStateTreeView()
         Me.fraDescription.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -120,7 +120,7 @@ Namespace DialogControls
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents TriStateTreeView1 As Siemens.Automation.Setup.RaSetup.Controls.TriStateTreeView
+    Friend WithEvents TriStateTreeView1 As Siemens.Automation.Setup.RaSetup.UI.Controls.TriStateTreeView
     Friend WithEvents StateImageList As System.Windows.Forms.ImageList
     Friend WithEvents IconsImageList As System.Windows.Forms.ImageList
 End Class

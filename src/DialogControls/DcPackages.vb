@@ -1,9 +1,10 @@
-Imports Siemens.Automation.Setup.RaSetup.Controls
-Imports Siemens.Automation.Setup.RaSetup.Interfaces
+Imports Siemens.Automation.Setup.RaSetup.UI.Controls
+Imports Siemens.Automation.Setup.RaSetup.DialogControls
 Imports Siemens.Automation.Setup.RaSetup.ParameterFiles
+Imports Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles
 
-Namespace DialogControls
-Friend Class DcPackages
+Namespace UI.DialogControls
+Public Class DcPackages
     Implements IDialogUserControl
 
     Private _bl As DialogBL.BlPackages
@@ -16,13 +17,13 @@ Friend Class DcPackages
         UserControl_Initialize()
     End Sub
 
-    Public ReadOnly Property DialogSubTitle() As Resources.ResourceId Implements Interfaces.IDialogUserControl.DialogSubTitle
+    Public ReadOnly Property DialogSubTitle() As Resources.ResourceId Implements IDialogUserControl.DialogSubTitle
         Get
             Return _bl.DialogSubTitle
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return _bl.DialogTitle
         End Get
@@ -119,15 +120,15 @@ Friend Class DcPackages
         Return True
     End Function
 
-    Public Function CancelDialogAction() As Boolean Implements Interfaces.IDialogUserControl.CancelDialogAction
+    Public Function CancelDialogAction() As Boolean Implements IDialogUserControl.CancelDialogAction
         Return False
     End Function
 
-    Public Function PreviousDialogAction() As Boolean Implements Interfaces.IDialogUserControl.PreviousDialogAction
+    Public Function PreviousDialogAction() As Boolean Implements IDialogUserControl.PreviousDialogAction
         Return False
     End Function
 
-    Public Function NextDialogAction() As Boolean Implements Interfaces.IDialogUserControl.NextDialogAction
+    Public Function NextDialogAction() As Boolean Implements IDialogUserControl.NextDialogAction
         _bl.NextDialogAction()
         ' Always returns False, whatever _bl.NextDialogAction does.
         Return False

@@ -1,7 +1,7 @@
 Namespace DialogControls
 ''' <summary>
 ''' Contract each wizard page implements, so the host can drive Next, Cancel and Previous and read
-''' the page subtitle as a resource id.
+''' the page title and subtitle as resource ids.
 ''' </summary>
 Friend Interface IDialogUserControl
     ' Only the first dialog
@@ -19,6 +19,9 @@ Friend Interface IDialogUserControl
     '        optional: remove ByVal value As ... vom Set(), anstatt wird in der Inherits klasse das statement
     '        Set(value) generiert
     ReadOnly Property DialogSubTitle() As Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles.Resources.ResourceId
+
+    ' title of the page, ResourceId.None for no title
+    ReadOnly Property DialogTitle() As Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles.Resources.ResourceId
 
 End Interface
 End Namespace

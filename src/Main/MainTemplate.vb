@@ -959,7 +959,7 @@ Public NotInheritable Class MainTemplate
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function Initialize(ByRef eDialogModus As DialogOrderEnums.DialogModus) As Boolean
+    Public Function Initialize(ByRef eDialogModus As UI.DialogOrderEnums.DialogModus) As Boolean
         ' Steps run in the order listed. The first one that returns False stops Initialize, and
         ' its name is logged, e.g. "InitReadResources has failed".
         Dim canceled As Boolean
@@ -1017,7 +1017,7 @@ Public NotInheritable Class MainTemplate
             If Me.MainTemplateData.Setupsini2.Params.Bundle.OnlyUpdate AndAlso PublicInstances.PCommandline.FirstInstall Then
                 ' English is forced for CheckClient runs as well.
                 SilentModeUnicode.SetSetupLanguage(RsEnums.LanguageAvailableId.English, Me.MainTemplateData)
-                Me.MainTemplateData.DialogOrder.Initialize(Me.MainTemplateData, DialogOrderEnums.DialogModus.OnlyUpdate)
+                Me.MainTemplateData.DialogOrder.Initialize(Me.MainTemplateData, UI.DialogOrderEnums.DialogModus.OnlyUpdate)
             Else
                 'all other cases
                 If PublicInstances.PCommandline.CheckClient Then

@@ -226,7 +226,7 @@ Namespace ParameterFiles
 
 #Region " Interface ISsfFiles "
 
-        Public ReadOnly Property Items As System.Collections.Generic.IDictionary(Of String, Interfaces.ISsfFile)
+        Public ReadOnly Property Items As System.Collections.Generic.IDictionary(Of String, Interfaces.ISsfFile) Implements Interfaces.ISsfFiles.Items
             Get
                 Return Me.ListPackagesISsf
             End Get
@@ -322,7 +322,7 @@ Namespace ParameterFiles
                     Me.SsfIniFile.GetSectEntriesEx2(Entries:=listArrangement)
                     If listArrangement.Count > 0 Then
                         For ii As Integer = 0 To listArrangement.Count - 1
-                            Me._actualPackage.AddArrangement(NewItem:=listArrangement(Index:=ii))
+                            Me._actualPackage.AddArrangement(listArrangement(ii))
                         Next
                     End If
                 Else
@@ -364,7 +364,7 @@ Namespace ParameterFiles
                 Me._actualPackage.Visible = Me.SsfIniFile.GetBoolean(ListSsfPackageParamString(SsfPackageParamString.General_Visible), True)
 
                 'preselect from General Section
-                If Me._actualPackage.PreSelect <> SsfPreselect.UnDefined Then
+                If Me._actualPackage.PreSelect <> SsfPreselect.None Then
                     ' Any defined preselect starts checked here. ResetPackageSelect later keeps
                     ' only Recommend checked.
                     Me._actualPackage.Selected = True
@@ -422,7 +422,7 @@ Namespace ParameterFiles
                     For i As Integer = 0 To listEntry.Count - 1
                         ' Both formats store product codes in upper case with the invariant
                         ' culture, so lookups match regardless of how the file spells them.
-                        Me._actualPackage.Add(NewItem:=listEntry(i).ToUpperInvariant)
+                        Me._actualPackage.Add(listEntry(i).ToUpperInvariant)
                     Next
                 End If
             Catch ex As Exception
@@ -446,7 +446,7 @@ Namespace ParameterFiles
                     aValue = Me.SsfIniFile.GetString(aEntry, String.Empty, False)
 
                     If Not String.IsNullOrEmpty(aValue) Then
-                        Me._actualPackage.Add(NewItem:=aValue.ToUpperInvariant)
+                        Me._actualPackage.Add(aValue.ToUpperInvariant)
                     End If
 
                     i += 1
@@ -474,7 +474,7 @@ Namespace ParameterFiles
                 Do
                     valueMessage = Me.SsfIniFile.GetString(TermMessageName & num, String.Empty, True)
                     If Not String.IsNullOrEmpty(valueMessage) Then
-                        Me._actualPackage.ListTermMessage.Add(Item:=valueMessage)
+                        Me._actualPackage.ListTermMessage.Add(valueMessage)
                     Else
                         Exit Do
                     End If
@@ -510,7 +510,7 @@ Namespace ParameterFiles
                 Do
                     aValue = Me.SsfIniFile.GetString(Me.ListSsfPackageParamString(SsfPackageParamString.Term_Prefix) & i, String.Empty, False)
                     If (Not String.IsNullOrEmpty(aValue)) Then
-                        Me._actualPackage.ListTerms.Add(NewItem:=aValue)
+                        Me._actualPackage.ListTerms.Add(aValue)
                     End If
                     i += 1
                 Loop While Not String.IsNullOrEmpty(aValue)

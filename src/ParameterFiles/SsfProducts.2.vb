@@ -391,14 +391,14 @@ Partial Public NotInheritable Class SsfProducts
                 ' modes, items set to InstallAllUpgrades are skipped.
                 If value.IsUpgrade AndAlso value.Icons = TreeViewListIcons.Triangle AndAlso Not IsAlreadyInstalled(value.DontCheckTermIfProdExist) Then
                     If PInstallType = RsEnums.InstallType.OnlyUpdate Then
-                        If value.InstallTyp <> RsEnums.PackageInstallTyp.InstallAllMainproducts Then
+                        If value.InstallTyp <> SSFFiles.SsfProducts2.SsfProductParams.InstallType.OnlyInstall Then
                             If Not String.IsNullOrEmpty(value.TermMessage) Then CheckUpdatesShowTermDialogWithOutPackage = True
                             ' An item is marked even without a term message. The result is True
                             ' only if some marked item has one.
                             value.IsPackageItem = True
                         End If
                     Else
-                        If value.InstallTyp <> RsEnums.PackageInstallTyp.InstallAllUpgrades Then
+                        If value.InstallTyp <> SSFFiles.SsfProducts2.SsfProductParams.InstallType.OnlyUpdate Then
                             If Not String.IsNullOrEmpty(value.TermMessage) Then CheckUpdatesShowTermDialogWithOutPackage = True
                             value.IsPackageItem = True
                         End If
@@ -429,12 +429,12 @@ Partial Public NotInheritable Class SsfProducts
                 If ssfPackage.CheckExistProductCodes(value.ProductCode) AndAlso value.IsUpgrade _
                     AndAlso value.Icons = TreeViewListIcons.Triangle AndAlso Not IsAlreadyInstalled(value.DontCheckTermIfProdExist) Then
                     If PInstallType = RsEnums.InstallType.OnlyUpdate Then
-                        If value.InstallTyp <> RsEnums.PackageInstallTyp.InstallAllMainproducts Then
+                        If value.InstallTyp <> SSFFiles.SsfProducts2.SsfProductParams.InstallType.OnlyInstall Then
                             If Not String.IsNullOrEmpty(value.TermMessage) Then CheckUpdatesShowTermDialogWithPackage = True
                             value.IsPackageItem = True
                         End If
                     Else
-                        If value.InstallTyp <> RsEnums.PackageInstallTyp.InstallAllUpgrades Then
+                        If value.InstallTyp <> SSFFiles.SsfProducts2.SsfProductParams.InstallType.OnlyUpdate Then
                             If Not String.IsNullOrEmpty(value.TermMessage) Then CheckUpdatesShowTermDialogWithPackage = True
                             value.IsPackageItem = True
                         End If

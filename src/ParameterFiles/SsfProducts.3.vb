@@ -223,7 +223,7 @@ Namespace ParameterFiles
             End Try
         End Function
 
-        Public Function ISSFFiles_Count() As Integer Implements Interfaces.ISsfFiles.Count
+        Public Function ISSFFiles_Count() As Integer
             Return Me.Count()
         End Function
 

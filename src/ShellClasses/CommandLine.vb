@@ -425,10 +425,10 @@ Namespace ShellClasses
             End If
           End If
         Next
-        ' The indexer reports whether setups.ini offers this language. A language it does not list
+        ' SetupLanguageStatus reports whether setups.ini offers this language. A language it does not list
         ' is only logged and changes nothing.
-        If found AndAlso setupsIni(languageId) Then
-          setupsIni(languageId) = True
+        If found AndAlso setupsIni.SetupLanguageStatus(languageId) Then
+          setupsIni.SetupLanguageStatus(languageId) = True
           setupsIni.SetupLanguageCount = 1
           PublicVariable.PDefaultLanguage = languageId
           _setupLanguageId = languageId

@@ -715,11 +715,11 @@ Namespace StaticClasses
 
                         Select Case activeLanguageId
 
-                            Case RsEnums.LanguageAvailableId.Deutsch
+                            Case RsEnums.LanguageAvailableId.German
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.GermanChr)
                             Case RsEnums.LanguageAvailableId.English
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.EnglishChr)
-                            Case RsEnums.LanguageAvailableId.Francias
+                            Case RsEnums.LanguageAvailableId.French
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.FrenchChr)
                             Case RsEnums.LanguageAvailableId.Spanish
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.SpanishChr)
@@ -729,7 +729,7 @@ Namespace StaticClasses
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.JapaneseChr)
                             Case RsEnums.LanguageAvailableId.Chinese
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.ChineseChr)
-                            Case RsEnums.LanguageAvailableId.Chinese_Traditional
+                            Case RsEnums.LanguageAvailableId.Taiwanese
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.TaiwaneseChr)
                             Case RsEnums.LanguageAvailableId.Korean
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.KoreanChr)
@@ -740,11 +740,11 @@ Namespace StaticClasses
                     Case RsEnums.LanguageReturnTypes.LongDescription
                         Select Case activeLanguageId
 
-                            Case RsEnums.LanguageAvailableId.Deutsch
+                            Case RsEnums.LanguageAvailableId.German
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.German)
                             Case RsEnums.LanguageAvailableId.English
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.English)
-                            Case RsEnums.LanguageAvailableId.Francias
+                            Case RsEnums.LanguageAvailableId.French
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.French)
                             Case RsEnums.LanguageAvailableId.Spanish
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.Spanish)
@@ -754,7 +754,7 @@ Namespace StaticClasses
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.Japanese)
                             Case RsEnums.LanguageAvailableId.Chinese
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.Chinese)
-                            Case RsEnums.LanguageAvailableId.Chinese_Traditional
+                            Case RsEnums.LanguageAvailableId.Taiwanese
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.Taiwanese)
                             Case RsEnums.LanguageAvailableId.Korean
                                 languageKey = PublicConst.ListLanguageConstNames.Item(PublicConst.LanguageConstNames.Korean)
@@ -768,11 +768,11 @@ Namespace StaticClasses
 
                         Select Case activeLanguageId
 
-                            Case RsEnums.LanguageAvailableId.Deutsch
+                            Case RsEnums.LanguageAvailableId.German
                                 languageKey = CStr(1031)
                             Case RsEnums.LanguageAvailableId.English
                                 languageKey = CStr(1033)
-                            Case RsEnums.LanguageAvailableId.Francias
+                            Case RsEnums.LanguageAvailableId.French
                                 languageKey = CStr(1036)
                             Case RsEnums.LanguageAvailableId.Spanish
                                 languageKey = CStr(3082)
@@ -782,7 +782,7 @@ Namespace StaticClasses
                                 languageKey = CStr(1041)
                             Case RsEnums.LanguageAvailableId.Chinese
                                 languageKey = CStr(2052)
-                            Case RsEnums.LanguageAvailableId.Chinese_Traditional
+                            Case RsEnums.LanguageAvailableId.Taiwanese
                                 languageKey = CStr(1028)
                             Case RsEnums.LanguageAvailableId.Korean
                                 languageKey = CStr(1042)
@@ -795,11 +795,11 @@ Namespace StaticClasses
 
                         Select Case activeLanguageId
 
-                            Case RsEnums.LanguageAvailableId.Deutsch
+                            Case RsEnums.LanguageAvailableId.German
                                 languageKey = "de"
                             Case RsEnums.LanguageAvailableId.English
                                 languageKey = "en"
-                            Case RsEnums.LanguageAvailableId.Francias
+                            Case RsEnums.LanguageAvailableId.French
                                 languageKey = "fr"
                             Case RsEnums.LanguageAvailableId.Spanish
                                 languageKey = "es"
@@ -809,7 +809,7 @@ Namespace StaticClasses
                                 languageKey = "ja"
                             Case RsEnums.LanguageAvailableId.Chinese
                                 languageKey = "zh-CN"
-                            Case RsEnums.LanguageAvailableId.Chinese_Traditional
+                            Case RsEnums.LanguageAvailableId.Taiwanese
                                 languageKey = "zh-TW"
                             Case RsEnums.LanguageAvailableId.Korean
                                 languageKey = "ko"
@@ -822,11 +822,11 @@ Namespace StaticClasses
 
                         Select Case activeLanguageId
 
-                            Case RsEnums.LanguageAvailableId.Deutsch
+                            Case RsEnums.LanguageAvailableId.German
                                 languageKey = CStr(1031)
                             Case RsEnums.LanguageAvailableId.English
                                 languageKey = CStr(1033)
-                            Case RsEnums.LanguageAvailableId.Francias
+                            Case RsEnums.LanguageAvailableId.French
                                 languageKey = CStr(1036)
                             Case RsEnums.LanguageAvailableId.Spanish
                                 languageKey = CStr(1034)
@@ -836,7 +836,7 @@ Namespace StaticClasses
                                 languageKey = CStr(1041)
                             Case RsEnums.LanguageAvailableId.Chinese
                                 languageKey = CStr(2052)
-                            Case RsEnums.LanguageAvailableId.Chinese_Traditional
+                            Case RsEnums.LanguageAvailableId.Taiwanese
                                 languageKey = CStr(1028)
                             Case RsEnums.LanguageAvailableId.Korean
                                 languageKey = CStr(1042)

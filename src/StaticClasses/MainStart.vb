@@ -36,7 +36,7 @@ Namespace StaticClasses
                     raStarterLinkFilePath = Path.Combine(NativeFunctions.GetSystemFolder(NativeFunctions.SpecialFolders.CommonStartup), "RaStarter.lnk")
                     If File.Exists(raStarterLinkFilePath) Then
                         Dim callfile As New CallFile
-                        callfile.Execute(raStarterLinkFilePath, 0)
+                        callfile.CallFileShellExeEx(raStarterLinkFilePath, 0)
                     End If
                 End If
             Catch ex As Exception

@@ -1213,7 +1213,7 @@ Public NotInheritable Class FileDisk
             result = GetDriveType(driveLetter)
 
             Select Case result
-                Case DriveTypes.DriveFixed
+                Case RsEnums.DriveType.Fixed
                     Return True
                 Case Else
                     Return False
@@ -1248,7 +1248,7 @@ Public NotInheritable Class FileDisk
             result = GetDriveType(driveLetter)
 
             Select Case result
-                Case DriveTypes.DriveRemote
+                Case RsEnums.DriveType.Remote
                     Return True
                 Case Else
                     Return False
@@ -1347,7 +1347,7 @@ Public NotInheritable Class FileDisk
             result = GetDriveType(driveName)
 
             Select Case result
-                Case DriveTypes.DriveCDROM
+                Case RsEnums.DriveType.CdRom
                     Return True
                 Case Else
                     Return False
@@ -1380,10 +1380,10 @@ Public NotInheritable Class FileDisk
             Select Case result
 
                 ' Removable, CD-ROM and RAM disks are always refused, whatever the settings.
-                Case DriveTypes.DriveRemovable, DriveTypes.DriveCDROM, DriveTypes.DriveRamDisk
+                Case RsEnums.DriveType.Removable, RsEnums.DriveType.CdRom, RsEnums.DriveType.RamDisk
                     Return False
 
-                Case DriveTypes.DriveFixed
+                Case RsEnums.DriveType.Fixed
                     'Ok
 
                 Case Else

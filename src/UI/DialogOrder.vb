@@ -186,7 +186,7 @@ Public NotInheritable Class DialogOrder
 
             _beforDialogStatus = ActualDialogStatus
 
-            If _beforDialogStatus = DialogOrderEnums.DialogStatus.Package AndAlso _beforDialogStatus = DialogOrderEnums.DialogStatus.Product Then
+            If _beforDialogStatus = DialogOrderEnums.DialogStatus.Package OrElse _beforDialogStatus = DialogOrderEnums.DialogStatus.Product Then
                 RaiseEvent DialogInvisible(_beforDialogStatus)
             End If
 
@@ -230,7 +230,7 @@ Public NotInheritable Class DialogOrder
 #Region "Private"
 
     Private Sub AddCustomSetup()
-        _listDialog.AddWithExistTest(DialogOrderEnums.DialogStatus.Custom)
+        _listDialog.AddWithExistTest(DialogOrderEnums.DialogStatus.Product)
     End Sub
 
     Private Sub AddDoneDialog()
@@ -309,7 +309,7 @@ Public NotInheritable Class DialogOrder
     End Sub
 
     Private Sub AddSetupTypeDialog()    'Setuptypes (Custom Setups)
-        _listDialog.AddWithExistTest(DialogOrderEnums.DialogStatus.SetupTypes)
+        _listDialog.AddWithExistTest(DialogOrderEnums.DialogStatus.Package)
     End Sub
 
     ''' <summary>
@@ -711,7 +711,7 @@ Public NotInheritable Class DialogOrder
                     ' Silent under SMC control, reaching this page ends setup with the term
                     ' messages instead of showing them.
                     If StaticClasses.PublicInstances.PCommandline.UnderSmcControl AndAlso StaticClasses.PublicInstances.PCommandline.SilentMode Then
-                        RaiseEvent CloseSetup(DialogOrderEnums.DialogStatus.TermBundle, _mainTemplateData.Setupsini.TermMessages)
+                        RaiseEvent CloseSetup(DialogOrderEnums.DialogStatus.TermBundle, _mainTemplateData.Setupsini2.TermMessages)
                     Else : RaiseEvent ChangeDialog(DialogOrderEnums.DialogStatus.TermBundle)
                     End If
                 Case DialogOrderEnums.DialogStatus.TermInstallation

@@ -47,7 +47,7 @@ Namespace UI
         ''' <summary>
         ''' Returns Nothing for an unknown name instead of throwing.
         ''' </summary>
-        Default Public ReadOnly Property GetInstanceDetails(ByVal keyName As String) As SqlInstanceNameItem
+        Default Public ReadOnly Property Item(ByVal keyName As String) As SqlInstanceNameItem
             Get
                 If _listInstanceNames.ContainsKey(keyName) Then
                     Return _listInstanceNames.Item(keyName)

@@ -4,7 +4,7 @@ Imports Siemens.Automation.Setup.RaSetup.Data
 Namespace Data.Base
     <Serializable(), DataFile("BASE_DATA")>
     Public Class Data
-        Inherits Localizable
+        Inherits Core.Data.Localizable
 
         Friend Property FilePath As String
 

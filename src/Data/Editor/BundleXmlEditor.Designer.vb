@@ -33,7 +33,7 @@ Partial Class BundleXmlEditor
         Me.Label4 = New System.Windows.Forms.Label()
         Me.ButtonReset = New System.Windows.Forms.Button()
         Me.ButtonClose = New System.Windows.Forms.Button()
-        Me.ProductXML1 = New Siemens.Automation.Setup.RaSetup.Data.Editor.ProductXML()
+        Me.ProductXML1 = New Siemens.Automation.Setup.RaSetup.ProductXML()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.TabControlSSFCode = New System.Windows.Forms.TabControl()
         Me.TabPageSSFCodeProduct = New System.Windows.Forms.TabPage()
@@ -304,7 +304,7 @@ Partial Class BundleXmlEditor
         'UscListSSFCodeAddRemoveUpdate
         '
         Me.UscListSSFCodeAddRemoveUpdate.BundleXmlAdapter = Nothing
-        Me.UscListSSFCodeAddRemoveUpdate.DataTableName = Siemens.Automation.Setup.RaSetup.Data.Editor.BundleXmlAdapter.DataTableNames.UpdateDependencies
+        Me.UscListSSFCodeAddRemoveUpdate.DataTableName = Siemens.Automation.Setup.RaSetup.Data.BundleXmlAdapter.DataTableNames.UpdateDependencies
         Me.UscListSSFCodeAddRemoveUpdate.Dock = System.Windows.Forms.DockStyle.Fill
         Me.UscListSSFCodeAddRemoveUpdate.IsEditMode = False
         Me.UscListSSFCodeAddRemoveUpdate.ListViewSSFCodes = Nothing
@@ -329,7 +329,7 @@ Partial Class BundleXmlEditor
         'UscListSSFCodeAddRemoveUninstall
         '
         Me.UscListSSFCodeAddRemoveUninstall.BundleXmlAdapter = Nothing
-        Me.UscListSSFCodeAddRemoveUninstall.DataTableName = Siemens.Automation.Setup.RaSetup.Data.Editor.BundleXmlAdapter.DataTableNames.UninstallDependencies
+        Me.UscListSSFCodeAddRemoveUninstall.DataTableName = Siemens.Automation.Setup.RaSetup.Data.BundleXmlAdapter.DataTableNames.UninstallDependencies
         Me.UscListSSFCodeAddRemoveUninstall.Dock = System.Windows.Forms.DockStyle.Fill
         Me.UscListSSFCodeAddRemoveUninstall.IsEditMode = False
         Me.UscListSSFCodeAddRemoveUninstall.ListViewSSFCodes = Nothing
@@ -354,7 +354,7 @@ Partial Class BundleXmlEditor
         'UscListSSFCodeAddRemovePackageIncludeSSFCodes
         '
         Me.UscListSSFCodeAddRemovePackageIncludeSSFCodes.BundleXmlAdapter = Nothing
-        Me.UscListSSFCodeAddRemovePackageIncludeSSFCodes.DataTableName = Siemens.Automation.Setup.RaSetup.Data.Editor.BundleXmlAdapter.DataTableNames.PackageIncludeSSFCode
+        Me.UscListSSFCodeAddRemovePackageIncludeSSFCodes.DataTableName = Siemens.Automation.Setup.RaSetup.Data.BundleXmlAdapter.DataTableNames.PackageIncludeSSFCode
         Me.UscListSSFCodeAddRemovePackageIncludeSSFCodes.Dock = System.Windows.Forms.DockStyle.Fill
         Me.UscListSSFCodeAddRemovePackageIncludeSSFCodes.IsEditMode = False
         Me.UscListSSFCodeAddRemovePackageIncludeSSFCodes.ListViewSSFCodes = Nothing
@@ -378,7 +378,7 @@ Partial Class BundleXmlEditor
         'UscPackageLanguageDependent1
         '
         Me.UscPackageLanguageDependent1.BundleXmlAdapter = Nothing
-        Me.UscPackageLanguageDependent1.DataTableName = Siemens.Automation.Setup.RaSetup.Data.Editor.BundleXmlAdapter.DataTableNames.PackageLanguageDependent
+        Me.UscPackageLanguageDependent1.DataTableName = Siemens.Automation.Setup.RaSetup.Data.BundleXmlAdapter.DataTableNames.PackageLanguageDependent
         Me.UscPackageLanguageDependent1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.UscPackageLanguageDependent1.IsEditMode = False
         Me.UscPackageLanguageDependent1.ListViewSSFCodes = Nothing
@@ -401,7 +401,7 @@ Partial Class BundleXmlEditor
         'UscPackageSettings1
         '
         Me.UscPackageSettings1.BundleXmlAdapter = Nothing
-        Me.UscPackageSettings1.DataTableName = Siemens.Automation.Setup.RaSetup.Data.Editor.BundleXmlAdapter.DataTableNames.PackageUnit
+        Me.UscPackageSettings1.DataTableName = Siemens.Automation.Setup.RaSetup.Data.BundleXmlAdapter.DataTableNames.PackageUnit
         Me.UscPackageSettings1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.UscPackageSettings1.IsEditMode = False
         Me.UscPackageSettings1.ListViewSSFCodes = Nothing
@@ -425,7 +425,7 @@ Partial Class BundleXmlEditor
         'UscTerm1
         '
         Me.UscTerm1.BundleXmlAdapter = Nothing
-        Me.UscTerm1.DataTableName = Siemens.Automation.Setup.RaSetup.Data.Editor.BundleXmlAdapter.DataTableNames.Terms
+        Me.UscTerm1.DataTableName = Siemens.Automation.Setup.RaSetup.Data.BundleXmlAdapter.DataTableNames.Terms
         Me.UscTerm1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.UscTerm1.IsEditMode = False
         Me.UscTerm1.Location = New System.Drawing.Point(3, 3)
@@ -472,7 +472,7 @@ Partial Class BundleXmlEditor
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents ProductXML1 As Siemens.Automation.Setup.RaSetup.Data.Editor.ProductXML
+    Friend WithEvents ProductXML1 As Siemens.Automation.Setup.RaSetup.ProductXML
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents TextBoxProductXMLPath As System.Windows.Forms.TextBox

@@ -424,7 +424,7 @@ Public Class BundleXmlEditor
     End Sub
 
     ''' <summary>
-    ''' A command-line bundle path always means "Bundle.xml" in that folder. A read-only file ends
+    ''' A command-line bundle path always means "bundle.xml" in that folder. A read-only file ends
     ''' the application before anything is read. The placeholder path fails File.Exists, so Read
     ''' does nothing until a real path is typed.
     ''' </summary>
@@ -432,7 +432,7 @@ Public Class BundleXmlEditor
         Try
 
             If Not String.IsNullOrEmpty(PublicInstances.PCommandline.BundlePath) Then
-                Me.TextBoxProductXMLPath.Text = IO.Path.Combine(PublicInstances.PCommandline.BundlePath, "Bundle.xml")
+                Me.TextBoxProductXMLPath.Text = IO.Path.Combine(PublicInstances.PCommandline.BundlePath, "bundle.xml")
                 If IO.File.Exists(Me.TextBoxProductXMLPath.Text) Then
                     Dim bundleXMLFile As New System.IO.FileInfo(Me.TextBoxProductXMLPath.Text)
                     If bundleXMLFile.IsReadOnly = True Then

@@ -3,7 +3,7 @@ Namespace Data.SetupFrame
     <Serializable()> _
     <Core.Data.Annotations.DataFile("VERSION_INI")> _
     Public NotInheritable Class Data
-        Inherits Localizable
+        Inherits Core.Data.Localizable
 
         ''' <summary>
         ''' FilePath has no data annotation, unlike the Identification section below.

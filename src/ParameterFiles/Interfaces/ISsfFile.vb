@@ -8,6 +8,7 @@ Namespace ParameterFiles.Interfaces
 ''' </summary>
 Public Interface ISsfFile
     ReadOnly Property InstallTyp() As Integer
+    ReadOnly Property SSFCode() As String
 
     ' Gets or sets the values of the property 'ListUninstallDependencies'.
     ' This attribute contains the IniSection name (SyncCodePrevious) 

@@ -5,6 +5,7 @@ Namespace ParameterFiles.Interfaces
 Friend Interface ISsfFiles
     Function Count() As Integer
     Function Item(ByVal ssfCode As String) As ParameterFiles.Interfaces.ISsfFile
+    ReadOnly Property Items() As IDictionary(Of String, ParameterFiles.Interfaces.ISsfFile)
     Function Exist(ByVal ssfCode As String) As Boolean
 
 

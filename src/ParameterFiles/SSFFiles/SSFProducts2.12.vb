@@ -419,6 +419,8 @@ Namespace ParameterFiles.SSFFiles
 
             Public Property ListWaitAppTitle As List(Of String)
 
+            Private _OSTerm As OsTermItem
+
             Public Property Item As OsTermItem Implements IOsTerm.Item
                 Get
                     Return _OSTerm

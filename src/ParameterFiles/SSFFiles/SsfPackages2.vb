@@ -1064,7 +1064,7 @@ Public Class SsfPackages2
     ''' Returns the live dictionary, not a copy, so changes made through it affect this collection.
     ''' It holds the same objects as ListSsfParams.
     ''' </summary>
-    ReadOnly Property Items() As IDictionary(Of String, ISsfFile)
+    ReadOnly Property Items() As IDictionary(Of String, ISsfFile) Implements ISsfFiles.Items
         Get
             Return ListSsfParamsISsf
         End Get
@@ -1223,7 +1223,7 @@ Public Class SsfPackages2
         ''' <summary>
         ''' Read-only view of Unit.SsfCode, which IniUnit upper-cases.
         ''' </summary>
-        Public ReadOnly Property SSFCode As String
+        Public ReadOnly Property SSFCode As String Implements ISsfFile.SSFCode
             Get
                 Return Unit.SsfCode
             End Get

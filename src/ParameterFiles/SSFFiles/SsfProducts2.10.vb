@@ -297,7 +297,7 @@ Namespace ParameterFiles.SSFFiles
          End If
          Return Nothing
       End Function
-      Public ReadOnly Property Items As IDictionary(Of String, Interfaces.ISsfFile)
+      Public ReadOnly Property Items As IDictionary(Of String, Interfaces.ISsfFile) Implements Interfaces.ISsfFiles.Items
          Get
             Return Me.ListSsfParamsISSFFile
          End Get

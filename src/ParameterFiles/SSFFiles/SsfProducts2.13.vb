@@ -111,7 +111,7 @@ Namespace ParameterFiles.SSFFiles
             ''' <summary>
             ''' Kurzes Kürzel wie zB PCS7Essentials
             ''' </summary>
-            Public ReadOnly Property SSFCode As String
+            Public ReadOnly Property SSFCode As String Implements ISsfFile.SSFCode
                 Get
                     Return Unit.SsfCode
                 End Get

@@ -637,7 +637,7 @@ Partial Public Class SsfProducts2
 
                 '26.10.2011
                 If (_activeProduct.Unit.FileType = SsfBaseUnitParams.FileTypes.Component AndAlso _
-                    _activeProduct.Component.OSPlatform <> SsfProductParams.ComponentOSPlatform.Both) Then
+                    _activeProduct.Component.OSPlatform <> SsfProductParams.ComponentOSPlatform.All) Then
 
                     ' _32Bit needs an X86 OS and Wow32 needs X64. _64Bit only rejects X86, so any
                     ' other architecture passes.

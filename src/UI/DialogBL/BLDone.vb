@@ -69,7 +69,7 @@ Friend NotInheritable Class BlDone
 
             ' The license is flagged as needed only for a normal install that was neither
             ' cancelled nor recorded, when the button is active and a product carries a license.
-            If Not PublicVariable.PIsCancel AndAlso PublicVariable.PInstallType = RsEnums.InstallType.Normal AndAlso Not PublicInstances.PCommandline.RecordMode Then
+            If Not PublicVariable.PIsCancel AndAlso PublicVariable.PInstallType = RsEnums.InstallType.OnlyInst AndAlso Not PublicInstances.PCommandline.RecordMode Then
                 If IsLicenceBtnActive() AndAlso _ssfProducts.ExistLicense Then
                     _showLicenseNeeded = True
                 End If

@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class BlInstall
                                         ' the key already exists; the key is never created. The
                                         ' view is set to False here, unlike the platform-dependent
                                         ' view in CheckComponentResult.
-                                        reg = New Registry(startApp.RegistryKey, Registry.KnownRegRoot.CurrentUser, Registry.RegView.ModeSameAsApplication)
+                                        reg = New Registry(startApp.RegistryKey, RegistryEx.MsiRootKey.CurrentUser, Registry.RegView.ModeSameAsApplication)
                                         reg.SetRegView(False)
                                         If reg.KeyExists Then
                                             reg.SetValue(Of String)(startApp.RegistryValueName, startApp.RegistryValue)

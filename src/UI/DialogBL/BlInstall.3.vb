@@ -19,11 +19,6 @@ Namespace UI.DialogBL
 
 
     Partial Friend NotInheritable Class BlInstall
-#Region "   Properties "
-        Public Property IsUnattendedInstallation() As Boolean
-        Public Property VisibleProductsStep() As Long
-#End Region
-
         Private Function CheckResults() As Boolean
             Dim result As Boolean
             Dim startOnEndCounter As Integer

@@ -13,58 +13,6 @@ Imports Siemens.Automation.Setup.RaSetup.Main
 Namespace UI.DialogBL
 Partial Friend NotInheritable Class BlInstall
 
-#Region "Declarations"
-
-    ''' <summary>
-    ''' The Boolean is passed ByRef, so a handler can change the value the raiser sees after the
-    ''' call.
-    ''' </summary>
-    Public Delegate Sub EnableButtonCancelEventHandler(ByRef value As Boolean)
-    Public Delegate Sub InstallFinishedEventHandler()
-    ''' <summary>
-    ''' UI DlgControl
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private WithEvents _dcInstallation As Siemens.Automation.Setup.RaSetup.UI.DialogControls.DcInstall
-
-    ''' <summary>
-    ''' Reference to Textdatas of Main Form
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private _mainTemplateData As MainTemplateData
-
-    ''' <summary>
-    ''' The product currently being processed. UninstallProductsList and SetExcludedProductInfo read
-    ''' it, so it must be set before either runs.
-    ''' </summary>
-    Private _ssfProducts As SsfProducts2
-    Private _ssfProductActual As SsfProducts2.SsfProductParams
-#End Region
-
-#Region "Texts for MultipleLine"
-
-    Private _fileNotFoundMessage1 As String
-    Private _fileNotFoundMessage2 As String
-    Private _fileCheckMessage As String
-    Private _setupFailedMessage As String
-    Private _criticalComponentFailedMessage1 As String
-    Private _criticalComponentFailedMessage2 As String
-    Private _rebootMessage As String
-#End Region
-
-#Region "Uninstall - Install"
-
-    Private WithEvents _ssfMain As SsfMain
-    Private _mainHWnd As Int32
-#End Region
-
-#Region "Read registry"
-
-    Private _resources As Resources
-    Private _setupsIni As SetupsIni2
-    Private ReadOnly _shellAdapter As ShellAdapter
-#End Region
-
 #Region "Set texts"
 
     ''' <summary>
@@ -122,7 +70,7 @@ Partial Friend NotInheritable Class BlInstall
                     ssfParamsActual = _ssfProducts.ListSsfParams(ssfcode)
                     ' The component pool always gets the fixed localized title, whatever its own
                     ' texts say.
-                    If String.Equals(Value1:=ssfParamsActual.Unit.SsfCode, Value2:="ComponentPool", comparisonType:=StringComparison.OrdinalIgnoreCase) Then
+                    If String.Equals(ssfParamsActual.Unit.SsfCode, "ComponentPool", StringComparison.OrdinalIgnoreCase) Then
                         ssfParamsActual.ActualLanguageDepent.Title =
                             _resources.GetResource(Resources.ResourceId.COMPONENTPOOL)
                     Else

@@ -48,7 +48,7 @@ Partial Public Class DcBrowseDir
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As ResourceId
+    Public ReadOnly Property DialogTitle() As ResourceId Implements RaSetup.DialogControls.IDialogUserControl.DialogTitle
         Get
             Return _bl.DialogTitle
         End Get

@@ -23,7 +23,7 @@ Public NotInheritable Class DcInformation
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As ParameterFiles.IniFiles.Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As ParameterFiles.IniFiles.Resources.ResourceId Implements RaSetup.DialogControls.IDialogUserControl.DialogTitle
         Get
             Return _bl.DialogTitle
         End Get

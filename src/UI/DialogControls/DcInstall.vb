@@ -16,7 +16,7 @@ Public NotInheritable Class DcInstall
         Return False
     End Function
 
-    Public ReadOnly Property DialogTitle() As ParameterFiles.IniFiles.Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As ParameterFiles.IniFiles.Resources.ResourceId Implements RaSetup.DialogControls.IDialogUserControl.DialogTitle
         Get
             Return ParameterFiles.IniFiles.Resources.ResourceId.None
         End Get

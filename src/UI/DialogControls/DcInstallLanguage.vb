@@ -66,7 +66,7 @@ Partial Public Class DcInstallLanguage
     ''' <summary>
     ''' get DialogTitle
     ''' </summary>
-    Public ReadOnly Property DialogTitle() As ResourceId
+    Public ReadOnly Property DialogTitle() As ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return Me._bl.DialogTitle
         End Get
@@ -77,7 +77,7 @@ Partial Public Class DcInstallLanguage
     ''' <summary>
     ''' CheckBox for different language (setup)
     ''' </summary>
-    Default Public ReadOnly Property CheckBoxLanguage(ByVal index As LanguageAvailableId) As CheckBox
+    Default Public ReadOnly Property Item(ByVal index As LanguageAvailableId) As CheckBox
         Get
             ' Each language maps to the box with the same index in chkLanguage, e.g. Spanish to
             ' index 3. The designer starts all nine boxes hidden.

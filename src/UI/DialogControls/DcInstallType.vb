@@ -52,7 +52,7 @@ Public Class DcInstallType
     ''' <summary>
     ''' Unlike DialogSubTitle, this is not part of IDialogUserControl.
     ''' </summary>
-    Public ReadOnly Property DialogTitle() As ResourceId
+    Public ReadOnly Property DialogTitle() As ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return _bl.DialogTitle
         End Get

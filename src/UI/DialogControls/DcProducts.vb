@@ -22,7 +22,7 @@ Public Class DcProducts
         UserControl_Initialize()
     End Sub
 
-    Public ReadOnly Property DialogTitle() As Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles.Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles.Resources.ResourceId Implements Siemens.Automation.Setup.RaSetup.DialogControls.IDialogUserControl.DialogTitle
         Get
             Return _bl.DialogTitle
         End Get

@@ -35,7 +35,7 @@ Namespace UI.DialogControls
         ''' <summary>
         ''' Not part of IDialogUserControl, so it is reachable only through this type.
         ''' </summary>
-        Public ReadOnly Property DialogTitle() As Resources.ResourceId
+        Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements Siemens.Automation.Setup.RaSetup.DialogControls.IDialogUserControl.DialogTitle
             Get
                 Return Resources.ResourceId.Helpinstruction
             End Get

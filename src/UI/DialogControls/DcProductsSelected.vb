@@ -17,7 +17,7 @@ Public Class DcProductsSelected
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As IniFiles.Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As IniFiles.Resources.ResourceId Implements Setup.RaSetup.DialogControls.IDialogUserControl.DialogTitle
         Get
             DialogTitle = _bl.DialogTitle
         End Get

@@ -14,7 +14,7 @@ Public Class DcReadMe
 
     ''' <summary>
     ''' The event takes the name DialogTitle, so the title is read through get_DialogTitle and not
-    ''' through a property.
+    ''' through a property of that name (the interface reads it through DialogTitleId).
     ''' </summary>
     Public Event DialogTitle(ByVal sender As System.Object, ByVal e As DialogTitleEventArgs)
 
@@ -48,6 +48,12 @@ Public Class DcReadMe
     Public Function get_DialogTitle() As IniFiles.Resources.ResourceId
         get_DialogTitle = _bl.DialogTitle
     End Function
+
+    Private ReadOnly Property DialogTitleId() As IniFiles.Resources.ResourceId Implements Setup.RaSetup.DialogControls.IDialogUserControl.DialogTitle
+        Get
+            DialogTitleId = get_DialogTitle()
+        End Get
+    End Property
 
     Public ReadOnly Property LabelReadMeContain() As Label
         Get

@@ -46,7 +46,7 @@ Public Class DcRecord
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As ResourceId
+    Public ReadOnly Property DialogTitle() As ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return _bl.DialogTitle
         End Get

@@ -40,7 +40,7 @@ Public Class DcSearch
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return _bl.DialogTitle
         End Get

@@ -71,7 +71,7 @@ Public Class DcSetupLanguage
             Return Resources.ResourceId.None
         End Get
     End Property
-    Public ReadOnly Property DialogTitle() As Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return Resources.ResourceId.None
         End Get

@@ -51,7 +51,7 @@ Public Class DcSplash
     ''' <summary>
     ''' None means this page supplies no title.
     ''' </summary>
-    Public ReadOnly Property DialogTitle() As Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return Resources.ResourceId.None
         End Get

@@ -59,7 +59,7 @@ Partial Public Class DcSql
 	''' <summary>
 	''' Not declared on IDialogUserControl, unlike DialogSubTitle; both values come from BlSql.
 	''' </summary>
-	Public ReadOnly Property DialogTitle() As Resources.ResourceId
+	Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
 		Get
 			Return _bl.DialogTitle
 		End Get

@@ -51,7 +51,7 @@ Partial Public Class DcTermInstallation
 		End Get
 	End Property
 
-	Public ReadOnly Property DialogTitle() As Resources.ResourceId
+	Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
 		Get
 			Return _bl.DialogTitle
 		End Get

@@ -49,7 +49,7 @@ Namespace UI.DialogControls
         End Get
     End Property
 
-    Public ReadOnly Property DialogTitle() As Resources.ResourceId
+    Public ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
         Get
             Return _bl.DialogTitle
         End Get

@@ -35,7 +35,7 @@ Partial Public Class DcWelcome
     End Get
   End Property
 
-  ReadOnly Property DialogTitle() As Resources.ResourceId
+  ReadOnly Property DialogTitle() As Resources.ResourceId Implements IDialogUserControl.DialogTitle
     Get
       Return Resources.ResourceId.None
     End Get

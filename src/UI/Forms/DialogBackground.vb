@@ -169,8 +169,8 @@ Partial Friend Class DialogBackground
             ' Any other colour value leaves the designer's white caption.
             If _backgroundCaptionColor = SetupsIniParams.BackgroundCaptionColor.Black Then
                 Me.LabelBundleTitle.ForeColor = System.Drawing.ColorTranslator.FromOle(0) 'Black
-            ElseIf _backgroundCaptionColor = SetupsIniParams.BackgroundCaptionColor.Blue Then
-                Me.LabelBundleTitle.ForeColor = System.Drawing.ColorTranslator.FromOle(4934475) 'Blue
+            ElseIf _backgroundCaptionColor = SetupsIniParams.BackgroundCaptionColor.DarkGray Then
+                Me.LabelBundleTitle.ForeColor = System.Drawing.ColorTranslator.FromOle(4934475) 'DarkGray
             End If
 
         Catch exception As Exception

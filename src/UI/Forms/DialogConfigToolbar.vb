@@ -20,6 +20,16 @@ Friend Class DialogConfigToolbar
     End Property
 
     Public Sub mnuCreateDumpSelAll_Click(eventSender As Object, eventArgs As EventArgs) Handles mnuCreateDumpSelAll.Click
+        'This function will search the structure and allows to create the dump file
+        Dim objSearch As New UI.DialogBL.BlSearch
+        objSearch.OnlyFillTheCollection = True
+        ' Fills the product structure first; the selection and the dump both read from it.
+        objSearch.Initialize(Nothing, _mainTemplate.MainTemplateData, False)
+        Me.SelectAllProductsToInstall()
+        ' The dump file of this version is the reboot copy of the products; a continued run takes
+        ' the action list from its reboot settings.
+        _mainTemplate.MainTemplateData.SsfMain.SsfProducts2.ForRebootSettings.ListOfInstallActions = New List(Of String)(_mainTemplate.MainTemplateData.SsfMain.ActionList.GetList)
+        Tools.SerializerHandling.CreateCopy(_mainTemplate.MainTemplateData.SsfMain.SsfProducts2, Tools.SerializerHandling.NameOfFile.Reboot)
     End Sub
 
     Private Sub cmdKillApplication_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdKillApplication.Click

@@ -48,7 +48,7 @@ Namespace UI.Forms
 			Dim mstrFileExtension As String = String.Empty
 
 			Try
-				If mCallFile.RunDocument(DocumentFullpath, Handle.ToInt32) Then
+				If mCallFile.CallFileShellExeEx(DocumentFullpath, Handle.ToInt32) Then
 					mstrFileExtension = Path.GetExtension(DocumentFullpath)
 					' Help and web files (.chm, .htm, .html, .mht) keep the dialog hidden and are
 					' not waited for; other documents show it and block until the viewer process

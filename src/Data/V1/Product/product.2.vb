@@ -6,7 +6,7 @@ Namespace Data.V1.Product
     ''' </summary>
     <Serializable()> _
     Public NotInheritable Class GeneralSection
-        Inherits Data.V1.SetupUnit.GeneralSection
+        Inherits RaSetup.Data.V1.SetupUnit.GeneralSection
 
         <Core.Data.Annotations.DataKey()> _
         Public Property DefaultPath As String

@@ -12,34 +12,34 @@ Namespace Data.V1.Setups
 
 #Region " Properties "
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property German() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property English() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property French() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Spanish() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Italian() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Japanese() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Chinese() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Korean() As String
 
     ''' <summary>
     ''' Taiwanese is a key of its own, separate from Chinese.
     ''' </summary>
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Taiwanese() As String
 
 #End Region

@@ -12,7 +12,7 @@ Namespace Data.V1.Setups
     ''' The list has no initializer, so it is Nothing until assigned. Check for Nothing before
     ''' iterating.
     ''' </summary>
-    <Data.Annotations.DataArray()> _
+    <Core.Data.Annotations.DataArray()> _
     Public Property RebootRunSectionList() As List(Of String)
 
 #End Region

@@ -12,10 +12,10 @@ Namespace Data.V1.Setups
     ''' <summary>
     ''' These are Integer, not Boolean. A property never set reads as 0, the .NET default.
     ''' </summary>
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property PersistInstallPackages() As Integer
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property RemoveAllQuotationMarkInEnviromentPath() As Integer
 
 #End Region

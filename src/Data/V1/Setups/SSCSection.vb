@@ -11,10 +11,10 @@ Namespace Data.V1.Setups
 
 #Region " Properties "
 
-		<Data.Annotations.DataKey()> _
+		<Core.Data.Annotations.DataKey()> _
 		Public Property ReposName() As String
 
-		<Data.Annotations.DataKey()> _
+		<Core.Data.Annotations.DataKey()> _
 		Public Property SSC_FullPath() As String
 
 #End Region

@@ -12,31 +12,31 @@ Namespace Data.V1.Setups
 
 #Region " Properties "
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property FillOnlyRepository() As Integer
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Handling() As Integer
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property ShowSecurityChangeListDialog() As Integer
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property SwitchSSC() As Integer
 
     ''' <summary>
     ''' Exe and Exe64Bit are separate keys, and this class does not choose between them.
     ''' </summary>
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Exe() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property Exe64Bit() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property ResourcePath() As String
 
-    <Data.Annotations.DataKey()> _
+    <Core.Data.Annotations.DataKey()> _
     Public Property LogFullPath() As String
 
 #End Region

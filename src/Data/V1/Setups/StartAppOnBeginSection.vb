@@ -12,7 +12,7 @@ Namespace Data.V1.Setups
     ''' <summary>
     ''' The List keeps its entries in order. It stays Nothing until assigned, so check before use.
     ''' </summary>
-    <Data.Annotations.DataArray()> _
+    <Core.Data.Annotations.DataArray()> _
     Public Property StartAppOnBeginSectionList() As List(Of String)
 
 #End Region

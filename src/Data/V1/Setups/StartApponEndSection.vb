@@ -11,7 +11,7 @@ Namespace Data.V1.Setups
 
 #Region " Properties "
 
-		<Data.Annotations.DataArray()> _
+		<Core.Data.Annotations.DataArray()> _
 		Public Property StartApponEndSectionList() As List(Of String)
 
 #End Region

@@ -11,7 +11,7 @@ Namespace Data.V1.Setups
 		''' <summary>
 		''' No initializer, so this is Nothing until assigned. Check before iterating.
 		''' </summary>
-		<Data.Annotations.DataArray()> _
+		<Core.Data.Annotations.DataArray()> _
 		Public Property TermsSectionList() As List(Of String)
 
 #End Region

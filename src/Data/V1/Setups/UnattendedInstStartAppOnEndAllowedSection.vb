@@ -12,7 +12,7 @@ Namespace Data.V1.Setups
 		''' No initializer, so the list stays Nothing until assigned. Check for Nothing before
 		''' iterating it.
 		''' </summary>
-		<Data.Annotations.DataArray()> _
+		<Core.Data.Annotations.DataArray()> _
 		Public Property UnattendedInstStartAppOnEndAllowedSectionList() As List(Of String)
 
 #End Region

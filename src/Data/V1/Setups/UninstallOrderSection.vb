@@ -12,7 +12,7 @@ Namespace Data.V1.Setups
     ''' <summary>
     ''' A List keeps entries in the order they are added. It stays Nothing until assigned.
     ''' </summary>
-    <Data.Annotations.DataArray()> _
+    <Core.Data.Annotations.DataArray()> _
     Public Property UninstallOrderSectionList() As List(Of String)
 
 #End Region
