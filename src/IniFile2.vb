@@ -20,7 +20,7 @@ Public Class IniFile2
     ''' <summary>
     ''' Reads the file; a byte order mark chooses the encoding, otherwise it is ANSI. Without merge
     ''' the sections loaded before are removed first; with merge the file's keys are added to them.
-    ''' Lines before the first section and comment lines (";" or "#") are skipped. A line without
+    ''' Lines before the first section and comment lines (";") are skipped. A line without
     ''' "=" becomes a key without value.
     ''' </summary>
     Public Sub Load(ByVal fileName As String, Optional ByVal merge As Boolean = False)
@@ -30,7 +30,7 @@ Public Class IniFile2
         End If
         For Each line As String In File.ReadAllLines(fileName, Encoding.Default)
             line = line.Trim()
-            If line.Length = 0 OrElse line.StartsWith(";") OrElse line.StartsWith("#") Then
+            If line.Length = 0 OrElse line.StartsWith(";") Then
                 Continue For
             End If
             If line.StartsWith("[") AndAlso line.IndexOf("]"c) <> -1 Then

@@ -414,10 +414,8 @@ Namespace Converter
                             ' Only the listed types are stored by name. Any other value is stored
                             ' as Dependend.
                             Select Case setupDependens.DependenceType
-                                Case RsEnums.DependencyType.NoAction, RsEnums.DependencyType.Independent, RsEnums.DependencyType.Dependend,
-                                     RsEnums.DependencyType.EitherOr, RsEnums.DependencyType.CanNot, RsEnums.DependencyType.Must,
-                                     RsEnums.DependencyType.Include, RsEnums.DependencyType.Exclude, RsEnums.DependencyType.Requires,
-                                     RsEnums.DependencyType.Preselect
+                                Case RsEnums.DependencyType.Recommend, RsEnums.DependencyType.Force, RsEnums.DependencyType.SetReset,
+                                     RsEnums.DependencyType.DependendForce3, RsEnums.DependencyType.UncheckGrey
                                     dependenceRow("Command") = setupDependens.DependenceType.ToString()
                                 Case Else
                                     dependenceRow("Command") = RsEnums.DependencyType.Dependend.ToString()

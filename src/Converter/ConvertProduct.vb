@@ -291,12 +291,12 @@ Namespace Converter
                                     dataRowDependency("AdditionalSSFCode") = addReq.Substring(0, addReq.Length - 1)
                                 End If
                             End If
-                            ' Recommend, Force, SingleSelectionBySetReset, DependendForce3,
-                            ' UncheckOnlyForGrey and None keep their own name. Every other type is
+                            ' Recommend, Force, SetReset, DependendForce3 and
+                            ' UncheckGrey keep their own name. Every other type is
                             ' written as Dependend.
                             Select Case itemDep.DependenceType
-                                Case RsEnums.DependencyType.Recommend, RsEnums.DependencyType.Force, RsEnums.DependencyType.SingleSelectionBySetReset,
-                                    RsEnums.DependencyType.DependendForce3, RsEnums.DependencyType.UncheckOnlyForGrey, RsEnums.DependencyType.None
+                                Case RsEnums.DependencyType.Recommend, RsEnums.DependencyType.Force, RsEnums.DependencyType.SetReset,
+                                    RsEnums.DependencyType.DependendForce3, RsEnums.DependencyType.UncheckGrey
                                     dataRowDependency("Command") = itemDep.DependenceType.ToString
                                 Case Else
                                     dataRowDependency("Command") = RsEnums.DependencyType.Dependend.ToString
@@ -1385,8 +1385,8 @@ Namespace Converter
                             section.AddKey("AddNoActionInst_" & index, "", True, False).Value = addReq.Substring(0, addReq.Length - 1)
                         End If
                         Select Case itemDep.DependenceType
-                            Case RsEnums.DependencyType.Recommend, RsEnums.DependencyType.Force, RsEnums.DependencyType.SingleSelectionBySetReset,
-                                 RsEnums.DependencyType.DependendForce3, RsEnums.DependencyType.UncheckOnlyForGrey
+                            Case RsEnums.DependencyType.Recommend, RsEnums.DependencyType.Force, RsEnums.DependencyType.SetReset,
+                                 RsEnums.DependencyType.DependendForce3, RsEnums.DependencyType.UncheckGrey
                                 section.AddKey("Command_" & index, "", True, False).Value = itemDep.DependenceType.ToString
                             Case Else
                                 section.AddKey("Command_" & index, "", True, False).Value = RsEnums.DependencyType.Dependend.ToString

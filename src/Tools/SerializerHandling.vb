@@ -8,8 +8,7 @@ Namespace Tools
     ''' <summary>
     ''' Keeps binary copies of the product data (SsfProducts2 and everything it holds is
     ''' Serializable) under a name: after reading, after the destination path was changed, and
-    ''' before a reboot. The copies of a run are kept in memory; the reboot copy is also written to
-    ''' a file in the log folder, because the run after the restart reads it.
+    ''' before a reboot. Each copy is a file in the log folder, so the reboot copy survives the restart.
     ''' </summary>
     Friend NotInheritable Class SerializerHandling
 
@@ -19,17 +18,13 @@ Namespace Tools
             Reboot
         End Enum
 
-        Private Shared ReadOnly Copies As New Dictionary(Of NameOfFile, Byte())
-
         ''' <summary>
-        ''' The default log folder of RsLog; the reboot run may log elsewhere, but finds the copy here.
+        ''' The file of a copy, in the default log folder of RsLog; the reboot run may log elsewhere, but finds the copy here.
         ''' </summary>
-        Private Shared ReadOnly Property RebootCopyFullPath() As String
-            Get
-                Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData),
-                                    "Siemens\Automation\Logfiles\Setup\RS\RASETUP_Reboot.bin")
-            End Get
-        End Property
+        Private Shared Function CopyFullPath(ByVal name As NameOfFile) As String
+            Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData),
+                                "Siemens\Automation\Logfiles\Setup\RS\RASETUP_" & name.ToString() & ".bin")
+        End Function
 
         ''' <summary>
         ''' Stores a copy of ssfProducts under name, replacing the one stored before. Errors
@@ -38,14 +33,10 @@ Namespace Tools
         Public Shared Sub CreateCopy(ByVal ssfProducts As SsfProducts2, ByVal name As NameOfFile)
             Try
                 Dim formatter As New BinaryFormatter
-                Using stream As New MemoryStream
+                Directory.CreateDirectory(Path.GetDirectoryName(CopyFullPath(name)))
+                Using stream As New FileStream(CopyFullPath(name), FileMode.Create)
                     formatter.Serialize(stream, ssfProducts)
-                    Copies(name) = stream.ToArray()
                 End Using
-                If name = NameOfFile.Reboot Then
-                    Directory.CreateDirectory(Path.GetDirectoryName(RebootCopyFullPath))
-                    File.WriteAllBytes(RebootCopyFullPath, Copies(name))
-                End If
                 CommonFunction.PrintLog("Copy of the product data stored: " & name.ToString(), True)
             Catch ex As Exception
                 CommonFunction.PrintLogError(ex, "")
@@ -53,23 +44,18 @@ Namespace Tools
         End Sub
 
         ''' <summary>
-        ''' Returns a new object made from the copy stored under name (the reboot copy is read
-        ''' from its file when this run stored none), linked again to mainTemplateData and its bundle
+        ''' Returns a new object made from the copy stored under name, linked again to mainTemplateData and its bundle
         ''' xml, which are not serialized. Without a copy, or on an error, the products that
         ''' mainTemplateData holds are returned unchanged.
         ''' </summary>
         Public Shared Function GetCopy(ByVal mainTemplateData As MainTemplateData, ByVal name As NameOfFile) As SsfProducts2
             Try
-                Dim data As Byte() = Nothing
-                If Not Copies.TryGetValue(name, data) AndAlso name = NameOfFile.Reboot AndAlso File.Exists(RebootCopyFullPath) Then
-                    data = File.ReadAllBytes(RebootCopyFullPath)
-                End If
-                If data Is Nothing Then
+                If Not File.Exists(CopyFullPath(name)) Then
                     CommonFunction.PrintLog("No copy of the product data stored: " & name.ToString(), True)
                     Return mainTemplateData.SsfMain.SsfProducts2
                 End If
                 Dim formatter As New BinaryFormatter
-                Using stream As New MemoryStream(data)
+                Using stream As New FileStream(CopyFullPath(name), FileMode.Open, FileAccess.Read)
                     Dim copy As SsfProducts2 = CType(formatter.Deserialize(stream), SsfProducts2)
                     copy.SetMainTemplateData(mainTemplateData)
                     copy.BundleXmlAdapter = mainTemplateData.SsfMain.BundleXmlAdapter

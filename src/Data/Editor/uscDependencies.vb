@@ -274,6 +274,9 @@ Public Class uscDependencies
                 ' The type first: setting it clears the code list for a type without codes.
                 addDep.AddDepType = TextBoxAdditionalType.Text
                 addDep.AddDepSSFCodes = TextBoxAdditionalSSFCode.Text
+                ' The dialog ends by hiding itself; Mono re-enables the editor only when a modal
+                ' form is closed, so hiding closes it.
+                AddHandler addDep.VisibleChanged, Sub() If Not addDep.Visible Then addDep.Close()
                 addDep.ShowDialog(Me)
                 If addDep.IsSave Then
                     TextBoxAdditionalType.Text = addDep.AddDepType
