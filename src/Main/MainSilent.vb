@@ -34,7 +34,7 @@ Namespace Main
 
                     ' Session 0 is the non-interactive Windows services session, where no dialog
                     ' can be shown. Installation runs through SystemAccount there instead.
-                    If Process.GetCurrentProcess.SessionId = 0 Then
+                    If Process.GetCurrentProcess.SessionId = 0 AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
                         StaticClasses.CommonFunction.PrintLog("System Account installation start.", True)
                         Dim account As New SystemAccount
                         account.StartInstallation(_mainTemplate.MainTemplateData)

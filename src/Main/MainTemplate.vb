@@ -1037,7 +1037,7 @@ Public NotInheritable Class MainTemplate
                 If PublicInstances.PCommandline.CheckClient = False AndAlso osVer > 5 Then
                     '2> System Services - This session allows processing for the system account only. System Services is always 0
                     'It is the value of the current process SessionID for this process. Windows assignes these value during processcreation and it will never changed. 
-                    If Process.GetCurrentProcess().SessionId() = 0 Then
+                    If Process.GetCurrentProcess().SessionId() = 0 AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
                         ' Reached only when AllowSystemAccount is False or the run is not silent,
                         ' CheckClient is off and the Windows major version is above 5. Session 0
                         ' is the services session, so a process there runs as a system account.

@@ -184,7 +184,7 @@ Partial Friend NotInheritable Class BlInstall
 
             ' Session 0 runs without an interactive desktop. There the install is driven by a
             ' blocking loop instead of the Forms timer.
-            If Process.GetCurrentProcess.SessionId = 0 Then
+            If Process.GetCurrentProcess.SessionId = 0 AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
                 _isSystemAccount = True
 
             End If
