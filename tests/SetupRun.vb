@@ -37,19 +37,26 @@ Friend NotInheritable Class SetupRun
 
     ''' <summary>Starts "mono Setup.exe switches" in the folder and returns its exit code (the low byte, as Linux keeps it).</summary>
     Public Function Start(ByVal switches As String, Optional ByVal timeoutSeconds As Integer = 120) As Integer
-        Dim info As New ProcessStartInfo("mono", "Setup.exe " & switches)
-        info.WorkingDirectory = Folder
-        info.UseShellExecute = False
-        info.EnvironmentVariables("MONO_IOMAP") = "all"
-        info.EnvironmentVariables("HOME") = PathOf("home")
-        info.EnvironmentVariables("MONO_REGISTRY_PATH") = PathOf("registry")
-        Using process As Process = Process.Start(info)
+        Using process As Process = Launch(switches)
             If Not process.WaitForExit(timeoutSeconds * 1000) Then
                 process.Kill()
                 Throw New TimeoutException("Setup.exe " & switches & " did not end")
             End If
             Return process.ExitCode
         End Using
+    End Function
+
+    ''' <summary>Starts "mono Setup.exe switches" in the folder as Start does, without waiting for its end.</summary>
+    Public Function Launch(ByVal switches As String) As Process
+        ' Mono splits the arguments the way a Unix shell does, where a backslash escapes the next
+        ' character: each backslash of a switch value is doubled to arrive as one.
+        Dim info As New ProcessStartInfo("mono", "Setup.exe " & switches.Replace("\", "\\"))
+        info.WorkingDirectory = Folder
+        info.UseShellExecute = False
+        info.EnvironmentVariables("MONO_IOMAP") = "all"
+        info.EnvironmentVariables("HOME") = PathOf("home")
+        info.EnvironmentVariables("MONO_REGISTRY_PATH") = PathOf("registry")
+        Return Process.Start(info)
     End Function
 
 End Class

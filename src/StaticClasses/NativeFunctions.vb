@@ -143,7 +143,9 @@ Friend Module NativeFunctions
             Case SpecialFolders.Windows : Return Environment.GetEnvironmentVariable("WINDIR", EnvironmentVariableTarget.Machine) & "\"
             ' GetTempPath already ends with a backslash, so none is appended.
             Case SpecialFolders.Temp : Return Path.GetTempPath
-            Case SpecialFolders.CommonStartup : Return Environment.GetFolderPath(Environment.SpecialFolder.Startup) & "\"
+            ' Mono has no Startup folder (""): off Windows the user's autostart folder of the desktop
+            ' (~/.config/autostart) stands for it.
+            Case SpecialFolders.CommonStartup : Return If(Environment.OSVersion.Platform = PlatformID.Win32NT, Environment.GetFolderPath(Environment.SpecialFolder.Startup), Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "autostart")) & "\"
             ' GetFolderPath returns an empty string for a folder that does not exist, which gives
             ' "\" here.
             Case Else : Return Environment.GetFolderPath(CType(specialFolder, Environment.SpecialFolder)) & "\"

@@ -753,7 +753,8 @@ Public NotInheritable Class FileDisk
 
                 If drive.IsReady Then
 
-                    If drive.Name = driveName Then
+                    ' Off Windows (Mono) the root "/" holds the paths of every drive letter.
+                    If drive.Name = driveName OrElse drive.Name = "/" Then
                         size = drive.TotalSize
 
                         Exit For
@@ -872,7 +873,8 @@ Public NotInheritable Class FileDisk
 
                 If drive.IsReady Then
 
-                    If drive.Name = driveName Then
+                    ' Off Windows (Mono) the root "/" holds the paths of every drive letter.
+                    If drive.Name = driveName OrElse drive.Name = "/" Then
                         size = drive.TotalFreeSpace
 
                         Exit For

@@ -507,9 +507,9 @@ Namespace ParameterFiles.IniFiles
             Dim resourceRessource As New Resource
 
             Try
-                ' Lines are split on Environment.NewLine (CR LF on Windows). A file with bare LF
-                ' endings stays one line and yields at most one entry.
-                resoureceRessourceItemArray = Split(content, Environment.NewLine)
+                ' Lines are split on CR LF (Environment.NewLine on Windows; Mono's is LF alone). A
+                ' file with bare LF endings stays one line and yields at most one entry.
+                resoureceRessourceItemArray = Split(content, vbCrLf)
                 ' Cuts the first line back to its first "100" (AdminCheck, the lowest id), so
                 ' whatever precedes that entry is dropped, e.g. "xy100=Text" becomes "100=Text". A
                 ' first line without "100" is kept as read.

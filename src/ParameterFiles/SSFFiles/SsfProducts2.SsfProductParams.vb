@@ -34,6 +34,47 @@ Partial Public Class SsfProducts2
 
         Private _termMessage As String = String.Empty
 
+        ''' <summary>
+        ''' Every section and list starts empty, so the Ini* readers of SsfProducts2 can fill them
+        ''' and a section missing in the SSF file keeps its defaults.
+        ''' </summary>
+        Public Sub New()
+            Unit = New SectionUnit
+            Component = New SectionComponent
+            DefaultPath = New SectionDefaultPath
+            DialogSettings = New SectionDialogSettings
+            DuringInstall = New SectionDuringInstall
+            License = New SectionLicense
+            Measurement = New SectionMeasurement
+            OPFile = New SectionOPFile
+            Registry = New SectionRegistry
+            Secon = New SectionSecon
+            SilentInstall = New SectionSilentInstall
+            Simco = New SectionSimco
+            Sql = New SectionSQL
+            SSFFileSettings = New SectionSSFFileSettings
+            TermSettings = New SectionTermSettings
+            TermLogic = New SectionTermLogic
+            Uninstall = New SectionUninstall
+            VersionSettings = New SectionVersionSetting
+            Item = New OsTermItem
+            ListLanguageDependentSections = New Dictionary(Of RsEnums.LanguageAvailableId, SectionLanguageDependent)
+            ListMsiExecCall = New List(Of MsiExecCallItem)
+            ListNotStartOnEndExe = New List(Of String)
+            ListOpfileEntries = New List(Of String)
+            ListOpfileStartOnEndWorkingDir = New List(Of String)
+            ListStartAppOnBegin = New List(Of StartAppOnItem)
+            ListStartAppOnEnd = New List(Of StartAppOnItem)
+            ListTerms = New List(Of String)
+            ListUninstallName = New List(Of UninstallNameItem)
+            ListUninstallDependencies = New List(Of String)
+            ListUninstallUpgradecodes = New List(Of SectionUninstallUpgradecodes)
+            ListUpdateDependencies = New List(Of String)
+            ListVersion = New Dictionary(Of Integer, VersionItem)
+            ListWaitAppTitle = New List(Of String)
+            ListSubjectToAppProductCode = New ArrayString
+        End Sub
+
         Public Sub AllSeconXmlCheckTerms()
             Try
                 For Each SeconXMLItem As SeconSecurityXML In Secon.ListSecurityXML.Values

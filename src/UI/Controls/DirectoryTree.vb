@@ -96,7 +96,10 @@ Public Class DirectoryTree : Inherits TreeView
   Protected Overrides Sub OnAfterSelect(ByVal e As TreeViewEventArgs)
     MyBase.OnAfterSelect(e)
 
-    RaiseEvent DirectorySelected(Me, New DirectorySelectedEventArgs(e.Node.FullPath))
+    Dim folder As String = e.Node.FullPath
+    ' Off Windows (Mono) the root "/" is no drive, and MONO_IOMAP maps "\tmp" but not "/\tmp".
+    If folder.StartsWith("/" & PathSeparator, StringComparison.Ordinal) Then folder = folder.Substring(1)
+    RaiseEvent DirectorySelected(Me, New DirectorySelectedEventArgs(folder))
   End Sub
 
 #End Region

@@ -133,6 +133,9 @@ Public Class TriStateTreeView
         Try
             'Assign the imagelist to the control's state imagelist
             SendMessage(Me.Handle, TvmSetimagelist, TvsilState, ctlStateImageList.Handle)
+            ' Off Windows (Mono) the tree view draws its own StateImageList by each node's
+            ' StateImageIndex, not the item states.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then StateImageList = ctlStateImageList
         Catch ex As Exception
             ' Failures are only logged; the control then keeps whatever state image list it had.
             CommonFunction.PrintLogError(ex, "")
@@ -237,6 +240,7 @@ Public Class TriStateTreeView
 
                 'Send Item to the TreeView control.
                 SendMessage(Me.Handle, TvmSetitem, 0, rTvItem)
+                If Environment.OSVersion.Platform <> PlatformID.Win32NT Then treeNode.StateImageIndex = ctlState
             End If
         Catch ex As Exception
             CommonFunction.PrintLogError(ex, "")
@@ -533,6 +537,13 @@ Public Class TriStateTreeView
             Dim treeNodeHit As TreeNode = Nothing
             Dim treeNodeHandle As Integer
             Dim uHittestInfo As TVHITTESTINFO
+
+            ' Off Windows (Mono) the tree view's own hit test knows where it drew the state image.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+                Dim hitInfo As TreeViewHitTestInfo = HitTest(xClientPos, yClientPos)
+                If hitInfo.Location = TreeViewHitTestLocations.StateImage Then treeNodeHit = hitInfo.Node
+                Return treeNodeHit
+            End If
 
             'Fill out the uHittestInfo structure with the client position
             uHittestInfo.pt.x = xClientPos

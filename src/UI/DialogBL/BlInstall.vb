@@ -263,9 +263,10 @@ Namespace UI.DialogBL
                 _ssfProducts.SetMainTemplateData(_mainTemplateData)
 
                 ' The bundle path goes to the command line first, then the same value is copied
-                ' into the setups ini.
+                ' into the setups ini. Without /bundlepath= before the reboot none was saved, and
+                ' the setups ini keeps the bundle path it has just read.
                 PublicInstances.PCommandline.BundlePath = _ssfProducts.ForRebootSettings.ParameterSettings.BundlePath
-                _mainTemplateData.Setupsini2.Params.Bundle.BundlePath = PublicInstances.PCommandline.BundlePath
+                If Not String.IsNullOrEmpty(PublicInstances.PCommandline.BundlePath) Then _mainTemplateData.Setupsini2.Params.Bundle.BundlePath = PublicInstances.PCommandline.BundlePath
 
                 VisibleProductsStep = _ssfProducts.ForRebootSettings.InstallDialogSettings.VisibleProductsStep
                 VisibleProductsCount = _ssfProducts.ForRebootSettings.InstallDialogSettings.VisibleProductsCount

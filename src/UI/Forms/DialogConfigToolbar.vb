@@ -32,8 +32,12 @@ Friend Class DialogConfigToolbar
         Tools.SerializerHandling.CreateCopy(_mainTemplate.MainTemplateData.SsfMain.SsfProducts2, Tools.SerializerHandling.NameOfFile.Reboot)
     End Sub
 
-    Private Sub cmdKillApplication_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdKillApplication.Click
+    Private Sub cmdKillApplication_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdKillApplication.Click, mnuExit.Click
         CommonFunction.KillApplication(0)
+    End Sub
+
+    Private Sub mnuRSVersion_Click(eventSender As Object, eventArgs As EventArgs) Handles mnuRSVersion.Click
+        MsgBox(Application.ProductVersion, MsgBoxStyle.Information, mnuRSVersion.Text)
     End Sub
 
     Private Sub SelectAllProductsToInstall()

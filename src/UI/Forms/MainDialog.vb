@@ -137,7 +137,13 @@ Partial Public Class MainDialog
         If StaticClasses.PublicInstances.PCommandline.SilentMode And StaticClasses.PublicInstances.PCommandline.InvisibleMode Then
             Me.WindowState = System.Windows.Forms.FormWindowState.Minimized
             My.Forms.DialogBackground.MinimizeWindow()
-            Me.Visible = Not StaticClasses.PublicInstances.PCommandline.InvisibleMode
+            ' Mono ends a hidden modal dialog as closed by the user (the installation then saves
+            ' its state for a restart), so off Windows the dialog is moved off the screen instead.
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                Me.Visible = Not StaticClasses.PublicInstances.PCommandline.InvisibleMode
+            Else
+                Me.Location = New System.Drawing.Point(-32000, -32000)
+            End If
         End If
 
         ' This is raised on every activation, after any minimising above.
@@ -146,6 +152,11 @@ Partial Public Class MainDialog
             dcInstallation1.InstallList.Refresh()
         End If
 
+    End Sub
+    Private Sub MainDialog_Shown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Shown
+        ' Off Windows (Mono under X without a window manager) a shown dialog is not activated, so
+        ' the first activation is done here.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then MainDialog_Activated(eventSender, eventArgs)
     End Sub
 
     Private Sub MainDialog_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown

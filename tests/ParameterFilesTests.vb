@@ -1,0 +1,36 @@
+Imports Siemens.Automation.Setup.Core.Data
+Imports Siemens.Automation.Setup.RaSetup.Data.IniFiles
+Imports Siemens.Automation.Setup.RaSetup.ParameterFiles.IniFiles
+Imports Siemens.Automation.Setup.RaSetup.ParameterFiles.SSFFiles
+
+Public Class ParameterFilesTests
+
+    <Fact>
+    Public Sub SsfReadTakesTheProductFilesOfTheBundleWithCodeTitleAndVersion()
+        Dim bundle As New TestBundle
+        bundle.Write("A/ProductA.ssf", TestBundle.Product("PRODA", "Product A", "1.0"))
+        bundle.Write("B/ProductB.ssf", TestBundle.Product("PRODB", "Produkt B ü", "2.1"), unicode:=True)
+        bundle.Write("C/Package.ssf", TestBundle.Product("PACKC", "Package C", "1.0", "PACKAGE"))
+        bundle.Write("D/NoUnit.ssf", "[ENGLISH]" & vbCrLf & "Title=No unit" & vbCrLf)
+        Dim read As New SsfRead
+
+        Assert.True(read.ReadSsfFiles(bundle.Folder, 3, SetupsIni2.SetupsIniParams.SortSsfFiles.Ascending))
+
+        Assert.Equal({"PRODA", "PRODB"}, read.ListProductData.Keys.OrderBy(Function(code) code))
+        Assert.Equal("Produkt B ü", read.ListProductData("PRODB").English.Title)
+        Assert.Equal("2.1", read.ListProductData("PRODB").Unit.SsfVersion)
+        Assert.Equal("Product A", read.ListProductData("PRODA").English.Title)
+    End Sub
+
+    <Fact>
+    Public Sub SetupsIniWithoutBundleSectionIsTheOldFormat()
+        Dim bundle As New TestBundle
+        bundle.Write("Old/Setups.ini", "[SETTINGS]" & vbCrLf & "CdTitle=Old bundle" & vbCrLf & "Bundle=1" & vbCrLf)
+        bundle.Write("Setups.ini", "[Bundle]" & vbCrLf & "Title=New bundle" & vbCrLf, unicode:=True)
+
+        Assert.Null(Serialization.Read(Of SetupsIniData)(Path.Combine(bundle.Folder, "Old", "Setups.ini")).Bundle)
+        Dim data = bundle.ReadSetupsIni()
+        Assert.Equal("New bundle", data.Setupsini2.Params.Bundle.Title)
+    End Sub
+
+End Class
