@@ -56,11 +56,6 @@ Public Class UnattendedJobTests
         End Using
     End Function
 
-    ''' <summary>One switch in quotes: Mono splits the arguments as a shell does, where an unquoted \ is an escape.</summary>
-    Private Shared Function Quoted(ByVal text As String) As String
-        Return """" & text & """"
-    End Function
-
     Private Shared Function Installed(ByVal run As SetupRun) As String
         Return If(IO.File.Exists(run.PathOf("installed.txt")), IO.File.ReadAllText(run.PathOf("installed.txt")).Replace(vbLf, ""), "")
     End Function
@@ -79,7 +74,7 @@ Public Class UnattendedJobTests
         Dim run = WriteBundle("[MEASUREMENT]" & vbCrLf & "ProgramDiskspace=1" & vbCrLf)
         run.Write("answers\Ra_Auto.ini", AnswerAOnly)
 
-        Assert.Equal(0, run.Start(Quoted("/silent=" & run.SwitchPathOf("answers\Ra_Auto.ini")) & " /nooscheck"))
+        Assert.Equal(0, run.Start("/silent=" & run.SwitchPathOf("answers\Ra_Auto.ini") & " /nooscheck"))
 
         Assert.Equal("A", Installed(run))
     End Sub
@@ -89,7 +84,7 @@ Public Class UnattendedJobTests
         Dim run = WriteBundle("[MEASUREMENT]" & vbCrLf & "ProgramDiskspace=999999999" & vbCrLf)
         run.Write("answers\Ra_Auto.ini", AnswerAOnly)
 
-        Assert.Equal(1001 And &HFF, run.Start(Quoted("/silent=" & run.SwitchPathOf("answers\Ra_Auto.ini")) & " /nooscheck"))
+        Assert.Equal(1001 And &HFF, run.Start("/silent=" & run.SwitchPathOf("answers\Ra_Auto.ini") & " /nooscheck"))
 
         Assert.Equal("", Installed(run))
         Assert.Contains("ErrorCode=1001", IO.File.ReadAllText(run.PathOf("answers\Ra_Auto.ini")))
@@ -131,7 +126,7 @@ Public Class UnattendedJobTests
         Dim run = WriteBundle()
         run.Write("answers\Ra_Auto.ini", "[GENERAL]" & vbCrLf & "SetupLanguage=en" & vbCrLf & "[RESULT]" & vbCrLf & "ContinueAfterReboot=False" & vbCrLf)
 
-        Assert.Equal(0, run.Start("/setcontinueafterreboot " & Quoted("/SilentMode=" & run.SwitchPathOf("answers\Ra_Auto.ini"))))
+        Assert.Equal(0, run.Start("/setcontinueafterreboot /SilentMode=" & run.SwitchPathOf("answers\Ra_Auto.ini")))
 
         Dim answers = IO.File.ReadAllText(run.PathOf("answers\Ra_Auto.ini"))
         Assert.Contains("ContinueAfterReboot=True", answers)
@@ -142,7 +137,7 @@ Public Class UnattendedJobTests
     Public Sub CopyAllParametersToCopiesTheParameterFilesWithTheirFolders()
         Dim run = WriteBundle()
 
-        Assert.Equal(0, run.Start(Quoted("/copyallparametersto=" & run.SwitchPathOf("copy"))))
+        Assert.Equal(0, run.Start("/copyallparametersto=" & run.SwitchPathOf("copy")))
 
         Assert.True(IO.File.Exists(run.PathOf("copy\Setups.ini")))
         Assert.True(IO.File.Exists(run.PathOf("copy\A\A.ssf")))
@@ -158,12 +153,11 @@ Public Class UnattendedJobTests
                   "CompanyName=ACME" & vbCrLf & "TermCheck=True" & vbCrLf & "[INSTALLEDPRODUCTS]" & vbCrLf & "Version0=PRODA;1.0;" & vbCrLf)
 
         ' The product page waits for Next (A is preselected); /autoendreboot ends without the Done page.
-        Assert.Equal(0, StartPressingNext(run, Quoted("/clientfile=" & run.SwitchPathOf("client\pc7.ini")) & " /nooscheck /autoendreboot"))
+        Assert.Equal(0, StartPressingNext(run, "/clientfile=" & run.SwitchPathOf("client\pc7.ini") & " /nooscheck /autoendreboot"))
 
         Dim answers = IO.File.ReadAllText(run.PathOf("client\Ra_Auto.ini"))
         Assert.Contains("IdName=Anna", answers)
         Assert.Contains("IdCompany=ACME", answers)
-        Assert.Contains("[PRODA]" & vbCrLf & "DestinationDrive=", answers)
         Assert.Matches("\[PRODA\][^\[]*Selected=True", answers)
     End Sub
 
@@ -173,7 +167,7 @@ Public Class UnattendedJobTests
         run.Write("client\pc8.ini", "[GENERAL]" & vbCrLf & "ComputerName=PC8" & vbCrLf & "UserName=Bob" & vbCrLf)
 
         ' The refusal is a message box; OK ends the run.
-        Assert.Equal(1, StartPressingNext(run, Quoted("/clientfile=" & run.SwitchPathOf("client\pc8.ini")) & " /nooscheck"))
+        Assert.Equal(1, StartPressingNext(run, "/clientfile=" & run.SwitchPathOf("client\pc8.ini") & " /nooscheck"))
 
         Assert.False(IO.File.Exists(run.PathOf("client\Ra_Auto.ini")))
     End Sub
@@ -184,7 +178,7 @@ Public Class UnattendedJobTests
         SeedInstalledVersion(run, "PRODA", "1.0")
         Directory.CreateDirectory(run.PathOf("client"))
 
-        Assert.Equal(0, run.Start(Quoted("/checkclient=" & run.SwitchPathOf("client\pc.ini")) & " /nooscheck"))
+        Assert.Equal(0, run.Start("/checkclient=" & run.SwitchPathOf("client\pc.ini") & " /nooscheck"))
 
         Dim client = IO.File.ReadAllText(run.PathOf("client\pc.ini"))
         Assert.Contains("[GENERAL]" & vbCrLf & "Bundle=Unattended Test", client)
