@@ -54,6 +54,7 @@ Friend NotInheritable Class SetupRun
         info.WorkingDirectory = Folder
         info.UseShellExecute = False
         info.EnvironmentVariables("MONO_IOMAP") = "all"
+        info.EnvironmentVariables("windir") = "C:\Windows"
         info.EnvironmentVariables("HOME") = PathOf("home")
         info.EnvironmentVariables("MONO_REGISTRY_PATH") = PathOf("registry")
         Return Process.Start(info)
