@@ -92,7 +92,6 @@ Partial Class DcLicense
         Me.RichTextBox1.Size = New System.Drawing.Size(682, 311)
         Me.RichTextBox1.TabIndex = 3
         Me.RichTextBox1.Text = ""
-        Me.RichTextBox1.Visible = False
         '
         'DcLicense
         '
