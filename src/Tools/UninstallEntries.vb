@@ -680,7 +680,8 @@ Namespace Tools
             Dim registry As New Registry(Registry.RegView.ModeSameAsApplication)
 
             ' Writes the records GetUninstallInformation reads back: the "ProdCode_" marker, the
-            ' upgrade-code settings when OverUpgradeCode is set, and the numbered dependency list.
+            ' upgrade-code settings when OverUpgradeCode is set, else the numbered uninstall keys,
+            ' and the numbered dependency list.
             ' Exceptions are logged, not raised.
             Dim uninstallEntries As String = String.Empty
             Dim addEntries As Boolean
@@ -790,6 +791,20 @@ Namespace Tools
                         registry.SetValue(Of Boolean)(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._Uninstall_UseUninstallstring), ssfProduct.Uninstall.UseUninstallString)
                         PrintLog(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._Uninstall_UseUninstallstring) & "=" & ssfProduct.Uninstall.UseUninstallString, True)
                         RaiseEvent ShowMessages(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._Uninstall_UseUninstallstring) & "=" & ssfProduct.Uninstall.UseUninstallString)
+                    Else
+                        ' The Windows uninstall key and parameter of each uninstall name with a
+                        ' product code, numbered from 1 without gaps as the readers expect.
+                        For Each uninstallName As SsfProducts2.SsfProductParams.UninstallNameItem In ssfProduct.ListUninstallName
+                            If Not String.IsNullOrEmpty(uninstallName.ProductCode) Then
+                                i += 1
+                                registry.SetValue(Of String)(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._DeinstallKey) & i, uninstallName.ProductCode)
+                                PrintLog(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._DeinstallKey) & i & "=" & uninstallName.ProductCode, True)
+                                RaiseEvent ShowMessages(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._DeinstallKey) & i & "=" & uninstallName.ProductCode)
+                                registry.SetValue(Of String)(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._DeinstallParam) & i, uninstallName.Commandline)
+                                PrintLog(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._DeinstallParam) & i & "=" & uninstallName.Commandline, True)
+                                RaiseEvent ShowMessages(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._DeinstallParam) & i & "=" & uninstallName.Commandline)
+                            End If
+                        Next
                     End If
 
                     'Write the uninstall dependecies in the corresponding registry key 
