@@ -659,7 +659,7 @@ Public NotInheritable Class MainTemplate
                 _dialogCallStatus = MainTemplateEnum.DialogCallStatus.None
             ElseIf _dialogCallStatus = MainTemplateEnum.DialogCallStatus.LicenseNeededCallSaveAs Then
                 ' An empty path or a failed CheckNewPath leaves the browse page open.
-                If String.IsNullOrEmpty(_mainDialog.dcBrowseDir1.NewPath) = False AndAlso _mainDialog.dcBrowseDir1.CheckNewPath() Then
+                If String.IsNullOrEmpty(_mainDialog.dcBrowseDir1.TextBoxPath.Text) = False AndAlso _mainDialog.dcBrowseDir1.CheckNewPath() Then
                     ' HideBrowseDir runs while the status is still LicenseNeededCallSaveAs, so it
                     ' restores the LicenseNeeded buttons. The status then goes back to
                     ' LicenseNeeded so the next OK closes that page.
@@ -803,7 +803,7 @@ Public NotInheritable Class MainTemplate
         Dim messageBrowseInstructionTextResId As ResourceId
         Dim selectBehaviour As BlBrowseDir.BrowseDirBehaviour
         Try
-            If _dialogOrder.ActualDialogStatus = DialogStatus.LicenseNeeded Then
+            If _dialogCallStatus = MainTemplateEnum.DialogCallStatus.LicenseNeeded Then
                 _dialogCallStatus = MainTemplateEnum.DialogCallStatus.LicenseNeededCallSaveAs
                 _mainDialog.dcLicenseNeeded1.ButtonSaveAsClick(messageBlbrowse, messageBrowseInstructionTextResId, selectBehaviour)
             ElseIf _dialogOrder.ActualDialogStatus = DialogStatus.Secon Then
@@ -1586,7 +1586,7 @@ Public NotInheritable Class MainTemplate
 
     ''' <summary>
     ''' Call this before changing _dialogCallStatus, because it reads that status to choose the
-    ''' buttons.
+    ''' buttons and, for the licence overlay, to keep the page under it hidden.
     ''' </summary>
     Private Sub HideBrowseDir()
         Try
@@ -1595,6 +1595,7 @@ Public NotInheritable Class MainTemplate
             _mainDialog.cmdOK.Visible = False
             _mainDialog.dcBrowseDir1.Visible = False
             If _dialogCallStatus = MainTemplateEnum.DialogCallStatus.LicenseNeededCallSaveAs Then
+                _actualControl.Visible = False
                 ButtonController(DialogStatus.LicenseNeeded)
             Else
                 ButtonController(_dialogOrder.ActualDialogStatus)

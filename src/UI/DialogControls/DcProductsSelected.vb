@@ -101,7 +101,7 @@ Public Class DcProductsSelected
     ''' too.
     ''' </summary>
     Private Sub chkUnattendedInstallation_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkUnattendedInstallation.CheckStateChanged
-        _bl.CheckBoxUnattendedInstallationClick(chkUnattendedInstallation.CheckState)
+        _bl.CheckBoxUnattendedInstallationClick(chkUnattendedInstallation.Checked)
     End Sub
 
     Private Sub UserControl_Initialize()
