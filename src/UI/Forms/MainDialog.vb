@@ -235,6 +235,16 @@ Partial Public Class MainDialog
         RaiseEvent EnableButtonContinue(IsEnabled)
     End Sub
 
+    Private Sub dcIdentification1_EnableButtonContinue(ByVal sender As Object, ByVal e As DialogControls.DcIdentification.EnableButtonContinueEventArgs) Handles dcIdentification1.EnableButtonContinue
+        Dim IsEnabled As Boolean = e.blnValue
+        RaiseEvent EnableButtonContinue(IsEnabled)
+    End Sub
+
+    Private Sub dcLanguage1_EnableButtonContinue(ByVal sender As Object, ByVal e As DialogControls.DcInstallLanguage.EnableButtonContinueEventArgs) Handles dcLanguage1.EnableButtonContinue
+        Dim IsEnabled As Boolean = e.blnValue
+        RaiseEvent EnableButtonContinue(IsEnabled)
+    End Sub
+
     Private Sub dcPackages1_EnableButtonContinue(ByVal sender As Object, ByVal e As DialogControls.DcPackages.EnableButtonContinueEventArgs) Handles dcPackages1.EnableButtonContinue
         Dim isEnabled As Boolean = e.IsEnabled
         RaiseEvent EnableButtonContinue(isEnabled)
