@@ -8,18 +8,7 @@ Public Class DcIdentification
     Implements Siemens.Automation.Setup.RaSetup.DialogControls.IDialogUserControl
 	Private _bl As DialogBL.BlIdentification
 
-    ''' <summary>
-    ''' Carries the value the wizard should apply to its Continue button.
-    ''' </summary>
-    <System.Runtime.InteropServices.ProgId("EnableButtonContinueEventArgs_NET.EnableButtonContinueEventArgs")> Public NotInheritable Class EnableButtonContinueEventArgs
-        Inherits System.EventArgs
-        Public blnValue As Boolean
-        Public Sub New(ByRef blnValue As Boolean)
-            Me.blnValue = blnValue
-        End Sub
-    End Class
-
-    Public Event EnableButtonContinue(ByVal sender As Object, ByVal e As EnableButtonContinueEventArgs)
+    Public Event EnableButtonContinue(ByVal sender As Object, ByVal e As DcLicense.EnableButtonContinueEventArgs)
 	
 	Public Function CancelDialogAction() As Boolean Implements RaSetup.DialogControls.IDialogUserControl.CancelDialogAction
 		Return False
@@ -79,13 +68,13 @@ Public Class DcIdentification
         _bl.Initialize(Me, mainTemplateData)
         ' Raised after setup, as the licence page does, so the page's starting state wins over the
         ' wizard's default for Continue.
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(_bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(_bl.EnableButtonContinue))
         Return True
     End Function
 	
 	Private Sub txtCompany_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtCompany.TextChanged
 		_bl.TextBoxCompanyChange()
-		RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(_bl.EnableButtonContinue))
+		RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(_bl.EnableButtonContinue))
 	End Sub
 	Private Sub txtCompany_KeyPress(ByVal eventSender As Object, ByVal eventArgs As KeyPressEventArgs) Handles txtCompany.KeyPress
         Try
@@ -105,7 +94,7 @@ Public Class DcIdentification
 	End Sub
 	Private Sub txtName_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtName.TextChanged
 		_bl.TextBoxNameChange()
-		RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(_bl.EnableButtonContinue))
+		RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(_bl.EnableButtonContinue))
 	End Sub
 	Private Sub txtName_KeyPress(ByVal eventSender As Object, ByVal eventArgs As KeyPressEventArgs) Handles txtName.KeyPress
         Try
@@ -121,7 +110,7 @@ Public Class DcIdentification
     End Sub
     Private Sub txtSerialNumber_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtSerialNumber.TextChanged
 		_bl.TextBoxSerialNumberChange()
-		RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(_bl.EnableButtonContinue))
+		RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(_bl.EnableButtonContinue))
 	End Sub
 	Private Sub txtSerialNumber_KeyPress(ByVal eventSender As Object, ByVal eventArgs As KeyPressEventArgs) Handles txtSerialNumber.KeyPress
         Try

@@ -17,18 +17,7 @@ Partial Public Class DcInstallLanguage
     ''' </summary>
     Private _bl As BlInstallLanguage
 
-    ''' <summary>
-    ''' Carries the value the wizard should apply to its Continue button.
-    ''' </summary>
-    <System.Runtime.InteropServices.ProgId("EnableButtonContinueEventArgs_NET.EnableButtonContinueEventArgs")> Public NotInheritable Class EnableButtonContinueEventArgs
-        Inherits System.EventArgs
-        Public blnValue As Boolean
-        Public Sub New(ByRef blnValue As Boolean)
-            Me.blnValue = blnValue
-        End Sub
-    End Class
-
-    Public Event EnableButtonContinue(ByVal sender As Object, ByVal e As EnableButtonContinueEventArgs)
+    Public Event EnableButtonContinue(ByVal sender As Object, ByVal e As DcLicense.EnableButtonContinueEventArgs)
 
     <System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
         MyBase.New()
@@ -153,7 +142,7 @@ Partial Public Class DcInstallLanguage
         Me._bl.InitializeDialog(Me)
         ' Raised after setup so the page's starting state wins over the wizard's default for
         ' Continue. Always True.
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
         Return True
     End Function 'Initialize
 
@@ -165,47 +154,47 @@ Partial Public Class DcInstallLanguage
     ''' </summary>
     Private Sub _chkLanguage_0_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_0.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.German)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
     Private Sub _chkLanguage_1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_1.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.English)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
     Private Sub _chkLanguage_2_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_2.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.French)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
     Private Sub _chkLanguage_3_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_3.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.Spanish)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
     Private Sub _chkLanguage_4_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_4.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.Italian)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
     Private Sub _chkLanguage_5_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_5.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.Japanese)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
     Private Sub _chkLanguage_6_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_6.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.Chinese)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
     Private Sub _chkLanguage_7_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_7.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.Korean)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
     Private Sub _chkLanguage_8_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _chkLanguage_8.CheckedChanged
         Me._bl.CheckBoxLanguageClick(LanguageAvailableId.Taiwanese)
-        RaiseEvent EnableButtonContinue(Me, New EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
+        RaiseEvent EnableButtonContinue(Me, New DcLicense.EnableButtonContinueEventArgs(Me._bl.EnableButtonContinue))
     End Sub
 
 #End Region

@@ -230,17 +230,7 @@ Partial Public Class MainDialog
         RaiseEvent NextDialog()
     End Sub
 
-    Private Sub dcLicense1_EnableButtonContinue(ByVal sender As Object, ByVal e As DialogControls.DcLicense.EnableButtonContinueEventArgs) Handles dcLicense1.EnableButtonContinue
-        Dim IsEnabled As Boolean = e.blnValue
-        RaiseEvent EnableButtonContinue(IsEnabled)
-    End Sub
-
-    Private Sub dcIdentification1_EnableButtonContinue(ByVal sender As Object, ByVal e As DialogControls.DcIdentification.EnableButtonContinueEventArgs) Handles dcIdentification1.EnableButtonContinue
-        Dim IsEnabled As Boolean = e.blnValue
-        RaiseEvent EnableButtonContinue(IsEnabled)
-    End Sub
-
-    Private Sub dcLanguage1_EnableButtonContinue(ByVal sender As Object, ByVal e As DialogControls.DcInstallLanguage.EnableButtonContinueEventArgs) Handles dcLanguage1.EnableButtonContinue
+    Private Sub dcLicense1_EnableButtonContinue(ByVal sender As Object, ByVal e As DialogControls.DcLicense.EnableButtonContinueEventArgs) Handles dcLicense1.EnableButtonContinue, dcIdentification1.EnableButtonContinue, dcLanguage1.EnableButtonContinue
         Dim IsEnabled As Boolean = e.blnValue
         RaiseEvent EnableButtonContinue(IsEnabled)
     End Sub
