@@ -70,9 +70,15 @@ Namespace UI.Forms
 			If Not _initialized Then
 				' Stays hidden until CallDocument knows whether the file type needs waiting.
 				Visible = False
-				Start()
 				_initialized = True
+				Start()
 			End If
+		End Sub
+
+		Private Sub DialogWordpadWait_Shown(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Shown
+			' Off Windows (Mono under X without a window manager) a shown form is not activated, so
+			' the first activation is done here.
+			If Environment.OSVersion.Platform <> PlatformID.Win32NT Then DialogWordpadWait_Activated(eventSender, eventArgs)
 		End Sub
 
 		''' <summary>
