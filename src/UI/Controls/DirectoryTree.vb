@@ -96,9 +96,10 @@ Public Class DirectoryTree : Inherits TreeView
   Protected Overrides Sub OnAfterSelect(ByVal e As TreeViewEventArgs)
     MyBase.OnAfterSelect(e)
 
-    Dim folder As String = e.Node.FullPath
-    ' Off Windows (Mono) the root "/" is no drive, and MONO_IOMAP maps "\tmp" but not "/\tmp".
-    If folder.StartsWith("/" & PathSeparator, StringComparison.Ordinal) Then folder = folder.Substring(1)
+    ' Off Windows (Mono) the root "/" is no drive: "/\tmp\x" is handed on as "/tmp\x", which keeps
+    ' its root when TrimFolderNames drops empty segments and which MONO_IOMAP maps ("/\tmp" it takes
+    ' for a UNC path).
+    Dim folder As String = e.Node.FullPath.Replace("/" & PathSeparator, "/")
     RaiseEvent DirectorySelected(Me, New DirectorySelectedEventArgs(folder))
   End Sub
 
@@ -112,7 +113,7 @@ Public Class DirectoryTree : Inherits TreeView
   ''' <param name="dirNode">The dir node.</param>
   Private Sub Fill(ByVal dirNode As TreeNode)
     Try
-      Dim dir As New DirectoryInfo(dirNode.FullPath)
+      Dim dir As New DirectoryInfo(dirNode.FullPath.Replace("/" & PathSeparator, "/"))
       Dim subNode As TreeNode
 
       For Each rootDir As DirectoryInfo In dir.GetDirectories()
