@@ -22,7 +22,7 @@ Partial Public Class DcLicenseNeeded
     Private _isButtonSaveAsEnabled As Boolean
     Private _isButtonNotepadEnabled As Boolean
     Private _isInitialized As Boolean
-    Private _ssfProducts As SsfProducts
+    Private _ssfProducts As SSFFiles.SsfProducts2
 #End Region
 
 #Region "Properties"
@@ -86,7 +86,7 @@ Partial Public Class DcLicenseNeeded
             ' FillList appends to the text box, so it runs only on the first call. Repeated calls
             ' would otherwise duplicate every line.
             If Not _isInitialized Then
-                _ssfProducts = mainTemplateData.SsfMain.SsfProducts
+                _ssfProducts = mainTemplateData.SsfMain.SsfProducts2
 
                 _resources = mainTemplateData.Resources
 
@@ -164,14 +164,14 @@ Partial Public Class DcLicenseNeeded
         Dim descriptionLength As Integer
 
         Try
-            ' Lists only selected products that have an author name, as one "description, tabs,
-            ' colon, author" line each.
-            For Each product As SsfProduct In _ssfProducts.ListProducts.Values
+            ' Lists only selected products that have a license key name, as one "title, tabs,
+            ' colon, key name" line each.
+            For Each product As SSFFiles.SsfProducts2.SsfProductParams In _ssfProducts.ListSsfParams.Values
                 If product.Selected Then
-                    If Not String.IsNullOrEmpty(product.AuthorName) Then
-                        descriptionLength = product.Description.Trim().Length
+                    If Not String.IsNullOrEmpty(product.License.LicenseKeyName) Then
+                        descriptionLength = product.ActualLanguageDepent.Title.Trim().Length
 
-                        ' Shorter descriptions get more tabs so the author parts start nearer one
+                        ' Shorter titles get more tabs so the key names start nearer one
                         ' column. For example, 5 characters gives three tabs, 10 gives two, and 15
                         ' or more gives one.
                         If descriptionLength >= 15 Then
@@ -182,7 +182,7 @@ Partial Public Class DcLicenseNeeded
                             separator = "" + vbTab + "" + vbTab + ""
                         End If
 
-                        AuthorList.Text = AuthorList.Text + product.Description.Trim() + separator + ": " + product.AuthorName + Environment.NewLine
+                        AuthorList.Text = AuthorList.Text + product.ActualLanguageDepent.Title.Trim() + separator + ": " + product.License.LicenseKeyName + Environment.NewLine
                     End If
                 End If
             Next
