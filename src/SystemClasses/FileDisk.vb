@@ -117,13 +117,15 @@ Public NotInheritable Class FileDisk
 
         testFolder = "\T467246"
         pathString = driveLetter.Substring(0, 2)
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then pathString = String.Empty
 
         CheckDriveForAccess = False
 
         Err.Clear()
 
         ' Write access is probed by creating and then removing a folder at the root of the drive.
-        ' Only the first two characters of driveLetter are used, so "D:\Apps" tests "D:".
+        ' Only the first two characters of driveLetter are used, so "D:\Apps" tests "D:"; off Windows
+        ' (Mono, no drive letters) none are, so "\T467246" is probed at "/" under MONO_IOMAP=all.
         Directory.CreateDirectory(pathString & testFolder)
 
         If Err.Number <> 0 Then
