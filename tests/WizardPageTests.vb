@@ -44,11 +44,7 @@ Public Class WizardPageTests
         bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Keys" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Keys" & vbCrLf)
         bundle.Write("A/ProductA.ssf", TestBundle.Product("PRODA", "Product A", "1.0", more:="[LICENSE]" & vbCrLf & "Handling=None" & vbCrLf & "LicenseKeyName=ALPHAKEY0123" & vbCrLf))
         bundle.Write("B/ProductB.ssf", TestBundle.Product("PRODB", "Product B", "1.0"))
-        bundle.Write("Setup/en-US.rulf", "299=No authorization needed" & vbCrLf, unicode:=True)
         Dim data = bundle.ReadProducts()
-        ' As the start reads the resources and the setup language page sets English.
-        data.Resources.ReadResources(Path.Combine(bundle.Folder, "Setup"))
-        data.Resources.SetLanguageItem("en")
         ' Both ticked on the products page; only A carries a licence key.
         data.SsfMain.SsfProducts2.ListSsfParams("PRODA").Selected = True
         data.SsfMain.SsfProducts2.ListSsfParams("PRODB").Selected = True
