@@ -121,8 +121,8 @@ Friend NotInheritable Class ComponentenPool
     End Function
 
     ''' <summary>
-    ''' A second call adds the same keys again, and Dictionary.Add throws. The catch in
-    ''' GetComponents then ends that view's scan.
+    ''' A second call finds the same keys already listed and leaves those entries as they
+    ''' were.
     ''' </summary>
     Public Function ReadEndClientEntries() As Boolean
         ReadSharedTools(_listOfEndComponents)
@@ -241,9 +241,11 @@ Friend NotInheritable Class ComponentenPool
                         Else
                             componentRegItem.HasClient = True
                         End If
-                        ' A key name seen in both the 32-bit and 64-bit views throws here, and the
-                        ' catch ends the rest of that scan.
-                        list.Add(keyName, componentRegItem)
+                        ' A key name already listed (e.g. seen in both the 32-bit and 64-bit
+                        ' views) keeps its first entry, and the scan goes on.
+                        If Not list.ContainsKey(keyName) Then
+                            list.Add(keyName, componentRegItem)
+                        End If
                     End If
                 End If
             Next
