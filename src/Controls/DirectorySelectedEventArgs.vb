@@ -1,6 +1,6 @@
 Namespace Controls
 ''' <summary>
-''' The constructor collapses doubled backslashes, so "C:\\Temp" is stored as "C:\Temp".
+''' The constructor collapses doubled backslashes after any leading network share prefix, so "C:\\Temp" is stored as "C:\Temp".
 ''' </summary>
 Public Class DirectorySelectedEventArgs
     Inherits EventArgs
@@ -9,7 +9,8 @@ Public Class DirectorySelectedEventArgs
 
     Public Sub New(directoryName As String)
         'replace
-        Me.DirectoryName = directoryName.Replace("\\", "\")
+        Dim prefix As String = If(directoryName.StartsWith("\\"), "\\", String.Empty)
+        Me.DirectoryName = prefix & directoryName.Substring(prefix.Length).Replace("\\", "\")
     End Sub
 End Class
 End Namespace
