@@ -253,9 +253,9 @@ Public Class InstallListView
                 item = Me.Items.Find(productCode, True)(0)
                 item.ImageIndex = 2
 
-                ' The product icon is updated through the stored product when there is one,
+                ' The product icon is updated through the stored product when it has this code,
                 ' otherwise through the product list by code.
-                If _actualProduct IsNot Nothing Then
+                If _actualProduct IsNot Nothing AndAlso _actualProduct.ProductCode = productCode Then
                     _actualProduct.IconInstall = RsEnums.CheckBoxIcons.Ok
                 Else
                     _mainTemplateData.SsfMain.SsfProducts.ListProducts(productCode).IconInstall = RsEnums.CheckBoxIcons.Ok
