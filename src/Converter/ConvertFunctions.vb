@@ -173,7 +173,7 @@ Public Class ConvertFunctions
 
     ''' <summary>
     ''' Group 1 is a bracketed token of word characters and group 2 is an optional backslash right
-    ''' after it. MatchEval returns a replacement for group 1 only, so that backslash is dropped:
+    ''' after it. For a mapped token MatchEval returns a replacement for group 1 only, so that backslash is dropped:
     ''' "[INSTALLDIR]\bin" becomes "[INSTALLFOLDER]bin".
     ''' </summary>
     Private Shared ReadOnly Regex As New Regex("(\[[\w0-9]+])(\\?)")
@@ -522,8 +522,8 @@ Public Class ConvertFunctions
     Private Function MatchEval(m As Match) As String
         Try
             ' Every key in the tables is upper-case, so upper-casing here makes matching
-            ' independent of the input's case. Unknown tokens also come back upper-cased:
-            ' "[myVar]" becomes "[MYVAR]".
+            ' independent of the input's case. Unknown tokens come back exactly as written:
+            ' "[myVar]\" stays "[myVar]\".
             _placeholder = m.Groups(1).Value.ToUpperInvariant()
 
             If Not _placeholder.IndexOf(ListPlaceHolder(PlaceHolderValues.ProductCodeDefaultPath), StringComparison.OrdinalIgnoreCase) = -1 Then
@@ -622,9 +622,9 @@ Public Class ConvertFunctions
                 Case ListPlaceHolder(PlaceHolderValues.FileName),
                     ListPlaceHolderPercent(PlaceHolderValues.FileName)
                     Return ListPlaceHolderNew(PlaceHolderValues.FileName)
-                ' Tokens with no mapping are kept, upper-cased and without a following backslash.
+                ' Tokens with no mapping are kept as written, with any following backslash.
                 Case Else
-                    Return _placeholder
+                    Return m.Value
             End Select
         Catch ex As Exception
             CommonFunction.PrintLogError(ex, "SelectPlaceholder Placeholdervalue=" & _placeholder)
