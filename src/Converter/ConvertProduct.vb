@@ -720,7 +720,7 @@ Namespace Converter
         ''' <summary>
         ''' Converts the legacy uninstall keys of GENERAL. The plain DeinstallKey becomes
         ''' UninstallName1. A non-empty DeinstallParam is appended after "]-[". When
-        ''' DeinstallIgnoreCommandLine is also set and the parameter is neither "0" nor "false", a
+        ''' DeinstallIgnoreCommandLine is also set and its value is neither "0" nor "false", a
         ''' third part "]-[add" is added.
         ''' </summary>
         Private Sub CreateSectionUninstallReg()
@@ -741,7 +741,7 @@ Namespace Converter
                         If Not String.IsNullOrEmpty(regPath) Then
                             regKey = _readIni.GetKeyValue("GENERAL", "DeinstallIgnoreCommandLine", "")
                             If Not String.IsNullOrEmpty(regKey) Then
-                                Select Case regPath.ToLowerInvariant
+                                Select Case regKey.ToLowerInvariant
                                     Case "0", "false"
                                         section.AddKey("UninstallName1", command, True, False).Value = itemKey.Value & "]-[" & regPath
                                     Case "1", "true"
@@ -775,7 +775,7 @@ Namespace Converter
                                 regPath = _readIni.GetKeyValue("GENERAL", "DeinstallRegPath" & sWith & "_1", "")
                                 If Not String.IsNullOrEmpty(regPath) Then
                                     regKey = _readIni.GetKeyValue("GENERAL", "DeinstallRegKey" & sWith & "_1", "")
-                                    If Not String.IsNullOrEmpty(regPath) Then
+                                    If Not String.IsNullOrEmpty(regKey) Then
                                         command = "Old name: General-> DeinstallRegPath, DeinstallRegKey and DeinstallExpectedValue"
                                         section.AddKey("UninstallNameTerm" & sWith, command, True, False).Value = "Registry]-[" & regPath & "\" & regKey & "]-[=]-[" & _readIni.GetKeyValue("GENERAL", "DeinstallExpectedValue" & sWith & "_1", "") & "]-[TermMsg1]-[MustExist]-[32Bit"
                                     End If
