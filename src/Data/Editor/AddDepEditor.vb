@@ -86,7 +86,7 @@ Public Class AddDepEditor
 
     Private Sub ComboBox1_TextUpdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.TextUpdate
         If Not String.IsNullOrEmpty(ComboBox1.Text) Then
-            If ComboBox1.FindString(ComboBox1.Text) = 0 Then
+            If ComboBox1.FindString(ComboBox1.Text) = -1 Then
                 ComboBox1.Text = "None"
             End If
         End If
