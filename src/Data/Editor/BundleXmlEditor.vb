@@ -103,16 +103,22 @@ Public Class BundleXmlEditor
             If drawTabControl.SelectedIndex = e.Index Then
                 brush = New SolidBrush(Color.White)
                 grfx.FillRectangle(brush, e.Bounds)
+                brush.Dispose()
                 brush = New SolidBrush(tabPage.ForeColor)
                 grfx.DrawString(strText, drawTabControl.Font, brush, rect, StrF)
+                brush.Dispose()
             Else
                 brush = New SolidBrush(tabPage.BackColor)
                 grfx.FillRectangle(brush, e.Bounds)
+                brush.Dispose()
                 brush = New SolidBrush(Color.Black)
                 grfx.DrawString(strText, drawTabControl.Font, brush, rect, StrF)
+                brush.Dispose()
             End If
         Catch ex As Exception
             Call CommonFunction.PrintLogError(ex, "")
+        Finally
+            StrF.Dispose()
         End Try
     End Sub
 
@@ -264,6 +270,7 @@ Public Class BundleXmlEditor
 
         Catch ex As Exception
             Call CommonFunction.PrintLogError(ex, "")
+            MsgBox("The file could not be saved: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
         End Try
 
     End Sub
@@ -401,7 +408,7 @@ Public Class BundleXmlEditor
     End Sub
     ''' <summary>
     ''' Yes saves, No closes without saving. A path without "bundle.xml" cancels the close. An
-    ''' exception from WriteXML is logged, and the close goes on.
+    ''' exception from WriteXML is logged and shown, and the close is cancelled.
     ''' </summary>
     Private Sub ProductXMLEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
@@ -420,6 +427,8 @@ Public Class BundleXmlEditor
             End If
         Catch ex As Exception
             Call CommonFunction.PrintLogError(ex, "")
+            MsgBox("The file could not be saved: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
+            e.Cancel = True
         End Try
     End Sub
 
@@ -431,6 +440,8 @@ Public Class BundleXmlEditor
     Private Sub ProductXMLEditor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
+            ' Always sets up the product layout, even when no file was loaded.
+            TabProductVisible(True)
             If Not String.IsNullOrEmpty(PublicInstances.PCommandline.BundlePath) Then
                 Me.TextBoxProductXMLPath.Text = IO.Path.Combine(PublicInstances.PCommandline.BundlePath, "bundle.xml")
                 If IO.File.Exists(Me.TextBoxProductXMLPath.Text) Then
@@ -448,8 +459,6 @@ Public Class BundleXmlEditor
             Else
                 Me.TextBoxProductXMLPath.Text = "<BundlePath>\Bundle.xml"
             End If
-            ' Always sets up the product layout, even when no file was loaded.
-            TabProductVisible(True)
 
             Me.TabControlProperties.DrawMode = TabDrawMode.OwnerDrawFixed
             Me.TabControlSSFCode.DrawMode = TabDrawMode.OwnerDrawFixed
