@@ -24,6 +24,8 @@ Public Class uscSSFCodeList
 #End Region
 
     Private _listType As SSFCodeListMode = SSFCodeListMode.Product
+    Private _codeColumnWidth As Integer
+    Private _is64BitColumnWidth As Integer
 
 #Region "Properties"
     Public Property SSFCodeId As String = String.Empty
@@ -111,6 +113,7 @@ Public Class uscSSFCodeList
                 ResetControls()
 
                 For Each oRow As DataRow In _BundleXmlAdapter.GetDataTable(BundleXmlAdapter.DataTableNames.SSFCodes).Rows
+                    If oRow.RowState = DataRowState.Deleted Then Continue For
                     ' Product mode takes rows whose IsPackage is empty or "False"; Package mode
                     ' takes only "True", so rows with any other value appear in neither list.
                     If ListType = SSFCodeListMode.Product AndAlso (oRow("IsPackage").ToString() = "" OrElse oRow("IsPackage").ToString() = "False") Then
@@ -236,6 +239,8 @@ Public Class uscSSFCodeList
         If ListType = SSFCodeListMode.Product Then
             TextBoxSSFCodeAdd.Width = 137
             CheckBox64BitAdd.Visible = True
+            ListViewSSFCodes.Columns(1).Width = _is64BitColumnWidth
+            ListViewSSFCodes.Columns(0).Width = _codeColumnWidth
         Else
             TextBoxSSFCodeAdd.Width = 170
             CheckBox64BitAdd.Visible = False
@@ -249,6 +254,8 @@ Public Class uscSSFCodeList
 
     Public Sub New()
         InitializeComponent()
+        _codeColumnWidth = ListViewSSFCodes.Columns(0).Width
+        _is64BitColumnWidth = ListViewSSFCodes.Columns(1).Width
         ' This applies the default Product layout before any ListType is set.
         ViewListMode()
     End Sub
