@@ -85,6 +85,8 @@ Namespace Data.V1.SetupUnit
 					section = Me.Japanese
 				Case Language.Taiwanese
 					section = Me.Taiwanese
+				Case Language.Chinese
+					section = Me.Chinese
             End Select
 
             ' A value with no case, or an absent section, falls back to English. If English is
@@ -98,7 +100,7 @@ Namespace Data.V1.SetupUnit
 		''' When none is present, the sequence is empty.
 		''' </summary>
 		Friend Shadows Iterator Function GetAllLanguageSections() As IEnumerable(Of LanguageSection)
-			For Each section As LanguageSection In New LanguageSection() {Me.English, Me.German, Me.French, Me.Italian, Me.Spanish, Me.Korean, Me.Japanese, Me.Taiwanese}
+			For Each section As LanguageSection In New LanguageSection() {Me.English, Me.German, Me.French, Me.Italian, Me.Spanish, Me.Chinese, Me.Korean, Me.Japanese, Me.Taiwanese}
 				If Not section Is Nothing Then
 					Yield section
 				End If
