@@ -387,6 +387,7 @@ Namespace DialogBL
                             _actualProductCode = _ssfMain.ActionList.Item(_runningSetupIndex)
 
                             _ssfProductActual = _ssfProducts.Key(_actualProductCode)
+                            _process = Nothing
                             _mainTemplateData.ActualInstallSsfProduct = _ssfProductActual
                             PublicInstances.PPlaceholder.ActualSsfProduct = _ssfProductActual
 
@@ -1776,7 +1777,7 @@ Err_Renamed:
                                         versionArray.AddWithExistTest(checkCode)
                                     End If
                                 Else
-                                    message = "Product '" & _ssfProducts.Key(productCode).ProductCode & "' has a component " & _ssfProducts.Key(productCode).ListVersionActions.Item(i) & " that is not found!"
+                                    message = "Product '" & _ssfProducts.Key(productCode).ProductCode & "' has a component " & checkCode & " that is not found!"
                                     CommonFunction.PrintLog(message)
                                 End If
                             Next i
@@ -1900,18 +1901,18 @@ Err_Renamed:
 
                 clientRegistry.SetRegView(is64BitReg)
                 nameList = clientRegistry.GetValueNames()
-                CommonFunction.PrintLog("EraseComponentClientList Values Count=" & nameList.Count)
-
                 If nameList Is Nothing Then
                     Return True
                 End If
+
+                CommonFunction.PrintLog("EraseComponentClientList Values Count=" & nameList.Count)
 
                 If nameList.Count > 0 Then
                     For Each nameValue As String In nameList
                         CommonFunction.PrintLog("EraseComponentClientList Value Name=" & nameValue)
                         clientRegistry.DeleteValue(nameValue)
-                        Return True
                     Next
+                    Return True
                 Else
                     Return True
                 End If
@@ -1971,7 +1972,7 @@ Err_Renamed:
                                     ByRef fileParam As String) As Boolean
             Try
                 If Not String.IsNullOrEmpty(pathWithParameter) Then
-                    Dim firstInt As Int16 = 1
+                    Dim firstInt As Int16 = 4
                     Dim index As Integer = pathWithParameter.Trim.IndexOf(".exe", StringComparison.OrdinalIgnoreCase)
                     If Not index <= -1 Then
                         fileFullPath = pathWithParameter.Substring(0, index + 4)
@@ -2197,7 +2198,7 @@ Err_Renamed:
                         Next
 
                         If Not isXmlEqual Then
-                            index = _ssfProductActual.SeConSecurityXml.XmlCount + 1
+                            index = _ssfProductActual.SeConSecurityXml.XmlCount
 
                             _optionFileProduct.SsfProductSeconXmLs.XmlItemCheckTermResult(i) = True
 
