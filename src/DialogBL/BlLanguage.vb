@@ -208,7 +208,7 @@ Friend NotInheritable Class BlLanguage
                 CheckMustLanguage()
             End If
 
-            For i As Integer = CInt(RsEnums.LanguageAvailableId.Taiwanese) To CInt(RsEnums.LanguageAvailableId.German)
+            For i As Integer = CInt(RsEnums.LanguageAvailableId.Taiwanese) To CInt(RsEnums.LanguageAvailableId.German) Step -1
                 If _dcLanguage(i).Visible = True Then
                     _dcLanguage(i).Focus()
                 End If
@@ -297,6 +297,7 @@ Friend NotInheritable Class BlLanguage
             ' This call is modal and returns only when the dialog is closed. Each click creates a
             ' new dialog in the same field.
             _dialogWordpadWait.ShowDialog()
+            _dialogWordpadWait.Dispose()
 
         Catch ex As Exception
             CommonFunction.PrintLogError("BlLanguage", "ReadmeBtnClick", "", ex)
