@@ -243,10 +243,11 @@ Namespace DialogBL
                     If structurePackage.Substring(structurePackage.Length - 1) = "\" Then
                         For Each strLevelPackage As String In structurePackage2
                             If Not String.IsNullOrEmpty(strLevelPackage) Then
-                                ' Only root nodes are looked up here. A folder name not found at
-                                ' root is added under the node chosen for the previous segment.
-                                If _triStateTreeView.Nodes.ContainsKey(strLevelPackage) Then
-                                    parentNode = _triStateTreeView.Nodes(strLevelPackage)
+                                ' The folder name is looked up under the node chosen for the previous
+                                ' segment, or at root for the first one. If not found, it is added there.
+                                Dim levelNodes As TreeNodeCollection = If(parentNode Is Nothing, _triStateTreeView.Nodes, parentNode.Nodes)
+                                If levelNodes.ContainsKey(strLevelPackage) Then
+                                    parentNode = levelNodes(strLevelPackage)
                                 Else
                                     If parentNode Is Nothing Then
                                         parentNode = _triStateTreeView.Nodes.Add(strLevelPackage, strLevelPackage, 1, 1)
