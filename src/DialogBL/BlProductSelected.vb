@@ -19,8 +19,8 @@ Friend Class BlProductSelected
     Public Property TestForm As Boolean
     Private _listView As ListView
     ''' <summary>
-    ''' The key is the arrangement position, and Add throws on a repeated key. FillList walks Values
-    ''' without sorting by key.
+    ''' The key is the arrangement position, and Add throws on a repeated key. FillList walks the
+    ''' entries sorted by key.
     ''' </summary>
     Private ReadOnly _listProductOrder As New Dictionary(Of Integer, StringItem)
     Private _spaceNeeded As Integer
@@ -103,15 +103,20 @@ Friend Class BlProductSelected
         Dim absPathList As List(Of String)
         Try
             OrderApplication()
+            _estimatedTime = 0
             _listView.View = View.Details
             _listView.GridLines = True
             _listView.FullRowSelect = True
             _listView.HideSelection = False
             _listView.MultiSelect = False
             _listView.Columns.Clear()
+            _listView.Items.Clear()
             _listView.Columns.Add("Program", 510)
             _listView.Columns.Add("Required", 120, HorizontalAlignment.Right)
-            For Each stringItem As StringItem In _listProductOrder.Values
+            Dim orderKeys As New List(Of Integer)(_listProductOrder.Keys)
+            orderKeys.Sort()
+            For Each orderKey As Integer In orderKeys
+                Dim stringItem As StringItem = _listProductOrder(orderKey)
                 path = stringItem.Value
                 pathParts = path.Split(New [Char]() {"\"c})
                 pathLastPosition = pathParts.Length - 1
