@@ -143,6 +143,12 @@ Namespace DialogBL
         Private _mainTemplateData As MainTemplateData
 
 
+        ''' <summary>
+        ''' height of the destination label before it is enlarged for uninstallation
+        ''' </summary>
+        Private _labelDestinationBaseHeight As Integer = 0
+
+
 #End Region
 
 #Region "properties"
@@ -455,6 +461,7 @@ Namespace DialogBL
                         _dialogWordpadWait.Resources = _resources
                         _dialogWordpadWait.DocumentFullpath = readMeFile
                         _dialogWordpadWait.ShowDialog()
+                        _dialogWordpadWait.Dispose()
                     End If
                 End If
 
@@ -1280,7 +1287,10 @@ Namespace DialogBL
                     ' LabelDestination holds the multi-line uninstall text from SetTexts. Its
                     ' height is tripled by converting to twips and back, e.g. 13 px becomes about
                     ' 39 px.
-                    _dcProducts.LabelDestination.Height = CInt(VB6.TwipsToPixelsY(VB6.PixelsToTwipsY(_dcProducts.LabelDestination.Height) * 3))
+                    If _labelDestinationBaseHeight = 0 Then
+                        _labelDestinationBaseHeight = _dcProducts.LabelDestination.Height
+                    End If
+                    _dcProducts.LabelDestination.Height = CInt(VB6.TwipsToPixelsY(VB6.PixelsToTwipsY(_labelDestinationBaseHeight) * 3))
 
                 ElseIf PublicVariable.PInstallType = InstallType.UpdateInstallation Then
                     _dcProducts.ButtonBrowseDir.Visible = False
@@ -1477,7 +1487,7 @@ Namespace DialogBL
                                     Next
 
                                     'Add product node
-                                    nodeRoot = _triStateTreeView.Nodes(arrangementStringProduct(intProductPos - 1))
+                                    nodeRoot = _triStateTreeView.Nodes.Find(arrangementStringProduct(intProductPos - 1), True)(0)
 
                                     ' IsUpdateCheckVersion products are shown checked unless a
                                     ' DoGrayChkBox action greys them, in which case they get no
