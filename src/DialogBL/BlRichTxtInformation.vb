@@ -80,10 +80,12 @@ Friend NotInheritable Class BlRichTxtInformation
         Try
             If Not String.IsNullOrEmpty(newDestinationPath) Then
                 PublicInstances.PFileDisk.CopyFile(_rtfFullpath, newDestinationPath + System.IO.Path.GetFileName(_rtfFullpath))
+                Return True
             End If
         Catch ex As Exception
             CommonFunction.PrintLogError("BlRichTxtInformation", "ButtonBrowseDirClickAfter", "", ex)
         End Try
+        Return False
     End Function
 
     Friend ReadOnly Property RtfFileName() As String
