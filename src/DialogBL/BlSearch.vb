@@ -111,6 +111,7 @@ Friend Class BlSearch
             FindSsfFiles(_setupsIni.Path)
 
             If _listSsfFile.Count = 0 Then
+                _searchMessageNoFoundSsfFiles = _resources.GetResource(ResourceId.Searchmsg)
                 If Not PCommandline.InvisibleMode AndAlso Not withoutDialog Then
                     MessageFunction.Msg(_searchMessageNoFoundSsfFiles, MsgBoxStyle.Exclamation, "", "", 0, -1, False)
                 End If
