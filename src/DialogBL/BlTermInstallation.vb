@@ -57,6 +57,7 @@ Namespace DialogBL
                     CreateTextShowTermDialog()
                 ElseIf PublicVariable.PInstallType = RsEnums.InstallType.UpdateInstallation AndAlso Not PublicVariable.PIsShowTermInstallation Then
                     _text = PublicVariable.PTermText
+                    _ucTermInstallation.InformationText.Text = _text
                 Else
                     CreateText()
                 End If
