@@ -121,6 +121,7 @@ Namespace DialogBL
                 ' and package selections, including on returning to this dialog.
                 PublicVariable.PIsDontShowTerm = False
                 PublicVariable.PIsPackageInstallSelected = True
+                PublicVariable.PIsUserInstallSelected = False
                 PublicVariable.PIsBackProductSelection = False
                 _ssfProducts.ResetApplicationSelect()
                 mainTemplateData.SsfMain.SsfPackages.ResetPackageSelect()
