@@ -82,9 +82,9 @@ Public Class DcIdentification
             ' catch logs it, leaving the key unchanged.
             Dim KeyAscii As Short = CShort(Asc(eventArgs.KeyChar))
             KeyAscii = _bl.TextBoxCompanyKeyPress(KeyAscii)
-            ' The returned code replaces the typed character, so the logic can alter a key as well
+            ' A changed code replaces the typed character, so the logic can alter a key as well
             ' as reject it. A return of 0 rejects the key, and Handled suppresses it.
-            eventArgs.KeyChar = Chr(KeyAscii)
+            If KeyAscii <> CShort(Asc(eventArgs.KeyChar)) Then eventArgs.KeyChar = Chr(KeyAscii)
             If (KeyAscii = 0) Then
                 eventArgs.Handled = True
             End If
@@ -100,7 +100,7 @@ Public Class DcIdentification
         Try
             Dim KeyAscii As Short = CShort(Asc(eventArgs.KeyChar))
             KeyAscii = _bl.TextBoxNameKeyPress(KeyAscii)
-            eventArgs.KeyChar = Chr(KeyAscii)
+            If KeyAscii <> CShort(Asc(eventArgs.KeyChar)) Then eventArgs.KeyChar = Chr(KeyAscii)
             If (KeyAscii = 0) Then
                 eventArgs.Handled = True
             End If
