@@ -203,6 +203,14 @@ Public NotInheritable Class EnableButtonCancelEventArgs
         _bl.TimerEnableCancelButton()
     End Sub
 
+    ' The timer is not in the components container, so it is stopped and freed here.
+    Private Sub DcInstallation_DisposeCancelTimer(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If TimerEnableCancelButton1 IsNot Nothing Then
+            TimerEnableCancelButton1.Stop()
+            TimerEnableCancelButton1.Dispose()
+        End If
+    End Sub
+
 
 #End Region 'Control Events
 
