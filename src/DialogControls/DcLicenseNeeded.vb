@@ -193,6 +193,9 @@ Partial Public Class DcLicenseNeeded
                 AuthorList.Text = _resources.GetResource(Resources.ResourceId.NoAutorization)
                 _isButtonNotepadEnabled = False
                 _isButtonSaveAsEnabled = False
+            Else
+                _isButtonNotepadEnabled = True
+                _isButtonSaveAsEnabled = True
             End If
 
         Catch exception As Exception
