@@ -65,8 +65,7 @@ Namespace DialogControls
         '''<seealso cref="IDialogUserControl.NextDialogAction"/>
         Public Function NextDialogAction() As Boolean Implements IDialogUserControl.NextDialogAction
             ' If the wait cursor is reset only in the Catch block, an exception leaves the
-            ' function without a Return, so it yields the default False and the page does not
-            ' advance.
+            ' function through the Catch block, which logs it and returns False.
             Try
                 Cursor.Current = Cursors.WaitCursor
                 ' Lets the wait cursor appear before the blocking business-layer call.
@@ -87,6 +86,8 @@ Namespace DialogControls
                 Return isNextActionOK
             Catch ex As Exception
                 Cursor.Current = Cursors.Default
+                StaticClasses.CommonFunction.PrintLogError("DcProducts", "NextDialogAction", "", ex)
+                Return False
             End Try
         End Function
 
