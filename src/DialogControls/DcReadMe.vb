@@ -115,9 +115,12 @@ Partial Friend Class DcReadMe
     Public Sub GetDialogTitle(ByRef titleId As Siemens.Automation.Setup.RaSetup.ParameterFiles.Resources.ResourceId, _
                                ByRef descriptionId As Siemens.Automation.Setup.RaSetup.ParameterFiles.Resources.ResourceId)
         ' Handlers run synchronously before this returns. The ids are copied into the event
-        ' fields, so a handler that reassigns e.intTitle or e.intDescription does not change the
-        ' caller's titleId or descriptionId despite ByRef.
-        RaiseEvent DialogTitleEvent(Me, New DialogTitleEventArgs(titleId, descriptionId))
+        ' fields and copied back afterwards, so a handler that reassigns e.intTitle or
+        ' e.intDescription changes the caller's titleId or descriptionId.
+        Dim args As New DialogTitleEventArgs(titleId, descriptionId)
+        RaiseEvent DialogTitleEvent(Me, args)
+        titleId = args.intTitle
+        descriptionId = args.intDescription
     End Sub
 
     ' ---------------------------------------------------------------------
