@@ -231,9 +231,10 @@ Friend NotInheritable Class Secon
     ''' </summary>
     Public Function CheckAllFeaturesOfProducts(ByRef mainTemplateData As MainTemplateData,
                                                Optional ByVal canSaveCurrentFw As Boolean = False) As Boolean
-        ' Does not call ResetVariables or InitSeconExe. _showAllChanges is True only during this
+        ' Does not call InitSeconExe. _showAllChanges is True only during this
         ' call, so single-product calls include only items marked OnlyExecuteFromProductSetup.
         Try
+            ResetVariables()
             _setupsIni = mainTemplateData.Setupsini
             _showSeconDialog = False
             _showAllChanges = True
@@ -343,9 +344,8 @@ Friend NotInheritable Class Secon
 #Region " Private Methods "
 
     ''' <summary>
-    ''' The tool writes a masked copy to "&lt;message&gt;.xml". The original is deleted before the
-    ''' copy is checked, so if the .xml is missing, MessageFullPath names a file that no longer
-    ''' exists.
+    ''' The tool writes a masked copy to "&lt;message&gt;.xml". The original is replaced only when
+    ''' that copy exists, so if the .xml is missing, MessageFullPath still names the original.
     ''' </summary>
     Private Sub CallMaskUnicodeCharacters()
         Try
@@ -358,8 +358,8 @@ Friend NotInheritable Class Secon
                                               False, , True)
             ' Processes window messages that piled up during the blocking wait.
             Application.DoEvents()
-            FileDisk.KillFile(_messageFullPath)
             If PublicInstances.PFileDisk.FileExists(_messageFullPath & ".xml") Then
+                FileDisk.KillFile(_messageFullPath)
                 PublicInstances.PFileDisk.CopyFile(_messageFullPath & ".xml", _messageFullPath)
                 FileDisk.KillFile(_messageFullPath & ".xml")
             Else
