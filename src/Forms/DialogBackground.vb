@@ -74,7 +74,7 @@ Friend Class DialogBackground
 
 #Region "Public Methods"
     ''' <summary>
-    ''' Failures are logged and not rethrown; the return value is never set explicitly.
+    ''' Failures are logged and not rethrown; returns True on success and False on failure.
     ''' </summary>
     Public Function Initialize() As Boolean
         Try
@@ -88,8 +88,10 @@ Friend Class DialogBackground
                 LoadPictures()
                 SetTexts()
             End If
+            Return True
         Catch ex As Exception
            StaticClasses.CommonFunction.PrintLogError("DialogBackground", "Initialize", "", ex)
+            Return False
         End Try
     End Function
 
@@ -132,8 +134,12 @@ Friend Class DialogBackground
     Private Function LoadImages(ByRef fullPath As String) As Boolean
         Try
             If Not String.IsNullOrEmpty(fullPath) AndAlso System.IO.File.Exists(fullPath) Then
-                ' Bitmap.FromFile keeps the file open while the image is in use.
-                Background.Image = System.Drawing.Bitmap.FromFile(fullPath)
+                ' A copy of the file's image is shown so the file is not kept open.
+                Dim oldImage As System.Drawing.Image = Background.Image
+                Using fileImage As System.Drawing.Image = System.Drawing.Bitmap.FromFile(fullPath)
+                    Background.Image = New System.Drawing.Bitmap(fileImage)
+                End Using
+                If oldImage IsNot Nothing Then oldImage.Dispose()
                 Return True
             Else
                 Return False
