@@ -47,12 +47,12 @@ Friend Class DialogSplash
 
     Private Sub SetTimer(ByVal welcomeTimeOut As Integer)
         Try
-            ' Timer counts seconds since midnight and is rounded here, so a timeout of 3 waits
-            ' between about 2.5 and 3.5 seconds.
-            Dim CurrentTime As Integer = CInt(DateAndTime.Timer)
+            ' The wait is measured with a stopwatch that does not depend on the time of day,
+            ' so a timeout of 3 waits about 3 seconds.
+            Dim CurrentTime As System.Diagnostics.Stopwatch = System.Diagnostics.Stopwatch.StartNew()
             'Have To Wait For time foe the welcome rs
 
-            Do While DateAndTime.Timer < CurrentTime + welcomeTimeOut
+            Do While CurrentTime.Elapsed.TotalSeconds < welcomeTimeOut
                 ' Keeps the splash painting while this loop holds the UI thread.
                 Application.DoEvents()
             Loop
