@@ -77,6 +77,7 @@ Friend Class DialogWordpadWait
 
         Catch Ex As Exception
             PrintLogError("DialogWordpadWait", "Start", "", Ex)
+            Close()
         End Try
     End Sub
 End Class
