@@ -154,10 +154,8 @@ Friend NotInheritable Class ComponentenPool
             If Not String.IsNullOrEmpty(componentRegItem.RegKeyName) Then
                 Dim compStart As ComponentRegItem
                 'Not /Client
-                If Not _NoStartComponents Then
-                    ' The indexer throws if the component was absent at start. The catch below
-                    ' then logs the error and leaves the client entry in place.
-                    compStart = _listOfStartComponents(componentRegItem.RegKeyName)
+                ' A component absent at start is handled like the case without start components.
+                If Not _NoStartComponents AndAlso _listOfStartComponents.TryGetValue(componentRegItem.RegKeyName, compStart) Then
 
                     'uninstall if the same client exist and no clients
                     If (Not compStart.HasNoClient) And (ListNotUninstall.FindString(componentRegItem.RegKeyName) = -1) Then
@@ -223,9 +221,11 @@ Friend NotInheritable Class ComponentenPool
                         Else
                             componentItem.HasClient = True
                         End If
-                        ' Add throws on a key name already present, e.g. one seen in both views;
-                        ' the catch then ends the scan of this view.
-                        list.Add(regKeyName, componentItem)
+                        ' A key name already present, e.g. one seen in both views, keeps its
+                        ' first entry.
+                        If Not list.ContainsKey(regKeyName) Then
+                            list.Add(regKeyName, componentItem)
+                        End If
                     End If
                 End If
             Next
