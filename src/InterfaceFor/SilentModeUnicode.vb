@@ -235,8 +235,8 @@ Namespace InterfaceFor
         ''' <remarks></remarks>
         Public Sub KillRaAutoIni()
             Try
-                ' This uses TargetPath, not FullPathRaAutoIni. A failed delete is only logged.
-                FileDisk.KillFile(Path.Combine(_TargetPath, "Ra_Auto.ini")) 'Delete ra_auto.ini file
+                ' This uses FullPathRaAutoIni. A failed delete is only logged.
+                FileDisk.KillFile(_FullPathRaAutoIni) 'Delete ra_auto.ini file
             Catch ex As Exception
                 CommonFunction.PrintLogError(ex)
             End Try
@@ -271,6 +271,7 @@ Namespace InterfaceFor
                 CreateCopyPathSections()      ' create [CopyPath] section
                 CreateCopyFileSection()       ' create [CopyFile] section
                 SaveIniFile()                 ' save ra_auto.ini file
+                Return True
             Catch ex As Exception
                 CommonFunction.PrintLogError(ex)
             End Try
@@ -286,7 +287,7 @@ Namespace InterfaceFor
                                       ByRef mainTemplateData As MainTemplateData) As Boolean
             ' Here path is a folder. SetFullPath appends Ra_Auto.ini to it.
             TargetPath = path
-            CreateAutoIni(mainTemplateData)
+            Return CreateAutoIni(mainTemplateData)
         End Function
 
         ''' <summary>
@@ -808,6 +809,9 @@ Namespace InterfaceFor
                                 destinationDrive = destinationPath.Substring(0, 2)
                                 CommonFunction.PrintLog("     Find Installed Product: " & _ssfProductParams.Unit.SsfCode)
                                 CommonFunction.PrintLog("     Changed Installpath to " & destinationPath)
+                            Else
+                                destinationPath = _iniFile.GetKeyValue(_ssfProductParams.Unit.SsfCode,
+                                                                       ListSilentModeString(SilentModeString.ProductCode_DestinationPath), String.Empty)
                             End If
                         Else
                             destinationPath = _iniFile.GetKeyValue(_ssfProductParams.Unit.SsfCode,
@@ -1275,7 +1279,7 @@ Namespace InterfaceFor
                     result.AddKey(ListSilentModeString(SilentModeString.ProductCode_Selected), "", True).Value = _ssfProductParams.Selected.ToString()
 
                     ' Destination path
-                    destinationPath = Replace(_ssfProductParams.DefaultPath.DestinationPath, PublicVariable.PSystemDrive & "<INSTALLDIR>", "[PROGRAMFILESFOLDER32BIT]", 1, -1, CompareMethod.Text)
+                    destinationPath = If(Replace(_ssfProductParams.DefaultPath.DestinationPath, PublicVariable.PSystemDrive & "<INSTALLDIR>", "[PROGRAMFILESFOLDER32BIT]", 1, -1, CompareMethod.Text), String.Empty)
                     If (destinationPath.IndexOf("[PROGRAMFILESFOLDER32BIT]", StringComparison.OrdinalIgnoreCase) = -1) Then
                         placeholderDestinationPath = Placeholder2.CheckForPlaceholder("[PROGRAMFILESFOLDER32BIT]")
                         If (destinationPath.IndexOf(placeholderDestinationPath, StringComparison.OrdinalIgnoreCase) <> -1) Then
