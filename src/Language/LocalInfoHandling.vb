@@ -55,12 +55,11 @@ Namespace Language
         Public Function GetAnsiCodePage(Optional ByRef isUserLcid As Boolean = False) As String
             Try
                 ' The user branch reads the user's default LCID through the Win32 API. The system
-                ' branch reads CultureInfo.InstalledUICulture, so the two branches can return
-                ' differently formatted text.
+                ' branch reads the ANSI code page of CultureInfo.InstalledUICulture.
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID(), LocaleIdefaultansicodepage)
                 Else
-                    Return CultureInfo.InstalledUICulture.LCID.ToString()
+                    Return CultureInfo.InstalledUICulture.TextInfo.ANSICodePage.ToString()
                 End If
 
             Catch ex As System.Exception
@@ -83,11 +82,11 @@ Namespace Language
     Public Function GetLocaleCountryName(Optional ByRef isUserLcid As Boolean = False) As String
             Try
                 ' Same branching as above. The user branch returns the country field of the user
-                ' locale, while the system branch returns the installed UI culture's native name.
+                ' locale, while the system branch returns the country field of the system UI language.
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID(), LocaleScountry)
                 Else
-                    Return CultureInfo.InstalledUICulture.NativeName.ToString()
+                    Return GetInfo(LangIdFromLcid(GetSystemDefaultUiLanguage()), LocaleScountry)
                 End If
 
             Catch ex As System.Exception
@@ -106,7 +105,7 @@ Namespace Language
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID(), LocaleSengcountry)
                 Else
-                    Return CultureInfo.InstalledUICulture.EnglishName.ToString()
+                    Return GetInfo(LangIdFromLcid(GetSystemDefaultUiLanguage()), LocaleSengcountry)
                 End If
             Catch ex As System.Exception
                 CommonFunction.PrintLogError("LocalInfoHandling", "GetEnglishCountryName", "", ex)
@@ -124,7 +123,7 @@ Namespace Language
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID(), LocaleSenglanguage)
                 Else
-                    Return CultureInfo.InstalledUICulture.DisplayName.ToString()
+                    Return GetInfo(LangIdFromLcid(GetSystemDefaultUiLanguage()), LocaleSenglanguage)
                 End If
             Catch ex As System.Exception
                 CommonFunction.PrintLogError("LocalInfoHandling", "GetEnglishLanguageName", "", ex)
@@ -192,7 +191,7 @@ Namespace Language
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID(), LocaleSabbrevlangname)
                 Else
-                    Return CultureInfo.InstalledUICulture.CultureTypes.ToString()
+                    Return CultureInfo.InstalledUICulture.ThreeLetterWindowsLanguageName
                 End If
             Catch ex As System.Exception
                 CommonFunction.PrintLogError("LocalInfoHandling", "GetLanguageNameAbbreviated", "", ex)
