@@ -51,13 +51,13 @@ Namespace Language
             ' optional header bytes 255, 254 are the little-endian UTF-16 byte order mark,
             ' matching Encoding.Unicode used for the text. Any error is only logged, and the
             ' caller gets no signal that the file was not written.
+            ' temporary var
+            Dim fileId As Integer
+
             Try
 
                 'kill file
                 FileDisk.KillFile(fileName)
-
-                ' temporary var
-                Dim fileId As Integer
 
                 'determine file id
                 fileId = FreeFile()
@@ -92,6 +92,9 @@ Namespace Language
                 FileSystem.FileClose(fileId)
 
             Catch ex As Exception
+                'close file if it was opened
+                If fileId <> 0 Then FileSystem.FileClose(fileId)
+
                 'check for errors
                 StaticClasses.CommonFunction.PrintLogError("UnicodeHandling", "UnicodeFile_Write", "", Nothing)
 
@@ -106,8 +109,8 @@ Namespace Language
         ''' <returns>content of the file</returns>
         Public Function UnicodeFile_Read(ByVal fileName As String, Optional ByVal isRemovedBom As Boolean = False) As String
             ' ReadAllText already drops a leading byte order mark it recognises. With isRemovedBom
-            ' true, every "ÿþ" pair in the text is removed wherever it occurs, not only at the
-            ' start. A read failure is logged and yields an empty string.
+            ' true, a "ÿþ" pair at the start of the text is removed.
+            ' A read failure is logged and yields an empty string.
             Try
 
                 'opens files for read
@@ -116,9 +119,9 @@ Namespace Language
                 'check  if removes bom
                 If isRemovedBom = True Then
                     'check if contains the bom
-                    If Me._content.IndexOf("ÿþ", StringComparison.OrdinalIgnoreCase) <> -1 Then
+                    If Me._content.StartsWith("ÿþ", StringComparison.Ordinal) Then
                         'remove bom
-                        Me._content = Replace(Me._content, "ÿþ", String.Empty)
+                        Me._content = Me._content.Substring(2)
 
                     End If
                 End If
