@@ -1159,19 +1159,22 @@ Friend NotInheritable Class CheckBoxLogic
                     End If
                     ' Both counts are decremented without going below 0. Example: C.SharedCount 1
                     ' becomes 0, so C is unchecked. A count already at 0 stays 0 and still
-                    ' unchecks.
-                    If dependItem.SharedCount > 0 Then
-                      dependItem.SharedCount -= 1
-                    End If
-                    If dependItem.SharedCount = 0 Then
-                      dependItem.CheckBox = RsEnums.CheckBoxStatus.Unchecked
-                      dependItem.Selected = False
-                      dependItem.ListSubjectToAppProductCode.RemoveString(selectedItem.ProductCode)
-                      If PCommandline.LogCheckBoxStatus Then
-                        strBuffer = "------If dependItem.SharedCount = 0 Then"
-                        Call CommonFunction.PrintLog(strBuffer)
-                        strBuffer = "-------Change Checkbox Icon: RsEnums.CheckBoxStatus.Unchecked Productcode: " & dependItem.ProductCode
-                        Call CommonFunction.PrintLog(strBuffer)
+                    ' unchecks. The dependency is only touched by a product whose own count
+                    ' shows that it raised a SetReset count.
+                    If selectedItem.SharedCount > 0 Then
+                      If dependItem.SharedCount > 0 Then
+                        dependItem.SharedCount -= 1
+                      End If
+                      If dependItem.SharedCount = 0 Then
+                        dependItem.CheckBox = RsEnums.CheckBoxStatus.Unchecked
+                        dependItem.Selected = False
+                        dependItem.ListSubjectToAppProductCode.RemoveString(selectedItem.ProductCode)
+                        If PCommandline.LogCheckBoxStatus Then
+                          strBuffer = "------If dependItem.SharedCount = 0 Then"
+                          Call CommonFunction.PrintLog(strBuffer)
+                          strBuffer = "-------Change Checkbox Icon: RsEnums.CheckBoxStatus.Unchecked Productcode: " & dependItem.ProductCode
+                          Call CommonFunction.PrintLog(strBuffer)
+                        End If
                       End If
                     End If
                     If selectedItem.SharedCount > 0 Then
