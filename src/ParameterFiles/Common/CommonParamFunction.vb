@@ -14,19 +14,19 @@ Public Class CommonParamFunction
         Try
             'Setupls.ini language cut off
             Dim sString() As String = languages.Split(";")
-            ' A repeated code makes Add throw, so the catch returns an empty set instead of the
-            ' languages read so far; a Nothing input ends the same way.
+            ' A repeated code simply sets its entry again; a Nothing input makes the catch
+            ' return an empty set.
             For Each item In sString
                 Select Case item.ToLower
-                    Case "de" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.German, True)
-                    Case "en" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.English, True)
-                    Case "fr" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.French, True)
-                    Case "es" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.Spanish, True)
-                    Case "it" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.Italian, True)
-                    Case "jp" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.Japanese, True)
-                    Case "zh-cn" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.Chinese, True)
-                    Case "zh-tw" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.Taiwanese, True)
-                    Case "ko" : returnStringListBoolean.ListLanguages.Add(RsEnums.LanguageAvailableId.Korean, True)
+                    Case "de" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.German) = True
+                    Case "en" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.English) = True
+                    Case "fr" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.French) = True
+                    Case "es" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.Spanish) = True
+                    Case "it" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.Italian) = True
+                    Case "jp" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.Japanese) = True
+                    Case "zh-cn" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.Chinese) = True
+                    Case "zh-tw" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.Taiwanese) = True
+                    Case "ko" : returnStringListBoolean.ListLanguages(RsEnums.LanguageAvailableId.Korean) = True
                 End Select
             Next
             ' Never returns Nothing, so callers can query the result directly.
