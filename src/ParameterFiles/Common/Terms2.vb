@@ -573,7 +573,6 @@ Namespace ParameterFiles.Common
                             arrTerms = Split(Me._listTerms(Me._termCounter), " AND ")
                             localTermMessage = Me.TermMessage
                             actualAndTermCheck = True ' Needed for first loop
-                            allOrTermCheck = actualAndTermCheck
 
                             ' Loop through the and terms
                             For intTermCounter = 0 To arrTerms.Length - 1 Step +1
@@ -728,7 +727,7 @@ Namespace ParameterFiles.Common
                             ' Ex: Term File=[File]-[$SYS_DRIVE$\temp_path,1]-[0]-[0]-[TermMsg2]-[0]
                             If Not (CheckFileTerm()) Then
                                 ' TermMessage must be set
-                                AddMessage(blnNoMsg)
+                                AddMessage(blnNoMsg, TermFileValues.MustExist - TermFileValues.TermMessage)
                                 Return False
                             End If
 
@@ -963,8 +962,9 @@ Namespace ParameterFiles.Common
         Private Function CheckPlaceholder() As Boolean
             Dim tempPlaceholder As SetupsIni2.PlaceholderUserDef
 
-            ' Field 1 names the placeholder. With an empty value, field 2 is the operator and
-            ' field 3 the compare value, tested through RunOperator against the placeholder value.
+            ' Field 1 names the placeholder. With an empty value, field 4 is the must-exist flag.
+            ' Otherwise field 2 is the operator and field 3 the compare value, tested through
+            ' RunOperator against the placeholder value.
             ' Too few fields throws, and the term fails.
             Try
                 ' CntPlaceholder=Actual Place holder
@@ -972,7 +972,7 @@ Namespace ParameterFiles.Common
                 tempPlaceholder = Me._mainTemplateData.Setupsini2.Params.Placeholder.ListPlaceholderUserDef(Me._arrActualTerm(1))
 
                 ' Step 2: If CntPlaceholder > 0 and no setup depend registry value exists
-                If Not (String.IsNullOrEmpty(tempPlaceholder.Value)) Then
+                If (String.IsNullOrEmpty(tempPlaceholder.Value)) Then
                     Select Case Me._arrActualTerm(4).ToLowerInvariant()
                         Case "mustexist", "1"
                             ' Ex: [placeholder]-[LANG]-[mustexist]-[TermMsg2]
@@ -1557,21 +1557,25 @@ Namespace ParameterFiles.Common
                         If Not (String.IsNullOrEmpty(strValue)) Then
                             Me.SetupDependRegValueExist = True
                             arrOrValues = Split(Me._arrActualTerm((3 + tempReducePos)), " $OR$ ")
+                            CheckRegistryTerm = False
 
                             For j = 0 To arrOrValues.Length - 1 Step +1
                                 strOrValue = arrOrValues(j)
 
                                 ' Ex: [InstRegKey]-[HKEY_LOCAL_MACHINE\SOFTWARE\Siemens(FromTo entfernt): =]-[STEPLibNx-$V$ $OR$ STEPLibNx-$1MajorVersion$.$1MinorVersion$]-[$MustExist|TermMsg0]
                                 If Not (String.IsNullOrEmpty(strOrValue)) Then
-                                    If Not (RunOperator(Me._arrActualTerm((2 + tempReducePos)), strOrValue, strValue)) Then
-                                        ' Ex: Term Registry not satisfied - [term_reg]-[HKEY_LOCAL_MACHINE\software\siemens\temp_path_first3\temp_key]-[=]-[$key]-[$value]-[TermMsg1]
-                                        CommonFunction.PrintLog("Term Registry not satisfied - " & Me._actualTerm, True)
-                                        CheckRegistryTerm = False
+                                    If (RunOperator(Me._arrActualTerm((2 + tempReducePos)), strOrValue, strValue)) Then
+                                        CheckRegistryTerm = True
                                     End If
                                 Else
                                     CheckRegistryTerm = True
                                 End If
                             Next
+
+                            If Not (CheckRegistryTerm) Then
+                                ' Ex: Term Registry not satisfied - [term_reg]-[HKEY_LOCAL_MACHINE\software\siemens\temp_path_first3\temp_key]-[=]-[$key]-[$value]-[TermMsg1]
+                                CommonFunction.PrintLog("Term Registry not satisfied - " & Me._actualTerm, True)
+                            End If
                         Else
                             ' An empty or missing value fails the term only when the must-exist
                             ' field is exactly "MustExist" (the enum name from ToString, compared
