@@ -478,7 +478,7 @@ Namespace ParameterFiles.Common
 				End If
 
 				' read in parameters valid for all OS (Default OS)
-				WarningGeneral = iniFile.GetBoolean(ListOSSectionString(OSSectionStrings.WarningGeneral), _isDefaultOsWarningGeneral)
+				WarningGeneral = iniFile.GetBoolean(ListOSSectionString(OSSectionStrings.WarningGeneral), If(defaultOSTerm IsNot Nothing, WarningGeneral, _isDefaultOsWarningGeneral))
 				' Must be read before SetOsDefault, which copies DefaultValue into the per-OS
 				' Boolean fallbacks.
 				DefaultValue = iniFile.GetBoolean(ListOSSectionString(OSSectionStrings.OSDefault), _isDefaultOsDefault)
@@ -530,6 +530,12 @@ Namespace ParameterFiles.Common
 					Win7EmbeddedExcluded = iniFile.GetString(ListOSSectionString(OSSectionStrings.Win7EmbeddedExclude), _defaultWin7EmbeddedExclude, False)
 					Win7EmbeddedAllowed = iniFile.GetString(ListOSSectionString(OSSectionStrings.Win7EmbeddedAllowed), _defaultWin7EmbeddedAllowed, False)
 					Win7EmbeddedWarning = iniFile.GetString(ListOSSectionString(OSSectionStrings.Win7EmbeddedWarning), _defaultWin7EmbeddedWarning, False)
+				End If
+				Win7EmbeddedX64 = iniFile.GetBoolean(ListOSSectionString(OSSectionStrings.Win7EmbeddedX64), _isDefaultWin7EmbeddedX64)
+				If Win7EmbeddedX64 Then
+					Win7EmbeddedX64Excluded = iniFile.GetString(ListOSSectionString(OSSectionStrings.Win7EmbeddedX64Exclude), _defaultWin7EmbeddedX64Exclude, False)
+					Win7EmbeddedX64Allowed = iniFile.GetString(ListOSSectionString(OSSectionStrings.Win7EmbeddedX64Allowed), _defaultWin7EmbeddedX64Allowed, False)
+					Win7EmbeddedX64Warning = iniFile.GetString(ListOSSectionString(OSSectionStrings.Win7EmbeddedX64Warning), _defaultWin7EmbeddedX64Warning, False)
 				End If
 
 				' Enum member Win2008R2 maps to INI key "Win2008R2X64", so the parameter file must
