@@ -840,9 +840,10 @@ Friend NotInheritable Class OsTermItem
             End If
 
         Catch ex As Exception
-            ' The log entry carries only the class and method names. The caller gets no signal
-            ' that the section was read only in part.
-            CommonFunction.PrintLogError("OSTermItem", "GetOSSection", "", Nothing)
+            ' The log entry carries the class and method names and the exception message. The
+            ' exception is passed on so the caller knows the section was read only in part.
+            CommonFunction.PrintLogError("OSTermItem", "GetOSSection", ex.Message, Nothing)
+            Throw
         End Try
     End Sub
 
