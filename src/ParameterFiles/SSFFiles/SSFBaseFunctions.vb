@@ -12,14 +12,17 @@ Namespace ParameterFiles.SSFFiles
                     If pos = -1 Then
                         Continue For
                     End If
-                    ' The key must start the line, ignoring case; it is a prefix test, so key
-                    ' "Lang" also matches "Language=de".
+                    ' The key must start the line, ignoring case, and must be the whole text
+                    ' before the first "=", so key "Lang" does not match "Language=de".
                     If pos <> 0 Then
                         Continue For
                     End If
 
                     pos = item.IndexOf("=")
                     If pos = -1 Then
+                        Continue For
+                    End If
+                    If Not String.Equals(item.Substring(0, pos).TrimEnd(), parameter.TrimEnd("="c, " "c), StringComparison.OrdinalIgnoreCase) Then
                         Continue For
                     End If
 
