@@ -75,8 +75,8 @@ Namespace ParameterFiles.SSFFiles
                                     ' The same substituted path goes to both the section and
                                     ' setupFileRv, so callers and later reads of
                                     ' ActualLanguageDepent agree.
-                                    ActualLanguageDepent.SetupFile = CommonFunction.CheckForMediaName(languageItems(2), Me.SSFFileSettings.FileFullPath, Me, _mainTemplateData.Setupsini2.Params.Placeholder.MediaName)
                                     ActualLanguageDepent.SetupFileParameters = languageItems(3)
+                                    ActualLanguageDepent.SetupFile = CommonFunction.CheckForMediaName(languageItems(2), Me.SSFFileSettings.FileFullPath, Me, _mainTemplateData.Setupsini2.Params.Placeholder.MediaName)
                                     ' The raw file text is kept before media-name substitution
                                     ' because ReadVersionIni looks for a "[" in it to decide how
                                     ' to build the version.ini folder.
@@ -94,9 +94,9 @@ Namespace ParameterFiles.SSFFiles
                                 If languageHandling.CheckOsLanguageTerm(languageItems(1), _
                                     localInfoHandling.GetLanguageNameIso639(False), _
                                     localInfoHandling.GetCountryNameIso3166(False)) Then
+                                    ActualLanguageDepent.SetupFileParameters = languageItems(3)
                                     ActualLanguageDepent.SetupFile = CommonFunction.CheckForMediaName(languageItems(2), Me.SSFFileSettings.FileFullPath, Me, _mainTemplateData.Setupsini2.Params.Placeholder.MediaName)
                                     setupFileRv = CommonFunction.CheckForMediaName(languageItems(2), Me.SSFFileSettings.FileFullPath, Me, _mainTemplateData.Setupsini2.Params.Placeholder.MediaName)
-                                    ActualLanguageDepent.SetupFileParameters = languageItems(3)
                                     setupFileParameterRv = languageItems(3)
                                     ActualLanguageDepent.SetupFileUnmodified = languageItems(2)
                                     ActualLanguageDepent.SetupFileParametersUnmodified = languageItems(3)
@@ -111,9 +111,9 @@ Namespace ParameterFiles.SSFFiles
                                 If languageHandling.CheckOsLanguageTerm(languageItems(1), _
                                     localInfoHandling.GetLanguageNameIso639(True), _
                                     localInfoHandling.GetCountryNameIso3166(True)) Then
+                                    ActualLanguageDepent.SetupFileParameters = languageItems(3)
                                     ActualLanguageDepent.SetupFile = CommonFunction.CheckForMediaName(languageItems(2), Me.SSFFileSettings.FileFullPath, Me, _mainTemplateData.Setupsini2.Params.Placeholder.MediaName)
                                     setupFileRv = CommonFunction.CheckForMediaName(languageItems(2), Me.SSFFileSettings.FileFullPath, Me, _mainTemplateData.Setupsini2.Params.Placeholder.MediaName)
-                                    ActualLanguageDepent.SetupFileParameters = languageItems(3)
                                     setupFileParameterRv = languageItems(3)
                                     ActualLanguageDepent.SetupFileUnmodified = languageItems(2)
                                     ActualLanguageDepent.SetupFileParametersUnmodified = languageItems(3)
