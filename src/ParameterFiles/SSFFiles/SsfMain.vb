@@ -573,6 +573,7 @@ Namespace ParameterFiles.SSFFiles
 				End If
 				Dim terms2 As New Terms2
 				CheckTermResult = terms2.CheckTerms(Me._ListTerm, New Dictionary(Of Integer, String), MainTemplateData)
+				Return CheckTermResult
 			Catch ex As Exception
 				CommonFunction.PrintLogError(ex, "")
 				Return False
