@@ -342,6 +342,7 @@ Namespace ParameterFiles.SSFFiles
                For Each item As SsfProducts2.SsfProductParams In mainTemplateData.SsfMain.SsfProducts2.ListSsfParams.Values
                   item.SetActualLanguageDepent(PublicVariable.PDefaultLanguage)
                Next
+               retVal = True
             Catch ex As Exception
                CommonFunction.PrintLogError(ex, "")
 
