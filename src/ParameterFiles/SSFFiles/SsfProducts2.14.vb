@@ -910,9 +910,10 @@ Namespace ParameterFiles.SSFFiles
                         Return Me.CheckTermResult
 
                     Catch ex As Exception
-                        ' On an exception the method returns False, but CheckTermResult keeps
-                        ' whatever value it had before the call.
-                        CommonFunction.PrintLogError("SsfProductSeconXmlItem", "CheckTerms", "", Nothing)
+                        ' On an exception the method returns False and CheckTermResult is set to
+                        ' False as well.
+                        CommonFunction.PrintLogError(ex, "")
+                        Me.CheckTermResult = False
                         Return False
                     End Try
                 End Function
