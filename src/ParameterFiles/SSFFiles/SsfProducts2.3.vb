@@ -390,7 +390,7 @@ Partial Public Class SsfProducts2
                 'Find Start on Begin entries
                 For Each infoItem As StartAppOnItem In _mainTemplateData.Setupsini2.Params.ListStartAppOnBegin
                     If infoItem.AllowedToInstall Then
-                        If (PublicVariable.PInstallType = infoItem.InstallType OrElse _mainTemplateData.Setupsini2.Params.ListStartAppOnBegin(ii).InstallType = RsEnums.InstallType.All) Then
+                        If (PublicVariable.PInstallType = infoItem.InstallType OrElse infoItem.InstallType = RsEnums.InstallType.All) Then
                             ' ii grows only when an entry is added, so codes are numbered without
                             ' gaps from GLOBALSTARTONENDBEGIN0 upward. The lookup keeps one code
                             ' from being added twice.
@@ -403,7 +403,7 @@ Partial Public Class SsfProducts2
                                 ' Start-on-begin terms are checked only when the caller asks, once
                                 ' per added entry.
                                 If isCheckStartOnBeginTerm Then
-                                    CommonFunction.CheckStartOnBeginTerms(_mainTemplateData.Setupsini2.Params.ListStartAppOnBegin, ii)
+                                    CommonFunction.CheckStartOnBeginTerms(_mainTemplateData.Setupsini2.Params.ListStartAppOnBegin, _mainTemplateData.Setupsini2.Params.ListStartAppOnBegin.IndexOf(infoItem))
                                 End If
                                 ii += 1
                             End If
