@@ -416,10 +416,9 @@ Partial Public Class SsfProducts2
                     End If
                 Next
 
-                ' Non-64-bit instances are removed only when there are two or more of them; a
-                ' single one is kept. Their keys are collected first so the dictionary is not
-                ' changed while enumerated.
-                If sqlInstanzNameItemKey.Count > 1 Then
+                ' All non-64-bit instances are removed. Their keys are collected first so the
+                ' dictionary is not changed while enumerated.
+                If sqlInstanzNameItemKey.Count > 0 Then
                     For Each keyItem As String In sqlInstanzNameItemKey
                         PSqlDialogInfos.ListInstanzNames.Remove(keyItem)
                     Next
