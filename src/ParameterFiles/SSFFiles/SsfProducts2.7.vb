@@ -192,7 +192,8 @@ Namespace ParameterFiles.SSFFiles
                                 End If
                             Else
                                 'No Path but terms
-                                seconItem.XML = Path.GetDirectoryName(_activeProductData.FullPath) & xmlFull
+                                seconItem.XML = Path.Combine(Path.GetDirectoryName(_activeProductData.FullPath), If(xmlFull.StartsWith("\"), xmlFull.Substring(1), xmlFull))
+                                seconItem.XmlFullpath = seconItem.XML
                                 seconItem.XMLHandling = SsfProductParams.SeconSecurityXML.XMLHandlingStatus.PS
                             End If
 
