@@ -270,12 +270,12 @@ Namespace ParameterFiles.SSFFiles
         If _activeProductData.DialogSettings IsNot Nothing Then
 
           _activeProduct.DialogSettings.AllowPackageGrayChkBox = _activeProductData.DialogSettings.AllowPackageGrayChkBox
-          ' Only "onlyinstall" or "1" select OnlyInstall, and only "2" selects OnlyUpdate. Every
+          ' Only "onlyinstall" or "1" select OnlyInstall, and only "onlyupdate" or "2" select OnlyUpdate. Every
           ' other value, including empty, gives None.
           Select Case _activeProductData.DialogSettings.InstallType.ToLowerInvariant
             Case "onlyinstall", "1"
               _activeProduct.DialogSettings.InstallType = SsfProductParams.InstallType.OnlyInstall
-            Case "2"
+            Case "onlyupdate", "2"
               _activeProduct.DialogSettings.InstallType = SsfProductParams.InstallType.OnlyUpdate
             Case Else
               _activeProduct.DialogSettings.InstallType = SsfProductParams.InstallType.None
