@@ -119,9 +119,9 @@ Partial Public Class SsfProducts2
                 If Not String.IsNullOrEmpty(Me.TermMessage) Then TermsMessage = Me.TermMessage
 
                 CallCheckTerms = Terms2Obj.CheckTerms(ListTerms, ActualLanguageDepent.ListTermMsg, MainTemplateData)
-                ' If TermMessage was already set before the check, it is kept as it was and the
-                ' message from Terms2 is not added.
-                If Not String.IsNullOrEmpty(Me.TermMessage) Then
+                ' If Terms2 reports no message, TermMessage keeps the message it had before the
+                ' check.
+                If String.IsNullOrEmpty(Terms2Obj.TermMessage) Then
                     Me.TermMessage = TermsMessage
                 Else
                     ' With no earlier message, the Terms2 message is taken on its own; the next
