@@ -255,8 +255,11 @@ Namespace ParameterFiles.SSFFiles
                 ' and 0 is returned. Unselected products add nothing.
                 If ListSsfParams(productCode).Selected Then
                     If ListSsfParams(productCode).ActualVersionItem Is Nothing Then
-                        ' This branch neither checks nor fills listAlreadyCountedProd.
-                        space += ListSsfParams(productCode).Measurement.ProgramDiskspace
+                        ' This branch skips a product already in listAlreadyCountedProd and adds the one it counts.
+                        If Not listAlreadyCountedProd.Contains(productCode) Then
+                            space += ListSsfParams(productCode).Measurement.ProgramDiskspace
+                            listAlreadyCountedProd.Add(productCode)
+                        End If
                     Else
                         ' Codes listed by the version item are counted whether or not they are
                         ' selected. For example, A at 500 MB listing B at 200 MB gives 700. A
