@@ -138,7 +138,7 @@ Namespace ParameterFiles
                             ' Version3 the counter drops to 2, and AddAction below reads
                             ' Version2Action1, Version2Action2 and so on.
                             If _versionCounter > 1 Then
-                                CommonFunction.PrintLog("For the product " & _ssfProduct.ProductCode & " are implemented the following Versionskey Version" & CStr((_versionCounter - 2)) & ":")
+                                CommonFunction.PrintLog("For the product " & _ssfProduct.ProductCode & " are implemented the following Versionskey Version" & CStr((_versionCounter - 1)) & ":")
                                 _versionCounter = _versionCounter - 1
                                 CommonFunction.PrintLog("For the product " & _ssfProduct.ProductCode & " are implemented the following Versionskey Version" & CStr(_versionCounter) & ":")
                                 _ssfProduct.VersionType = SsfProduct.InstallStatus.Bigger
@@ -337,7 +337,7 @@ Namespace ParameterFiles
                                 ' underscore, so "3.1_SP2" becomes "3.1". Otherwise underscores
                                 ' become dots, so "3_1_2" becomes "3.1.2".
                                 If versionItem.RegValueCutUnderline Then
-                                    If _ssfProduct.InstalledVersion.IndexOf("_", StringComparison.OrdinalIgnoreCase) <> -1 Then
+                                    If Not String.IsNullOrEmpty(_ssfProduct.InstalledVersion) AndAlso _ssfProduct.InstalledVersion.IndexOf("_", StringComparison.OrdinalIgnoreCase) <> -1 Then
                                         Dim words As String()
                                         words = Split(_ssfProduct.InstalledVersion, "_", -1, CompareMethod.Text)
                                         _ssfProduct.InstalledVersion = words(0)
