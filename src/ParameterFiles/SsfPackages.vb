@@ -238,7 +238,7 @@ Namespace ParameterFiles
 
         Private Function ISsff_Exist(ByVal productCodeValue As String) As Boolean _
         Implements Interfaces.ISsfFiles.Exist
-            If Me.ListPackages.Count > 0 Then
+            If productCodeValue IsNot Nothing AndAlso Me.ListPackages.ContainsKey(productCodeValue) Then
                 Return True
             Else
                 Return False
