@@ -156,7 +156,7 @@ Partial Public NotInheritable Class SsfProducts
             ' A path containing ":\" or starting with "\\" is used as given. Anything else is
             ' treated as relative to the folder of the parent product's setup file, with one
             ' leading "\" dropped. An empty program yields only that folder.
-            If (Not String.IsNullOrEmpty(startOnEndProgram) AndAlso startOnEndProgram.IndexOf(":\", StringComparison.OrdinalIgnoreCase) <> -1) OrElse startOnEndProgram.StartsWith("\\", StringComparison.OrdinalIgnoreCase) Then
+            If Not String.IsNullOrEmpty(startOnEndProgram) AndAlso (startOnEndProgram.IndexOf(":\", StringComparison.OrdinalIgnoreCase) <> -1 OrElse startOnEndProgram.StartsWith("\\", StringComparison.OrdinalIgnoreCase)) Then
                 startOnEndProgramPath = startOnEndProgram
             Else
                 If Not String.IsNullOrEmpty(startOnEndProgram) AndAlso startOnEndProgram.StartsWith("\", StringComparison.OrdinalIgnoreCase) Then
