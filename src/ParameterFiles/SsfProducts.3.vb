@@ -99,7 +99,7 @@ Namespace ParameterFiles
                 End If
                 If registryPath.IndexOf("HKEY_USERS", StringComparison.OrdinalIgnoreCase) <> -1 Then
                     resultPathRegistry = registryPath.Substring("HKEY_USERS".Length + 1)
-                    _registry.SetRegPath(resultPathRegistry, RegistryEx.MsiRootKey.HKEY_CURRENT_USER)
+                    _registry.SetRegPath(resultPathRegistry, RegistryEx.MsiRootKey.HKEY_USERS)
                     _registry.SetRegView(registry64Bit)
                     result = _registry.GetValue(Of String)(registryKey, Nothing)
                     If String.IsNullOrEmpty(result) = False Then
