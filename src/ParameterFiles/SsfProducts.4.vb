@@ -22,6 +22,7 @@ Partial Public NotInheritable Class SsfProducts
                     ' AlwaysInstall is set.
                     If Not String.IsNullOrEmpty(sProduct.InstalledVersion) OrElse Not String.IsNullOrEmpty(sProduct.DisplayName) Then
                         ' Only the last version action is kept.
+                        versionAction = String.Empty
                         For Each actionValue As String In sProduct.ListVersionActions.GetList
                             versionAction = actionValue.ToLowerInvariant
                         Next
@@ -113,13 +114,13 @@ Partial Public NotInheritable Class SsfProducts
                 ' sorting recognizes them by this prefix.
                 For Each tmpStartAppOnBegin In _setupsIni.Params.ListStartAppOnBegin
                     If tmpStartAppOnBegin.AllowedToInstall Then
-                        If PublicVariable.PInstallType = tmpStartAppOnBegin.InstallType OrElse _setupsIni.Params.ListStartAppOnBegin(iGlob).InstallType = RsEnums.InstallType.All Then
+                        If PublicVariable.PInstallType = tmpStartAppOnBegin.InstallType OrElse tmpStartAppOnBegin.InstallType = RsEnums.InstallType.All Then
                             'Calling in sub-template
                             If _listInstallAction.FindString("GlobalStartOnEndBegin".ToUpperInvariant() & iGlob) = -1 Then
                                 sContent = CreateNewSsfProgram2(tmpStartAppOnBegin.SetupFile, tmpStartAppOnBegin.SetupFileParameters, "GlobalStartOnEndBegin".ToUpperInvariant() & iGlob, "", "", False, False, "", "", "", "", "", "", True, _mainTemplateData, False)
                                 _listInstallAction.Add(sContent)
                                 If isCheckStartOnBeginTerm Then
-                                    CommonFunction.CheckStartOnBeginTerms(_setupsIni.Params.ListStartAppOnBegin, iGlob)
+                                    CommonFunction.CheckStartOnBeginTerms(_setupsIni.Params.ListStartAppOnBegin, _setupsIni.Params.ListStartAppOnBegin.IndexOf(tmpStartAppOnBegin))
                                 End If
                                 iGlob = iGlob + 1
                             End If
@@ -503,7 +504,7 @@ Partial Public NotInheritable Class SsfProducts
             ' Nothing, the exception is logged and the list is also left as it was.
             If _ssfPackages.Count() > 0 Then
                 uPkg = _ssfPackages.ActualPackage
-                For i As Integer = 1 To uPkg.Count
+                For i As Integer = 0 To uPkg.Count - 1
                     For Each productName As String In _listInstallAction.GetList
                         ' Entries whose name contains AppStartOnEndBegin or GlobalStartOnEndBegin
                         ' are copied once each as the scan passes them, so they stay ahead of the
@@ -513,8 +514,8 @@ Partial Public NotInheritable Class SsfProducts
                         (productName.IndexOf("GlobalStartOnEndBegin", StringComparison.OrdinalIgnoreCase) <> -1 AndAlso dictProducts.FindString(productName) = -1) Then
                             dictProducts.AddWithExistTest(productName)
                         End If
-                        ' Products are taken in package order, with ProdCode indexed from 1 to
-                        ' Count. Any other entry, such as COMPONENTPOOL, is dropped unless the
+                        ' Products are taken in package order, with ProdCode indexed from 0 to
+                        ' Count - 1. Any other entry, such as COMPONENTPOOL, is dropped unless the
                         ' package names it.
                         If String.Equals(productName, uPkg.ProdCode(i), StringComparison.OrdinalIgnoreCase) Then
                             dictProducts.AddWithExistTest(productName)
