@@ -206,7 +206,7 @@ Partial Public NotInheritable Class SsfProducts
             instanceNames.Add(item)
           End If
         Next
-        If instanceNames.Count > 1 Then
+        If instanceNames.Count > 0 Then
           For Each instanceName As String In instanceNames
             PublicInstances.PSqlDialogInfos.ListInstanzNames.Remove(instanceName)
           Next
