@@ -435,7 +435,7 @@ Namespace ParameterFiles
 						End If
 					End If
 				Next
-				If Not String.IsNullOrEmpty(strApplicationTermMsg) Then
+				If Not String.IsNullOrEmpty(strApplicationTermMsg) AndAlso PublicInstances.PCommandline.UnderSmcControl Then
 					SilentModeUnicode.SaveIniFile()
 				End If
 				Return strApplicationTermMsg
