@@ -396,7 +396,7 @@ Friend NotInheritable Class Terms
 						arrTerms = Split(_listTerms.Item(_termCounter), " AND ")
 						saveTermMessage = TermMessage
 						checkValueandTerm = True
-						checkValueofallTerm = checkValueandTerm
+						checkValueofallTerm = checkValueofallTerm AndAlso checkValueandTerm
 						' Once a part fails, the remaining parts are not evaluated, so each AND
 						' entry adds at most one message.
 						For countLogicsOr = 0 To arrTerms.Length - 1
@@ -1187,7 +1187,7 @@ WarningHandling:
 
             If _arrActualTerm.Length - 1 >= TermRegistryValues.OsArchitectur + offsetFirstUnderline Then
 				_registryReduceSize = 2
-				If CType(_arrActualTerm(TermRegistryValues.OsArchitectur), Int32) = 1 Then
+				If CType(_arrActualTerm(TermRegistryValues.OsArchitectur + offsetFirstUnderline), Int32) = 1 Then
 					osArchitectur = True
 				End If
 			End If
@@ -1220,19 +1220,22 @@ WarningHandling:
 							If Not String.IsNullOrEmpty(regValueExisting) Then
 								SetupDependRegValueExist = True
 								arrWantedValue = Split(_arrActualTerm(4 + offsetFirstUnderline), " $OR$ ")
+								CheckRegistryTerm = False
 								For counter = 0 To arrWantedValue.Length - 1
 									regValueToCompare = arrWantedValue(counter)
 
 									If Not String.IsNullOrEmpty(regValueToCompare) Then
-										If Not RunOperator(_arrActualTerm(3 + offsetFirstUnderline), regValueToCompare, regValueExisting) Then
-											PrintLog("RegistryTerm. The term value " & _actualTerm & " is not satisfied.")
-											CheckRegistryTerm = False
+										If RunOperator(_arrActualTerm(3 + offsetFirstUnderline), regValueToCompare, regValueExisting) Then
+											CheckRegistryTerm = True
 										End If
 									Else
 										'Registry Value Term without compare Value
 										CheckRegistryTerm = True
 									End If
 								Next
+								If Not CheckRegistryTerm Then
+									PrintLog("RegistryTerm. The term value " & _actualTerm & " is not satisfied.")
+								End If
 							Else
 								SetupDependRegValueExist = False
                                 ' A missing or empty value fails only when the MustExist field is
@@ -1253,7 +1256,7 @@ WarningHandling:
 			If Not CheckRegistryTerm Then
 				If _arrActualTerm.Length - 1 = TermRegistryValues.ActionsFalse + offsetFirstUnderline Then
 					_registryReduceSize = 3
-					Select Case CType(_arrActualTerm(TermRegistryValues.ActionsFalse), String).ToLowerInvariant()
+					Select Case CType(_arrActualTerm(TermRegistryValues.ActionsFalse + offsetFirstUnderline), String).ToLowerInvariant()
 						Case "showtermdialog"
 							If Not _showTermDialog Then
 								_showTermDialog = True
@@ -1406,7 +1409,7 @@ WarningHandling:
 					End If
 
 				Case "="
-					If String.Equals(versionCompare, ".", StringComparison.OrdinalIgnoreCase) Then
+					If versionCompare.IndexOf("."c) <> -1 Then
 						Return Common.CompareVersion(versionCompare, versionInstalled, Tools.RsEnums.CompareOperator.Equal, _mainTemplateData.Setupsini.CheckVersion8Digits)
 					Else
 						If String.Equals(versionCompare, versionInstalled, StringComparison.OrdinalIgnoreCase) Then
