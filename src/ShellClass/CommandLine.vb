@@ -538,7 +538,7 @@ Friend NotInheritable Class CommandLine
     ''' </summary>
     Private Sub SetBundlePath()
         Try
-            If Not RebootMode Then
+            If Not (TestSetRebootMode OrElse Command().IndexOf("/RebootMode", StringComparison.OrdinalIgnoreCase) <> -1) Then
 
                 Dim index As Integer
                 For Each Value As String In Command().Split("/"c)
@@ -911,7 +911,11 @@ Friend NotInheritable Class CommandLine
                             _logMessages = _logMessages & Now.ToString("HH:mm:ss") & ": " & "RecordPath=" & _recordPath & System.Environment.NewLine
                             ' CreateDirectory also creates any missing parent folders.
                             If Not IO.Directory.Exists(_recordPath) Then
-                                IO.Directory.CreateDirectory(_recordPath)
+                                Try
+                                    IO.Directory.CreateDirectory(_recordPath)
+                                Catch ex As Exception
+                                    SetLogErrorMsg("SetRecordMode")
+                                End Try
                             End If
                         End If
                     End If
