@@ -144,6 +144,7 @@ Namespace ShellClass
                                                                 virtualInstIniCodeItem.RegFileReturn, _
                                                                 String.Empty, _
                                                                 virtualInstIniCodeItem.ExitCode)
+                                _testNotFirstSetupAfterReboot = True
                             End If
                         Else
                             parameter = GetVirtualParameter(PublicInstances.PMainTemplateData.VirtualInstIni.DefaultDurationComponent, _
@@ -166,6 +167,7 @@ Namespace ShellClass
                                                                              PublicInstances.PMainTemplateData.ActualInstallSsfProduct.OpFile.OpFileFullPath, _
                                                                              virtualInstIniCodeItem.OpFileReturn, _
                                                                              virtualInstIniCodeItem.ExitCode)
+                                _testNotFirstSetupAfterReboot = True
                             End If
                         Else
                             ' OpFile may be Nothing. In that case an empty second argument is
@@ -213,10 +215,11 @@ Namespace ShellClass
                                             , Optional ByRef isHideInvisibleMode As Boolean = True _
                                             ) As Boolean
             Dim exitCode As Integer = 0
+            Dim shellExecute As Process = Nothing
             Try
                 ' isShowWait is left out here so CallShellExe gets False and does not open the
                 ' wait dialog; this method shows it itself, so the dialog appears only once.
-                Dim shellExecute As Process = CallShellExe(mainHWnd, fileFullPath, parameter, isHide, , workDir, isComponentSetup, isHideInvisibleMode)
+                shellExecute = CallShellExe(mainHWnd, fileFullPath, parameter, isHide, , workDir, isComponentSetup, isHideInvisibleMode)
 
                 If isShowWait = True AndAlso Not shellExecute Is Nothing Then
                     ShowDialogWait(shellExecute)
@@ -244,6 +247,10 @@ Namespace ShellClass
             Catch ex As Exception
                 PrintLogError("ShellAdapter", "CallShellExeAndWait", "", Nothing)
                 Return False
+            Finally
+                If shellExecute IsNot Nothing Then
+                    shellExecute.Dispose()
+                End If
             End Try
         End Function
 
@@ -351,13 +358,18 @@ Namespace ShellClass
                     CommonFunction.PrintLog(" Process WindowsStyle: ProcessWindowStyle.Normal")
                 End If
 
-                ' Only Win32Exception is handled in this method. Any other exception, including
-                ' one from reading proc members, goes to the caller.
+                ' Only Win32Exception is handled in this method. Any other exception from the
+                ' start goes to the caller; a process that already exited is still returned.
                 proc = Process.Start(shellStartInfo)
                 CommonFunction.PrintLog(Environment.NewLine)
-                CommonFunction.PrintLog(" Process started: " & proc.ProcessName)
-                CommonFunction.PrintLog("  Process ID: " & proc.Id)
-                CommonFunction.PrintLog("  Session ID: " & proc.SessionId)
+                If proc IsNot Nothing Then
+                    Try
+                        CommonFunction.PrintLog(" Process started: " & proc.ProcessName)
+                        CommonFunction.PrintLog("  Process ID: " & proc.Id)
+                        CommonFunction.PrintLog("  Session ID: " & proc.SessionId)
+                    Catch ex As InvalidOperationException
+                    End Try
+                End If
                 Return proc
             Catch che As System.ComponentModel.Win32Exception
                 If che.NativeErrorCode = ErrorFileNotFound Then
