@@ -114,6 +114,7 @@ Namespace ShellClasses
             Dim application As String = String.Empty
 
             Dim extension As String = Path.GetExtension(document)
+            _process = Nothing
 
             Try
                 If IsNothing(hWnd) Then
