@@ -353,7 +353,6 @@ Namespace ShellClasses
       SetLogCheckBoxStatus()
       SetNoPendingFile()
       SetInvisibleMode()
-      SetBundlePath()
       SetSilentMode()
       ' This must follow SetSilentMode. Record mode clears the silent flag and the Ra_Auto.ini
       ' path that SetSilentMode has just set.
@@ -363,6 +362,7 @@ Namespace ShellClasses
       ' RebootMode is already set. TestSetRebootMode has to be assigned before Read for the same
       ' reason.
       SetRebootMode()
+      SetBundlePath()
       SetSeconFillOnlyRepository()
       SetCopyAllParametersTo()
       ' CheckClient forces InvisibleMode on. SetInvisibleMode never clears it, so this order only
