@@ -50,6 +50,7 @@ Namespace ShellClasses
                                 Dim virtualInstIniComponentItem As VirtualInstIniComponentItem
                                 virtualInstIniComponentItem = PublicInstances.PMainTemplateData.VirtualInstIni.GetComponent(PublicInstances.PMainTemplateData.ActualInstallSsfProduct.Unit.SsfCode)
                                 parameter = GetVirtualParameter(virtualInstIniComponentItem.Duration, virtualInstIniComponentItem.RegFileReturn, String.Empty, virtualInstIniComponentItem.ExitCode)
+                                _testNotFirstSetupAfterReboot = True
                             End If
                         Else ' use default param
                             parameter = GetVirtualParameter(PublicInstances.PMainTemplateData.VirtualInstIni.DefaultDurationComponent, PublicInstances.PMainTemplateData.VirtualInstIni.DefaultRegFileReturn, String.Empty, PublicInstances.PMainTemplateData.VirtualInstIni.DefaultExitCodeComponent)
@@ -65,6 +66,7 @@ Namespace ShellClasses
                                 Dim productCodeObj As VirtualInstIniProductCodeItem
                                 productCodeObj = PublicInstances.PMainTemplateData.VirtualInstIni.GetProdCode(PublicInstances.PMainTemplateData.ActualInstallSsfProduct.Unit.SsfCode)
                                 parameter = GetVirtualParameter(productCodeObj.Duration, PublicInstances.PMainTemplateData.ActualInstallSsfProduct.OPFile.OPFileFullPath, productCodeObj.OpFileReturn, productCodeObj.ExitCode)
+                                _testNotFirstSetupAfterReboot = True
                             End If
                         Else ' use default param
                             parameter = GetVirtualParameter(PublicInstances.PMainTemplateData.VirtualInstIni.DefaultDuration, PublicInstances.PMainTemplateData.ActualInstallSsfProduct.OPFile.OPFileFullPath, PublicInstances.PMainTemplateData.VirtualInstIni.DefaultOpFileReturn, PublicInstances.PMainTemplateData.VirtualInstIni.DefaultExitCode)
