@@ -95,11 +95,15 @@ Namespace ShellClasses
 
                 Dim process As Process = Process.Start(startInfo)
 
-                ' If Process.Start returns Nothing or reading these properties fails, the general
-                ' catch logs it and the caller gets Nothing, the same as a failed start.
-                CommonFunction.PrintLog(" Process started: " & process.ProcessName, True)
-                CommonFunction.PrintLog("  Process ID: " & process.Id, True)
-                CommonFunction.PrintLog("  Session ID: " & process.SessionId, True)
+                ' If Process.Start returns Nothing, the general catch logs it and the caller gets
+                ' Nothing, the same as a failed start. A process that has already exited is still returned.
+                Try
+                    CommonFunction.PrintLog(" Process started: " & process.ProcessName, True)
+                    CommonFunction.PrintLog("  Process ID: " & process.Id, True)
+                    CommonFunction.PrintLog("  Session ID: " & process.SessionId, True)
+                Catch exInv As InvalidOperationException
+                    CommonFunction.PrintLog("  Process properties could not be read: " & exInv.Message, True)
+                End Try
                 Return process
             Catch exArgW32ex As Win32Exception
                 If (exArgW32ex.NativeErrorCode = ErrorFileNotFound) Then
