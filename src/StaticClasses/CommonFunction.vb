@@ -859,7 +859,7 @@ Namespace StaticClasses
         ''' </summary>
         Public Function GetReadMeFileName(ByRef readMeFile As String) As String
             Dim idx As Integer = 0
-            Dim lastIdx As Integer = 0
+            Dim lastIdx As Integer = -1
 
             Try
 
@@ -926,7 +926,7 @@ Namespace StaticClasses
                 ret = WNetGetConnection(driveLetter, sBuffer, sBuffer.Length)
 
                 If ret = 0 Then
-                    Return sBuffer.Substring(0, sBuffer.IndexOf(" ", StringComparison.OrdinalIgnoreCase) - 2)
+                    Return sBuffer.Substring(0, sBuffer.IndexOf(ControlChars.NullChar))
                 Else
                     Return String.Empty
                 End If
@@ -1470,7 +1470,7 @@ Namespace StaticClasses
 
                 If Not index = -1 Then
                     Do
-                        nextChar = value.Substring(index + 1, 1)
+                        nextChar = Mid(value, index + 2, 1)
                         If Not String.Equals(nextChar, "&", StringComparison.OrdinalIgnoreCase) Then
                             value = value.Substring(0, index) + "&&" + value.Substring(index + 1)
                         End If
