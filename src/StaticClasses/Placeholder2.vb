@@ -102,11 +102,11 @@ Friend Module Placeholder2
 
     ''' <summary>
     ''' Group 1 is the bracketed token and group 2 is one optional backslash after it. The backslash
-    ''' is part of the match, so it is dropped when a value is substituted. Most folder values
-    ''' already end in "\", so "[WINDOWSFOLDER]\inf" gives "C:\Windows\inf". Token names allow word
-    ''' characters only.
+    ''' is part of the match, so it is dropped when a value is substituted, except after
+    ''' [SHAREDRIVE]. Most folder values already end in "\", so "[WINDOWSFOLDER]\inf" gives
+    ''' "C:\Windows\inf". Token names allow word characters and "=" only.
     ''' </summary>
-    Private ReadOnly _regex As New Regex("(\[[\w0-9]+])(\\?)")
+    Private ReadOnly _regex As New Regex("(\[[\w0-9=]+])(\\?)")
     Private ReadOnly _myEvaluator As New MatchEvaluator(AddressOf MatchEval)
 
     ''' <summary>
@@ -223,8 +223,8 @@ Friend Module Placeholder2
                         '********************************************************************************************************************************
                     Case ListPlaceHolder.Item(PlaceHolderValues.SharedDrive)
                         ' Takes the first two characters of the shared path, so "D:\Shared\" gives
-                        ' "D:". A shorter path fails into the catch.
-                        Return PublicInstances.PFileDisk.GetSharedPath(False).Substring(0, 2)
+                        ' "D:", followed by the matched backslash if any. A shorter path fails into the catch.
+                        Return PublicInstances.PFileDisk.GetSharedPath(False).Substring(0, 2) & m.Groups(2).Value
 
 
                     Case ListPlaceHolder.Item(PlaceHolderValues.SsfFolder)
