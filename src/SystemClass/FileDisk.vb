@@ -52,8 +52,8 @@ Namespace SystemClass
         Private _recursiveSearchCounter As Integer
         Private _maxSearchDepth As Integer
         ''' <summary>
-        ''' This is created once in the constructor and filled by GetDirs. GetDirsEx returns this
-        ''' same instance.
+        ''' This is created once in the constructor and filled by GetDirs. GetDirsEx returns a
+        ''' new list with the entries added by its own search.
         ''' </summary>
         Private ReadOnly _listDirectory As ArrayString
         Private ReadOnly _registry As Siemens.Automation.Setup.RaSetup.Tools.Registry
@@ -281,9 +281,9 @@ Namespace SystemClass
                 ' Passing Nothing means GetDirs never steps a progress bar. The level from
                 ' setupsini limits the depth, as in GetDirs.
                 pathPart = GetDirsEx(setupsini.Path, setupsini.Level, progressBarControl)
-                ' If the search finds no subfolder, nothing is copied, not even the root files.
-                If pathPart.Count <= 0 Then
-                    Exit Sub
+                ' If the search finds no subfolder, only the root folder is searched.
+                If pathPart Is Nothing Then
+                    pathPart = New ArrayString
                 End If
                 PrintLog("Search folder=" & setupsini.Path)
                 'Folder of setupsini is the source folder and the root and must add to the array
@@ -426,9 +426,9 @@ Namespace SystemClass
                     PrintLogTest("FileDisk", "CreateLink", "fCreateShellLink")
                 End If
 
-                Shortcut = DirectCast(wsh.CreateShortcut(linkPath), IWshShortcut)
+                Shortcut = DirectCast(wsh.CreateShortcut(Path.Combine(folderName, linkName & ".lnk")), IWshShortcut)
 
-                Shortcut.TargetPath = folderName
+                Shortcut.TargetPath = linkPath
                 Shortcut.Description = linkName
                 Shortcut.Save()
 
@@ -467,7 +467,7 @@ Namespace SystemClass
                     pathTmp = pathToCut.Substring(pathToCut.Length - (pathToCut.Length - 3))
                     Do While workPath.Length > maxNumber AndAlso
                              pathTmp.IndexOf("\", StringComparison.OrdinalIgnoreCase) <> -1
-                        pathNext = pathTmp.Substring(pathTmp.Length - (pathTmp.Length - pathTmp.IndexOf("\", StringComparison.OrdinalIgnoreCase)))
+                        pathNext = pathTmp.Substring(pathTmp.IndexOf("\", StringComparison.OrdinalIgnoreCase) + 1)
                         pathTmp = pathNext
                         workPath = pathFirst & "...\" & pathTmp
                     Loop
@@ -626,14 +626,19 @@ Namespace SystemClass
             Try
                 _maxSearchDepth = maxSearchDepth
                 _progressBarControl = progressBarControl
+                _recursiveSearchCounter = 0
+                Dim firstIndex As Integer = _listDirectory.Count
 
                 GetDirs(folder)
 
-                ' The list is the instance field itself, so entries from earlier calls on this
-                ' instance remain in it. If nothing was found, Nothing is returned instead of an
-                ' empty list.
-                If _listDirectory.Count > 0 Then
-                    Return _listDirectory
+                ' Only the entries added by this search are returned. If nothing was found,
+                ' Nothing is returned instead of an empty list.
+                Dim foundList = New ArrayString
+                For atIndex As Int32 = firstIndex To _listDirectory.Count - 1
+                    foundList.Add(_listDirectory(atIndex))
+                Next
+                If foundList.Count > 0 Then
+                    Return foundList
                 Else
                     Return Nothing
                 End If
@@ -1168,7 +1173,7 @@ Namespace SystemClass
                     uNCPath = GetUncPath(Chr(i) & ":")
 
                     If Not String.IsNullOrEmpty(uNCPath) Then
-                        If String.Equals(uNCPath, fullPath.Substring(0, uNCPath.Length), StringComparison.OrdinalIgnoreCase) _
+                        If fullPath.StartsWith(uNCPath, StringComparison.OrdinalIgnoreCase) _
                             Then
                             Return True
                         End If
@@ -1411,7 +1416,7 @@ Namespace SystemClass
                         'Atrributes of the SubFolder
                         If IsAttrSet(startFolder & tmpStr, FileAttribute.Directory) Then
                             'Is Hidden
-                            If IsAttrSet(startFolder, FileAttribute.Hidden) Then
+                            If IsAttrSet(startFolder & tmpStr, FileAttribute.Hidden) Then
                                 withAttributes = isIncludeHidden
                             End If
                             'Is Readonly
