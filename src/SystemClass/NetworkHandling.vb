@@ -31,12 +31,15 @@ Namespace SystemClass
                 CommonFunction.PrintLog("Universal Name: " & universalName.UniversalName.ToString())
             Catch ex As Exception
                 CommonFunction.PrintLog("Can't find the universal name of " & strPath)
-            Finally
-                ' The buffer is freed on every path, success or failure.
-                Runtime.InteropServices.Marshal.FreeHGlobal(_bufferPointer)
             End Try
             Return universalName.UniversalName.ToString()
         End Function
+
+        ' The buffer is kept for the lifetime of the instance and freed when it is finalized.
+        Protected Overrides Sub Finalize()
+            Runtime.InteropServices.Marshal.FreeHGlobal(_bufferPointer)
+            MyBase.Finalize()
+        End Sub
 
         Public Enum InfoLevel As Integer
             UniversalNameInfoLevel = 1
@@ -48,8 +51,12 @@ Namespace SystemClass
             Dim ipAddress As String = String.Empty
             ' A null or empty name skips the lookup and returns False.
             If Not String.IsNullOrEmpty(serverName) Then
-                ipAddress = GetIPFromHostName(serverName)
-                isAvailable = My.Computer.Network.Ping(ipAddress)
+                Try
+                    ipAddress = GetIPFromHostName(serverName)
+                    isAvailable = My.Computer.Network.Ping(ipAddress)
+                Catch ex As Net.Sockets.SocketException
+                    isAvailable = False
+                End Try
             Else
 
             End If
