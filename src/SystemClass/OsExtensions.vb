@@ -1,5 +1,6 @@
 #Region "Imports"
 
+Imports System.Globalization
 Imports System.Text.RegularExpressions
 Imports Siemens.Automation.Setup.Core
 Imports Siemens.Automation.Setup.Core.Tools
@@ -745,10 +746,10 @@ Namespace SystemClass
                     Dim strOsBuild As String = OsBuild.ToString()
                     ' The sub-build is appended after a point only when the warning lower bound
                     ' itself has a fraction. Otherwise only the integer build is compared.
-                    If warningBuildAbove.ToString().IndexOf(".") <> -1 Then
+                    If warningBuildAbove.ToString(CultureInfo.InvariantCulture).IndexOf(".") <> -1 Then
                         strOsBuild = OsBuild & "." & OsBuildSub
                     End If
-                    Dim osBuildNumber As Double = Double.Parse(strOsBuild)
+                    Dim osBuildNumber As Double = Double.Parse(strOsBuild, CultureInfo.InvariantCulture)
 
                     ' If both lists carry a build< value, that alone gives True, without comparing
                     ' the OS build.
@@ -786,7 +787,7 @@ Namespace SystemClass
             Dim m As Match = Regex.Match(oSRelatedValues.Replace(" ", ""), matchString & "(\d+(\.\d+)?)", RegexOptions.IgnoreCase)
 
             If m.Success Then
-                output = Double.Parse(m.Groups(1).Value)
+                output = Double.Parse(m.Groups(1).Value, CultureInfo.InvariantCulture)
             Else
                 ' matchString is not found
             End If
