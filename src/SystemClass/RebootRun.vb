@@ -26,6 +26,7 @@ Namespace SystemClass
                         regObject.DeleteValue(newName)
                     End If
                 Next
+                Return True
             Catch ex As System.Exception
                 StaticClasses.CommonFunction.PrintLogError("RebootRun", "SaveRunEntry")
             End Try
@@ -60,6 +61,7 @@ Namespace SystemClass
                         regObject.DeleteValue(newName)
                     End If
                 Next
+                Return True
             Catch ex As System.Exception
                 StaticClasses.CommonFunction.PrintLogError("RebootRun", "SaveOtherEntries")
             End Try
@@ -75,6 +77,7 @@ Namespace SystemClass
                 regTemplate.SetValue(name, value)
             Catch ex As System.Exception
                 StaticClasses.CommonFunction.PrintLogError("RebootRun", "SaveEntry")
+                Throw
             End Try
         End Sub
 
@@ -87,6 +90,7 @@ Namespace SystemClass
                 regTemplate.SetValue(name, value)
             Catch ex As System.Exception
                 StaticClasses.CommonFunction.PrintLogError("RebootRun", "SaveEntry")
+                Throw
             End Try
         End Sub
 
