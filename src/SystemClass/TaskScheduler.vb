@@ -60,6 +60,7 @@ Public Class TaskScheduler
         Do
             Application.DoEvents()
         Loop While Not _process.HasExited
+        _process.Dispose()
 
         Return True
     End Function
