@@ -20,8 +20,8 @@ Friend NotInheritable Class NetworkHandling
 
     Dim _bufferSize As Int32 = 1000
     ''' <summary>
-    ''' The unmanaged buffer for WNetGetUniversalName is allocated once per instance, at
-    ''' construction.
+    ''' The unmanaged buffer for WNetGetUniversalName is allocated at construction, freed after
+    ''' each call, and allocated again at the start of the next call.
     ''' </summary>
     Dim _bufferPointer As IntPtr = Marshal.AllocHGlobal(_bufferSize)
 
@@ -35,6 +35,7 @@ Friend NotInheritable Class NetworkHandling
         Try
             ' _bufferSize is passed ByRef, so the API can write the size it actually needs back
             ' into it.
+            If _bufferPointer = IntPtr.Zero Then _bufferPointer = Marshal.AllocHGlobal(_bufferSize)
             Dim errCode = WNetGetUniversalName(strPath, InfoLevel.UniversalNameInfoLevel, _bufferPointer, _bufferSize)
 
             If errCode = 0 Then
@@ -50,6 +51,7 @@ Friend NotInheritable Class NetworkHandling
             CommonFunction.PrintLog(strToPrint, True)
         Finally
             Marshal.FreeHGlobal(_bufferPointer)
+            _bufferPointer = IntPtr.Zero
         End Try
 
         Return info.UniversalName.ToString
