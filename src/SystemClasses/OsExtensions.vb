@@ -690,6 +690,8 @@ Namespace SystemClasses
                             item = item.Replace("(1)", "1")
                         ElseIf item.Contains("(0)") Then
                             item = item.Replace("(0)", "0")
+                        Else
+                            Exit While
                         End If
                     End While
                     If item = "1" Then 'if Condition result is 1 then return false
@@ -1191,7 +1193,7 @@ Namespace SystemClasses
                     Dim buildNumber As String
                     buildNumber = OsBuild.ToString()
                     Dim bd As String
-                    bd = buildNumbergreater.ToString()
+                    bd = buildNumbergreater.ToString(System.Globalization.CultureInfo.InvariantCulture)
                     ' When the lower bound is written with a fractional part, the current build
                     ' also includes its sub-build, e.g. build 19044 with sub-build 1000 becomes
                     ' "19044.1000".
@@ -1199,7 +1201,7 @@ Namespace SystemClasses
                         buildNumber = OsBuild & "." & OsBuildSub
                     End If
                     Dim currentBuildNumber As Double
-                    currentBuildNumber = Double.Parse(buildNumber)
+                    currentBuildNumber = Double.Parse(buildNumber, System.Globalization.CultureInfo.InvariantCulture)
 
                     ' A value of 0 means the bound was not present in its list.
                     If buildNumberexclude <> 0 AndAlso buildNumberless <> 0 Then
@@ -1227,7 +1229,7 @@ Namespace SystemClasses
             Dim buildMatch As Match = Regex.Match(fullText, matchString & "(\d+(\.\d+)?)", RegexOptions.IgnoreCase)
 
             If buildMatch.Success Then
-                Dim buildNumber As Double = Double.Parse(buildMatch.Groups(1).Value)
+                Dim buildNumber As Double = Double.Parse(buildMatch.Groups(1).Value, System.Globalization.CultureInfo.InvariantCulture)
                 Return buildNumber
             Else
                 Return Nothing
