@@ -25,8 +25,10 @@ Friend NotInheritable Class RebootRun
                     reg.DeleteValue(name) 'prevent unwanted triggers for our app when user is logged in
                 End If
             Next
+            Return True
         Catch ex As Exception
             PrintLogError(ex)
+            Return False
         End Try
     End Function
 
@@ -54,13 +56,15 @@ Friend NotInheritable Class RebootRun
                     reg.DeleteValue(name) 'prevent unwanted triggers for our app when user is logged in
                 End If
             Next
+            Return True
         Catch ex As Exception
             PrintLogError(ex)
+            Return False
         End Try
     End Function
 
     ''' <summary>
-    ''' Errors are logged and not rethrown, so the caller's loop carries on.
+    ''' Errors are logged and rethrown, so the caller keeps the source value and its loop ends.
     ''' </summary>
     Private Sub SaveOtherEntry(ByRef name As String, ByRef value As String)
         Dim reg As New Registry(Registry.RegView.ModeSameAsApplication)
@@ -70,10 +74,11 @@ Friend NotInheritable Class RebootRun
             reg.SetValue(name, value)
         Catch ex As Exception
             PrintLogError(ex)
+            Throw
         End Try
     End Sub
     ''' <summary>
-    ''' Errors are logged and not rethrown, so the caller's loop carries on.
+    ''' Errors are logged and rethrown, so the caller keeps the source value and its loop ends.
     ''' </summary>
     Private Sub SaveEntry(ByRef name As String, ByRef value As String)
         Dim reg As New Registry(Registry.RegView.ModeSameAsApplication)
@@ -83,6 +88,7 @@ Friend NotInheritable Class RebootRun
             reg.SetValue(name, value)
         Catch ex As Exception
             PrintLogError(ex)
+            Throw
         End Try
     End Sub
 
