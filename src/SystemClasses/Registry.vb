@@ -199,11 +199,10 @@ Friend NotInheritable Class Registry
 
     ''' <summary>
     ''' The comparison is against the stored mode, which starts as ModeSameAsApplication, the enum's
-    ''' zero value. Passing that value before any other is stored returns early and leaves it
-    ''' unresolved, and Worker then opens the 32-bit view.
+    ''' zero value. Passing that value is always resolved, so it never stays stored unresolved.
     ''' </summary>
     Friend Sub SetRegView(ByVal regView As RegView)
-        If _regMode = regView Then
+        If _regMode = regView AndAlso regView <> RegView.ModeSameAsApplication Then
             Return
         End If
 
@@ -381,14 +380,14 @@ Friend NotInheritable Class Registry
     Private Delegate Function ValueDeleter(ByVal valueName As String) As Boolean
 
     ''' <summary>
-    ''' An exception during deletion is caught, and True is returned in that case too.
+    ''' An exception during deletion is caught, and False is returned in that case.
     ''' </summary>
     Friend Function DeleteValue(ByVal valueName As String) As Boolean
         Try
             Dim result = Worker(DirectCast(AddressOf DeleteValueWorker, ValueDeleter), False, valueName)
             Return Not IsNothing(result)
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 
@@ -486,13 +485,14 @@ Friend NotInheritable Class Registry
 
         Dim result = func.DynamicInvoke(localParameters)
 
-        ' A read that returns any non-Nothing value, including a boxed False or an empty list,
-        ' ends here with no second attempt.
-        If Not IsNothing(result) AndAlso isAccessReadOnly Then
+        ' A read that returns a non-Nothing value ends here with no second attempt, except in
+        ' ModeFirst32Then64 when it is a boxed False or the passed default value.
+        If Not IsNothing(result) AndAlso isAccessReadOnly AndAlso _
+            (_regMode <> RegView.ModeFirst32Then64 OrElse Not IsEmptyRead(result, localParameters)) Then
             Return result
         End If
 
-        ' In this mode a read that got Nothing is retried in the 64-bit view. Every write is
+        ' In this mode a read that got Nothing, False or the default is retried in the 64-bit view. Every write is
         ' repeated in the 64-bit view, and the second result is the one returned.
         If _regMode = RegView.ModeFirst32Then64 Then
             SetOpenMode(isAccessReadOnly, True)
@@ -500,6 +500,13 @@ Friend NotInheritable Class Registry
         End If
 
         Return result
+    End Function
+
+    Private Shared Function IsEmptyRead(ByVal result As Object, ByVal parameters As [Object]()) As Boolean
+        If TypeOf result Is Boolean Then
+            Return Not CBool(result)
+        End If
+        Return parameters.Length = 2 AndAlso Equals(result, parameters(1))
     End Function
 #End Region
 End Class
