@@ -19,11 +19,11 @@ Friend NotInheritable Class RegistryCommon
             If PCommandline.AutoEndReboot Then autoExit = " /AutoEndReboot"
             If PCommandline.AutoBetweenReboot Then autoExit = autoExit & " /AutoBetweenReboot"
             If PCommandline.AutoReboot Then autoExit = autoExit & " /AutoReboot"
-            If PCommandline.SilentMode Then autoExit = autoExit & " /silent=" & PCommandline.RaAutoFullPath
+            If PCommandline.SilentMode Then autoExit = autoExit & " /silent=""" & PCommandline.RaAutoFullPath & """"
 
             ' For example: "<dir>\Setup.exe /wait=0 /RebootMode /AutoReboot
             ' /SetupsIniPath=<path>".
-            value = My.Application.Info.DirectoryPath & "\Setup.exe /wait=0 /RebootMode" & autoExit & " /SetupsIniPath=" & setupsIniPath
+            value = """" & My.Application.Info.DirectoryPath & "\Setup.exe"" /wait=0 /RebootMode" & autoExit & " /SetupsIniPath=""" & setupsIniPath & """"
             reg.SetRegView(False)
             reg.SetRegPath(Registry.KnownRegPath.WindowsRunOnce)
             ' The same value name is written every time, so a second call overwrites the first
