@@ -72,9 +72,13 @@ Public Class TaskScheduler
     ''' process ended, not that the task was created or removed.
     ''' </summary>
     Private Function WaitProcess() As Boolean
-        Do
-            Application.DoEvents()
-        Loop While Not _process.HasExited
+        Try
+            Do
+                Application.DoEvents()
+            Loop While Not _process.HasExited
+        Finally
+            _process.Dispose()
+        End Try
         Return True
     End Function
 End Class
