@@ -91,12 +91,12 @@ Friend NotInheritable Class VersionInfo
     End Function
 
     ''' <summary>
-    ''' ToString gives the multi-line listing of all version fields, not just the version number. An
+    ''' Gives the file version string of the file. An
     ''' empty string means the read failed.
     ''' </summary>
     Public Function GetFileVersion(ByVal fullPath As String) As String
         Try
-            Return FileVersionInfo.GetVersionInfo(fullPath).ToString
+            Return FileVersionInfo.GetVersionInfo(fullPath).FileVersion
         Catch ex As Exception
             PrintLogError(ex)
             Return String.Empty
