@@ -13,11 +13,16 @@ Friend NotInheritable Class WmiHandling
         Try
             ' Backslash and single quote are escaped for the WQL string literal, and a null id
             ' becomes an empty string, so a quote in the id cannot end the literal early.
-            Dim mos = New ManagementObjectSearcher( _
+            Using mos As New ManagementObjectSearcher( _
                 String.Format("SELECT * FROM Win32_QuickFixEngineering WHERE HotFixID = '{0}'", If(hotFixId, String.Empty).Replace("\", "\\").Replace("'", "\'")))
 
-            ' Only whether a first result exists matters. No rows means not installed.
-            IsHotFixInstalled = mos.Get().GetEnumerator().MoveNext()
+                ' Only whether a first result exists matters. No rows means not installed.
+                Using moc As ManagementObjectCollection = mos.Get()
+                    Using en As ManagementObjectCollection.ManagementObjectEnumerator = moc.GetEnumerator()
+                        IsHotFixInstalled = en.MoveNext()
+                    End Using
+                End Using
+            End Using
 
             If IsHotFixInstalled Then
                 PrintLog("Hotfix=" & hotFixId & " is installed.")
