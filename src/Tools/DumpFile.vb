@@ -689,7 +689,7 @@ Friend NotInheritable Class DumpFile
                 ' entries, SaveExeTo and SaveExeLinkToAutoStart. It also skips empty entries.
                 _iniFile.PutString(praefix & SsfProductstartonbeginendSaveexe & counter1 & "\" & ix, CStr(counter2))
                 If Not (counter2 = -1) Then
-                    For counter3 = 0 To item.SaveExe.Count
+                    For counter3 = 0 To item.SaveExe.Count - 1
                         _iniFile.PutString(praefix & SsfProductstartonbeginendSaveexe & counter1 & "\" & ix & "\" & counter3, item.SaveExe.Item(counter3))
                     Next
                 End If
@@ -854,6 +854,7 @@ Friend NotInheritable Class DumpFile
             mainTemplateData.Resources.SetLanguageItem(CommonFunction.GetLanguageKey(RsEnums.LanguageReturnTypes.Iso639))
             mainTemplateData.Setupsini.ReadLanguageSection("")
             mainTemplateData.MainTemplate.RefreshTexts()
+            Return True
         Catch ex As Exception
             CommonFunction.PrintLogError("DumpFile", "ReadLanguage", , ex)
         End Try
