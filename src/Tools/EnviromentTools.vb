@@ -54,8 +54,6 @@ Namespace Tools
                                             setupsIni.Params.ActualLanguageDepent.AppTitle & resourceData.GetResource(Resources.ResourceId.Checkpackageform),
                                             MsgBoxStyle.OkOnly, MessageBoxIcon.None, MsgBoxStyle.OkOnly)
                         Else
-                            MessageFunction.Msg(StaticClasses.CommonFunction.MakeMultipleLine(checkpackagedep), vbOKOnly,
-                                                setupsIni.Params.ActualLanguageDepent.AppTitle & resourceData.GetResource(Resources.ResourceId.Checkpackageform))
                             CustomMessageBox.Show(StaticClasses.CommonFunction.MakeMultipleLine(checkpackagedep),
                                             setupsIni.Params.ActualLanguageDepent.AppTitle & resourceData.GetResource(Resources.ResourceId.Checkpackageform),
                                             MsgBoxStyle.OkOnly, MessageBoxIcon.None, MsgBoxStyle.OkOnly)
