@@ -153,7 +153,7 @@ Namespace Tools
         ''' covers digits and underscore, so "[CD_]" matches.
         ''' </summary>
         Private Shared ReadOnly Regex As _
-            New Regex("(\[[\w0-9]+])(\\?)")
+            New Regex("(\[[\w0-9=]+])(\\?)")
 
         ''' <summary>
         ''' Same shape for percent tokens. Any %NAME% matches, including names not in the list;
