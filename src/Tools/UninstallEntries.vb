@@ -181,6 +181,9 @@ Namespace Tools
                     registry.DeleteValue(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._LongDescriptionD))
                     registry.DeleteValue(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._LongDescriptionE))
                     registry.DeleteValue(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._LongDescriptionJ))
+                    registry.DeleteValue(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._LongDescriptionK))
+                    registry.DeleteValue(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._LongDescriptionP))
+                    registry.DeleteValue(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._LongDescriptionQ))
                     registry.DeleteValue(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._DeinstallIgnoreCommandLine))
                     registry.DeleteValue(productCode & ListRegUninstallEntriesNames(RegUninstallEntriesNames._DeinstallMSIExec))
 
@@ -284,6 +287,8 @@ Namespace Tools
                             'Read Entries
                             splitProdCode = Split(kvP.Key, "_")
                             ssfProduct = New SsfProducts2.SsfProductParams
+                            blnFuncSuccess = False
+                            blnUninstallString = 0
 
                             ' Element 1 is the text between the first and second underscore, e.g.
                             ' "ProdCode_ABC" gives "ABC", so a code holding an underscore is cut
@@ -371,10 +376,10 @@ Namespace Tools
                                             ' and the code gets braces added, e.g.
                                             ' "X=%ProductCode%" becomes "X={code}".
                                             If Not ssfProduct.Uninstall.AddParameter.IndexOf("%ProductCode%", StringComparison.OrdinalIgnoreCase) = -1 Then
-                                                ssfProduct.Uninstall.AddParameter = ssfProduct.Uninstall.AddParameter.Replace("%ProductCode%", "{" & ssfProduct.Uninstall.ProductCodeMsi & "}")
+                                                ssfProduct.Uninstall.AddParameter = Replace(ssfProduct.Uninstall.AddParameter, "%ProductCode%", "{" & ssfProduct.Uninstall.ProductCodeMsi & "}", 1, -1, CompareMethod.Text)
                                                 PrintLog("Uninstall->AddParameter=" & ssfProduct.Uninstall.AddParameter, True)
                                             ElseIf Not ssfProduct.Uninstall.AddParameter.IndexOf("[ProductCode]", StringComparison.OrdinalIgnoreCase) = -1 Then
-                                                ssfProduct.Uninstall.AddParameter = ssfProduct.Uninstall.AddParameter.Replace("[ProductCode]", "{" & ssfProduct.Uninstall.ProductCodeMsi & "}")
+                                                ssfProduct.Uninstall.AddParameter = Replace(ssfProduct.Uninstall.AddParameter, "[ProductCode]", "{" & ssfProduct.Uninstall.ProductCodeMsi & "}", 1, -1, CompareMethod.Text)
                                                 PrintLog("Uninstall->AddParameter=" & ssfProduct.Uninstall.AddParameter, True)
                                             End If
                                         End If
@@ -410,7 +415,7 @@ Namespace Tools
                                                     If blnUninstallString = 1 Then
                                                         ssfProduct.ActualLanguageDepent.SetupFileParameters = quietUninstall.Substring(numSetupCommand + 4).Trim & " " & ssfProduct.Uninstall.AddParameter & """"
                                                     Else
-                                                        ssfProduct.ActualLanguageDepent.SetupFileParameters = quietUninstall.Substring(numSetupCommand + 4 + blnUninstallString).Trim & " " & ssfProduct.Uninstall.AddParameter & """"
+                                                        ssfProduct.ActualLanguageDepent.SetupFileParameters = quietUninstall.Substring(numSetupCommand + 4 + blnUninstallString).Trim & " " & ssfProduct.Uninstall.AddParameter
                                                     End If
                                                 End If
                                             End If
