@@ -30,7 +30,7 @@ Friend NotInheritable Class XmlHandling
             ' fetched.
             _domDocument.XmlResolver = Nothing
 
-            ' TransFormStyleSheet transforms this value as a path, not the loaded DOM. For
+            ' The source as given; TransFormStyleSheet transforms the loaded DOM. For
             ' XmlOxString it holds the XML text itself.
             _sourceXmlPath = source
 
@@ -77,9 +77,11 @@ Friend NotInheritable Class XmlHandling
 
             xslTrans.Load(styleSheetFullpath)
 
-            ' The input is read again from the path given to OpenXml, so changes made to
-            ' _domDocument do not reach the output. Errors are only logged.
-            xslTrans.Transform(_sourceXmlPath, _htmlFullpath)
+            ' The loaded _domDocument is the input, so changes made to it reach the output.
+            ' Errors are only logged.
+            Using writer As XmlWriter = XmlWriter.Create(_htmlFullpath, xslTrans.OutputSettings)
+                xslTrans.Transform(_domDocument, writer)
+            End Using
 
         Catch ex As Exception
             Staticclasses.CommonFunction.PrintLogError(ex, "")
