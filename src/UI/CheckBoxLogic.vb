@@ -556,10 +556,12 @@ Friend Class CheckBoxLogic
                             UnCheckModus()
                         End If
 
-                        ' Scans all products after every single dependency, so locks held by
-                        ' products that were just deselected are released before the next
-                        ' dependency is handled.
-                        CheckForLockedCheckboxApp()
+                        ' Outside count-only mode, scans all products after every single
+                        ' dependency, so locks held by products that were just deselected are
+                        ' released before the next dependency is handled.
+                        If Not _countOnly Then
+                            CheckForLockedCheckboxApp()
+                        End If
                     Else
                         ' Reached only when one of the two rules failed. A failed NoAction check
                         ' fails again here. In practice this branch greys the dependency only when
@@ -1379,12 +1381,10 @@ Friend Class CheckBoxLogic
                                         End If
 
                                     Case RsEnums.DependencyType.SetReset
-                                        ' A dependency that is already plainly Checked, for
-                                        ' example by the user, is neither changed nor counted.
-                                        ' GreyChecked does not count as Checked, so each pass that
-                                        ' finds the dependency GreyChecked raises the shared
-                                        ' counts again.
-                                        If dependItem.CheckBox <> RsEnums.CheckBoxStatus.Checked Then
+                                        ' A dependency that is already Checked or GreyChecked, for
+                                        ' example by the user or an earlier pass, is neither
+                                        ' changed nor counted.
+                                        If dependItem.CheckBox <> RsEnums.CheckBoxStatus.Checked AndAlso dependItem.CheckBox <> RsEnums.CheckBoxStatus.GreyChecked Then
                                             If Not _countOnly Then
                                                 ' A grey-checked owner passes its grey state on to
                                                 ' the dependency.
