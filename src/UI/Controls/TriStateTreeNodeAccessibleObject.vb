@@ -35,7 +35,7 @@ Public Class TriStateTreeNodeAccessibleObject
             Dim currentState As CheckBoxState = treeViewRoot.GetTreeNodeState(node)
 
             ' Should stay in step with DoDefaultAction. GrayChecked, GrayUnchecked and
-            ' Indeterminate fall through to "Check", while DoDefaultAction only selects those
+            ' Indeterminate fall through to "Select", since DoDefaultAction only selects those
             ' nodes.
             If currentState = CheckBoxState.None AndAlso node.IsExpanded Then
                 Return "Collapse"
@@ -43,8 +43,10 @@ Public Class TriStateTreeNodeAccessibleObject
                 Return "Expand"
             ElseIf currentState = CheckBoxState.Checked Then
                 Return "Uncheck"
-            Else
+            ElseIf currentState = CheckBoxState.Unchecked Then
                 Return "Check"
+            Else
+                Return "Select"
             End If
         End Get
     End Property
