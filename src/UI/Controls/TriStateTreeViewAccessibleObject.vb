@@ -18,7 +18,7 @@ Public Class TriStateTreeViewAccessibleObject
             Return Me.TriStateTreeView.AccessibleName
         End Get
         Set(ByVal value As String)
-            Me.TriStateTreeView.Name = value
+            Me.TriStateTreeView.AccessibleName = value
         End Set
     End Property
 
