@@ -175,7 +175,7 @@ Namespace UI.DialogBL
                                     _lastVisibleProduct.DuringInstall.IconInstall = RsEnums.CheckBoxIcons.Ok
                                 End If
                         End Select
-                        For startOnEndCounter = 0 To _optionFileProduct.StartOnEndProgramCount()
+                        For startOnEndCounter = 0 To _optionFileProduct.StartOnEndProgramCount() - 1
                             If Not String.IsNullOrEmpty(_optionFileProduct.StartOnEndProgram(startOnEndCounter)) Then
                                 productCode = _actualSSFCode
                                 isNotAllowed = False
@@ -231,10 +231,8 @@ Namespace UI.DialogBL
                                     End If
                                 End If
                             End If
-                            ' The counter is also advanced here, on top of the For step, so each
-                            ' pass moves two entries on. The upper bound includes
-                            ' StartOnEndProgramCount() itself.
-                            startOnEndCounter += 1
+                            ' Each pass moves one entry on. The upper bound stops one below
+                            ' StartOnEndProgramCount().
                         Next
                         LookForSeconXmlFilesInOpResults()
                     End If
@@ -282,11 +280,14 @@ Namespace UI.DialogBL
                     Return True
                 End If
                 position = _runningSetupFileName.IndexOf(".exe", StringComparison.OrdinalIgnoreCase)
+                If position = -1 Then
+                    ' Without ".exe" the whole name, without surrounding quotes, is tested.
+                    fileName = _runningSetupFileName.Trim(""""c)
                 ' This handles a quoted setup path. For "C:\S\setup.exe" /q, ".exe" is found at
                 ' position 11 and the quote at 15. The leading quote is dropped, and Substring(0,
                 ' 14) gives C:\S\setup.exe. That is position + 3, because removing the quote
                 ' shifts every index by one.
-                If _runningSetupFileName.Length - 1 >= position + 4 AndAlso String.Equals(_runningSetupFileName.Substring(position + 4, 1), """", StringComparison.OrdinalIgnoreCase) Then
+                ElseIf _runningSetupFileName.Length - 1 >= position + 4 AndAlso String.Equals(_runningSetupFileName.Substring(position + 4, 1), """", StringComparison.OrdinalIgnoreCase) Then
                     fileNameWithoutQuote = _runningSetupFileName.Substring(0, _runningSetupFileName.Length - 1)
                     If _runningSetupFileName.StartsWith("""") Then
                         fileNameWithoutQuote = _runningSetupFileName.Substring(1)
