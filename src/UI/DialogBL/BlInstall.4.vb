@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class BlInstall
             If Not String.IsNullOrEmpty(pathWithParameter) Then
                 Dim exePosition As Integer
                 Dim extensionLength As Short = 4
-                exePosition = pathWithParameter.Trim().IndexOf(".exe", StringComparison.OrdinalIgnoreCase)
+                exePosition = pathWithParameter.IndexOf(".exe", StringComparison.OrdinalIgnoreCase)
                 If exePosition > -1 Then
                     ' Example: "C:\s.exe /q" gives exePosition 4, fileFullPath "C:\s.exe" and
                     ' fileParam " /q" with its leading space. For """C:\s.exe"" /q" the closing
