@@ -263,9 +263,9 @@ Partial Friend NotInheritable Class BlInstall
                 pos = uninstallRegString.IndexOf(" -f", StringComparison.OrdinalIgnoreCase)
 
                 If pos > -1 Then
-                  ' The space before -f is dropped and "-a -y " takes its place. For example, " -f
-                  ' abc" (pos 0) becomes "-a -y -f abc".
-                  uninstallRegString = uninstallRegString.Substring(0, pos) & "-a -y " & uninstallRegString.Substring(pos + 1)
+                  ' "-a -y " is inserted before -f. The space before -f is kept only when other
+                  ' arguments precede it. For example, " -f abc" (pos 0) becomes "-a -y -f abc".
+                  uninstallRegString = uninstallRegString.Substring(0, pos) & If(pos > 0, " ", "") & "-a -y " & uninstallRegString.Substring(pos + 1)
                 Else
                   ' MsiExec arguments are replaced outright by the SSF command line. Other
                   ' executables get it appended with no separator added.
