@@ -44,7 +44,7 @@ Namespace UI.DialogBL
         Private _ssfProducts As SsfProducts2
 
         ''' <summary>
-        ''' Reflects the last SetContinueButton run, and that run happens only on checkbox clicks.
+        ''' Reflects the last SetContinueButton run, which happens on the first page setup and on checkbox clicks.
         ''' </summary>
         Public ReadOnly Property EnableButtonContinue() As Boolean
             Get
@@ -133,6 +133,7 @@ Namespace UI.DialogBL
                     Call IniCheckStatus()
                     Call IniDefaultLanguage()
                     Call IniMustLanguage()
+                    Call SetContinueButton()
 
                     Call PrintLog("  DialogInstallLanguage.ToggleChsTwLanguage=" & _setupsIni.Params.DialogInstallLanguage.ToggleChsTwLanguage, True)
                     ' Set only after every step ran. An exception caught below leaves it False, so
@@ -172,6 +173,7 @@ Namespace UI.DialogBL
                 _dialogWordpadWait.Resources = _resources
                 _dialogWordpadWait.DocumentFullpath = documentFullpath
                 _dialogWordpadWait.ShowDialog()
+                _dialogWordpadWait.Dispose()
             Catch ex As Exception
                 Call PrintLogError(ex, "")
             End Try
