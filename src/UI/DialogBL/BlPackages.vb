@@ -49,12 +49,18 @@ Namespace UI.DialogBL
             Try
                 Dim isUserPackageSelected As Boolean
                 Dim isOtherPackageSelected As Boolean
-                ' isOtherPackageSelected is set only when USERDEF exists and is unselected. So the
-                ' user-only branch runs exactly when USERDEF is present and selected, and other
-                ' packages are not looked at.
+                ' isOtherPackageSelected is set when USERDEF exists and is unselected, or when any
+                ' other package is selected alongside it. So the user-only branch runs exactly when
+                ' USERDEF is present and selected and no other package is selected.
                 If _ssfPackages.ListSsfParams.ContainsKey("USERDEF") Then
                     If _ssfPackages.ListSsfParams("USERDEF").Selected Then
                         isUserPackageSelected = True
+                        For Each key As String In _ssfPackages.ListSsfParams.Keys
+                            If key <> "USERDEF" AndAlso _ssfPackages.ListSsfParams(key).Selected Then
+                                isOtherPackageSelected = True
+                                Exit For
+                            End If
+                        Next
                     Else
                         isOtherPackageSelected = True
                     End If
