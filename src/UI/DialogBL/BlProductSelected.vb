@@ -236,10 +236,11 @@ Friend Class BlProductSelected
                             If bResult Then
                                 Dim tiemItem As New StringItem
                                 tiemItem.Value = Me._ssfProducts.ListSsfParams(ssfSoftWareUnit).ArrangementStructur
-                                ' A second unit matching the same position makes Add throw. The
-                                ' catch below logs it, and the order keeps only the entries added
-                                ' before.
-                                Me._listProductOrder.Add(counterInsertValue, tiemItem)
+                                ' A second unit matching the same position carries the same
+                                ' arrangement structure and is not added again.
+                                If Not Me._listProductOrder.ContainsKey(counterInsertValue) Then
+                                    Me._listProductOrder.Add(counterInsertValue, tiemItem)
+                                End If
                                 Exit For 'exit loop if found!
                             End If
                         Next
