@@ -44,6 +44,7 @@ Namespace UI.DialogBL
 		Private WithEvents _dcProducts As DcProducts
 		Private _resources As Resources
 		Private _mainTemplateData As MainTemplateData
+		Private _labelDestinationHeight As Integer = 0
 
 #End Region
 
@@ -334,7 +335,7 @@ Namespace UI.DialogBL
 			Dim ssfProductParams As SsfProducts2.SsfProductParams
 			Try
 				If selectedNode.Tag IsNot Nothing Then
-					_actualSsfCode = DirectCast(_triStateTreeView.SelectedNode.Tag, SsfProducts2.SsfProductParams).Unit.SsfCode
+					_actualSsfCode = DirectCast(selectedNode.Tag, SsfProducts2.SsfProductParams).Unit.SsfCode
 					If PublicInstances.PCommandline.LogCheckBoxStatus Then
 						CommonFunction.PrintLogHeader("Class 'BlProducts' Function 'TriStateTreeView1ChangeStatus' is executed.", False)
 						CommonFunction.PrintLog("If intStatus = CheckBoxState.Checked Then", True)
@@ -715,7 +716,7 @@ Namespace UI.DialogBL
 										End If
 									End If
 									If String.IsNullOrEmpty(currentTermMessage) = False Then
-										If String.IsNullOrEmpty(ss.TermMessage) Then
+										If String.IsNullOrEmpty(ss.TermMessage) OrElse currentTermMessage.IndexOf(ss.TermMessage, StringComparison.OrdinalIgnoreCase) <> -1 Then
 											ss.TermMessage = currentTermMessage
 										Else
 											ss.TermMessage += Environment.NewLine & currentTermMessage
@@ -898,7 +899,8 @@ Namespace UI.DialogBL
 					_dcProducts.LabelRequired.Visible = False
 					_dcProducts.LabelRequiredCount.Visible = False
 					_dcProducts.LabelDestinationPath.Visible = False
-					_dcProducts.LabelDestination.Height *= 3
+					If _labelDestinationHeight = 0 Then _labelDestinationHeight = _dcProducts.LabelDestination.Height
+					_dcProducts.LabelDestination.Height = _labelDestinationHeight * 3
 				ElseIf PublicVariable.PInstallType = RsEnums.InstallType.OnlyUpdate Then
 					_dcProducts.ButtonBrowseDir.Visible = False
 					_dcProducts.LabelDestination.Visible = False
@@ -1035,10 +1037,12 @@ Namespace UI.DialogBL
 								' The folder level count comes from the last folder entry, while
 								' the node names come from the product's own path segments.
 								subStringsProduct = rootPath.Split(New Char() {CChar("\")}, StringSplitOptions.RemoveEmptyEntries)
-								For subLastLevel = 0 To (subStringsProduct.Length - 1) Step 1
+								For subLastLevel = 0 To (Math.Min(subStringsProduct.Length, subLastProduct) - 1) Step 1
 									If Not String.IsNullOrEmpty(subStringsLevel(subLastLevel)) Then
-										If _triStateTreeView.Nodes.ContainsKey(subStringsLevel(subLastLevel)) Then
+										If tnRoot Is Nothing AndAlso _triStateTreeView.Nodes.ContainsKey(subStringsLevel(subLastLevel)) Then
 											tnRoot = _triStateTreeView.Nodes(subStringsLevel(subLastLevel))
+										ElseIf tnRoot IsNot Nothing AndAlso tnRoot.Nodes.ContainsKey(subStringsLevel(subLastLevel)) Then
+											tnRoot = tnRoot.Nodes(subStringsLevel(subLastLevel))
 										Else
 											If tnRoot Is Nothing Then
 												tnRoot = _triStateTreeView.Nodes.Add(subStringsLevel(subLastLevel), subStringsLevel(subLastLevel), TVImageIndex.Folder, TVImageIndex.Folder)
@@ -1075,7 +1079,7 @@ Namespace UI.DialogBL
 										End If
 									End If
 									If String.IsNullOrEmpty(currentTermMessage) = False Then
-										If String.IsNullOrEmpty(ssfProductParams.TermMessage) Then
+										If String.IsNullOrEmpty(ssfProductParams.TermMessage) OrElse currentTermMessage.IndexOf(ssfProductParams.TermMessage, StringComparison.OrdinalIgnoreCase) <> -1 Then
 											ssfProductParams.TermMessage = currentTermMessage
 										Else
 											ssfProductParams.TermMessage += Environment.NewLine & currentTermMessage
