@@ -96,10 +96,11 @@ Friend NotInheritable Class BlReadMe
 
             If IO.File.Exists(readmAFullpath) Then
                 PublicVariable.PWordpadFile = CommonFunction.GetReadMeFileName(readmAFullpath)
-                Dim dialogWordpadWait As New DialogWordpadWait
-                dialogWordpadWait.Resources = Me._resources
-                dialogWordpadWait.DocumentFullpath = readmAFullpath
-                dialogWordpadWait.ShowDialog()
+                Using dialogWordpadWait As New DialogWordpadWait
+                    dialogWordpadWait.Resources = Me._resources
+                    dialogWordpadWait.DocumentFullpath = readmAFullpath
+                    dialogWordpadWait.ShowDialog()
+                End Using
             ElseIf IO.Directory.Exists(readmAFullpath) Then
                 Process.Start(readmAFullpath)
             End If
