@@ -93,6 +93,7 @@ Namespace UI.DialogBL
                     ' in one, e.g. "D:\Out\" + "notice.rtf" gives "D:\Out\notice.rtf". A null or
                     ' empty path copies nothing.
                     StaticClasses.PublicInstances.PFileDisk.CopyFile(_rtfFullpath, newDestinationPath + Path.GetFileName(_rtfFullpath))
+                    ButtonBrowseDirClickAfter = True
                 End If
             Catch ex As Exception
                 StaticClasses.CommonFunction.PrintLogError(ex, "")
