@@ -460,6 +460,7 @@ Namespace UI.DialogBL
                     ' assignment.
                     If Not String.IsNullOrEmpty(path) AndAlso path.EndsWith("\", StringComparison.OrdinalIgnoreCase) Then Continue For
 
+                    If dir.Length = 0 Then Continue For
                     count = dir.Length - 1
                     ' Only the last segment is upper-cased for the key lookup; e.g. "Tools\Editor"
                     ' looks up "EDITOR".
