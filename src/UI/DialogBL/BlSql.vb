@@ -160,9 +160,9 @@ Namespace UI.DialogBL
                         End If
                     Next
 
-                    ' If the default is not 64-bit, the last 64-bit instance in list order wins,
-                    ' because the loop never exits early. For the order A, B, C where B and C are
-                    ' 64-bit, C is chosen. If none is 64-bit, the default stays selected.
+                    ' If the default is not 64-bit, the first 64-bit instance in list order wins.
+                    ' For the order A, B, C where B and C are
+                    ' 64-bit, B is chosen. If none is 64-bit, the default stays selected.
                     If Not is64Bit Then
                         For Each instanzSearchName As String In _mainTemplateData.Setupsini2.Params.ListSqlInstanceOrder
                             If PSqlDialogInfos.ListInstanzNames.ContainsKey(instanzSearchName) Then
@@ -170,6 +170,7 @@ Namespace UI.DialogBL
                                 If sqlInstance.Sql64Bit Then
                                     selectInstanceName = instanzSearchName
                                     is64Bit = sqlInstance.Sql64Bit
+                                    Exit For
                                 End If
 
                             End If
