@@ -95,6 +95,7 @@ Namespace UI.DialogBL
                             Not PublicVariable.PIsShowTermInstallation Then
 
                             _text = PublicVariable.PTermText
+                            _ucTermInstallation.InformationText.Text = _text
 
                         Else
                             CreateText()
