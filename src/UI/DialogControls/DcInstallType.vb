@@ -126,7 +126,9 @@ Public Class DcInstallType
     End Function
 
     Private Sub optNewInstall_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optNewInstall.CheckedChanged
-        _bl.OptionNewInstallClick()
+        If CType(eventSender, RadioButton).Checked Then
+            _bl.OptionNewInstallClick()
+        End If
     End Sub
 
     ''' <summary>
