@@ -65,6 +65,7 @@ Public Class DcProducts
             Return bResult
         Catch ex As Exception
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            StaticClasses.CommonFunction.PrintLogError(ex, "")
         End Try
         Return False
     End Function
