@@ -44,6 +44,7 @@ Namespace UI.DialogControls
         Public Function Initialize(ByRef mainTemplateData As Siemens.Automation.Setup.RaSetup.Main.MainTemplateData) As Boolean
             _resources = mainTemplateData.Resources
             SetTexts()
+            Return True
         End Function
 
         ''' <summary>
