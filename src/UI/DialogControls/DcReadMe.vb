@@ -89,12 +89,15 @@ Public Class DcReadMe
     End Property
 
     ''' <summary>
-    ''' The ids are copied into the event args. A handler that assigns e.intTitle or
-    ''' e.intDescription does not change the caller's variables, despite ByRef.
+    ''' The ids are copied into the event args. Values a handler assigns to e.intTitle or
+    ''' e.intDescription are copied back to the caller's variables.
     ''' </summary>
     Public Sub GetDialogTitle(ByRef titleId As IniFiles.Resources.ResourceId, ByRef descriptionId As IniFiles.Resources.ResourceId)
 
-        RaiseEvent DialogTitle(Me, New DialogTitleEventArgs(titleId, descriptionId))
+        Dim e As New DialogTitleEventArgs(titleId, descriptionId)
+        RaiseEvent DialogTitle(Me, e)
+        titleId = e.intTitle
+        descriptionId = e.intDescription
     End Sub
     Public Function Initialize(ByRef mainTemplateData As Main.MainTemplateData) As Boolean
         _bl.Initialize(Me, mainTemplateData)
