@@ -155,49 +155,57 @@ Public Class DcSetupLanguage
     '================================================================================
     Private Sub _optLanguage_0_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_0.CheckedChanged
 
-        ' CheckedChanged also fires when this button loses its check, and Checked is not tested
-        ' here. One switch therefore reports both the old and the new language. The event passes
-        ' Nothing as its arguments.
+        ' CheckedChanged also fires when this button loses its check, so only the checked button
+        ' reports its language. The event passes Nothing as its arguments.
+        If Not Me._optLanguage_0.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.German)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
     Private Sub _optLanguage_1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_1.CheckedChanged
 
+        If Not Me._optLanguage_1.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.English)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
     Private Sub _optLanguage_2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_2.CheckedChanged
 
+        If Not Me._optLanguage_2.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.French)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
     Private Sub _optLanguage_3_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_3.CheckedChanged
 
+        If Not Me._optLanguage_3.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.Spanish)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
     Private Sub _optLanguage_4_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_4.CheckedChanged
 
+        If Not Me._optLanguage_4.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.Italian)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
     Private Sub _optLanguage_5_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_5.CheckedChanged
 
+        If Not Me._optLanguage_5.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.Japanese)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
     Private Sub _optLanguage_6_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_6.CheckedChanged
 
+        If Not Me._optLanguage_6.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.Chinese)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
     Private Sub _optLanguage_7_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_7.CheckedChanged
 
+        If Not Me._optLanguage_7.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.Korean)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
     Private Sub _optLanguage_8_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _optLanguage_8.CheckedChanged
 
+        If Not Me._optLanguage_8.Checked Then Return
         Me._bl.LanguageOptionClick(LanguageAvailableId.Taiwanese)
         RaiseEvent ChangeSetupLanguage(Me, Nothing)
     End Sub
