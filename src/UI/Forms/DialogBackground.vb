@@ -78,6 +78,7 @@ Partial Friend Class DialogBackground
                 LoadPictures()
                 SetTexts()
             End If
+            Return True
         Catch exception As Exception
             CommonFunction.PrintLogError(exception, "")
         End Try
