@@ -62,6 +62,9 @@ Namespace UI.Forms
 
 				'Show the Welcome Screen for 3 seconds
 				SetTimer(3)
+				Dim welcomeImage As Image = Image1.Image
+				Image1.Image = Nothing
+				If welcomeImage IsNot Nothing Then welcomeImage.Dispose()
 				Close()
 			End If
 		End Sub
@@ -73,8 +76,8 @@ Namespace UI.Forms
 		Private Sub SetTimer(ByVal welcomeTimeOut As Integer)
 			Try
 				' use a while loop to trap it for a few seconds
-				Dim startTime As Integer = CInt(DateAndTime.Timer)
-				While DateAndTime.Timer < startTime + welcomeTimeOut
+				Dim startTime As DateTime = DateTime.UtcNow
+				While (DateTime.UtcNow - startTime).TotalSeconds < welcomeTimeOut
 					Application.DoEvents()
 				End While
 			Catch ex As Exception
