@@ -252,8 +252,9 @@ unsigned short GetSystemDefaultUILanguage(void) { return (unsigned short)process
 #define LOCALE_SISO3166CTRYNAME 0x5A
 
 /* Returns the characters written including the NUL (the size needed when cch is 0), 0 when the
- * locale or the item is not known here. */
-int GetLocaleInfoA(unsigned lcid, unsigned type, char *data, int cch)
+ * locale or the item is not known here. Mono hands the VB string buffer over as UTF-8 also to this
+ * W entry point. */
+int GetLocaleInfoW(unsigned lcid, unsigned type, char *data, int cch)
 {
     const char *v = NULL;
     size_t i, n;

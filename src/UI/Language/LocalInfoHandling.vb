@@ -97,15 +97,15 @@ Namespace UI.Language
         End Function
 
         ''' <summary>
-        ''' The False branch gives the culture's native display name, which includes the language,
-        ''' e.g. "Deutsch (Deutschland)".
+        ''' The False branch gives the native name of the installed UI culture's country,
+        ''' e.g. "Deutschland".
         ''' </summary>
         Public Function GetLocaleCountryName(Optional ByRef isUserLcid As Boolean = False) As String
             Try
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID, LocaleScountry)
                 Else
-                    Return CultureInfo.InstalledUICulture.NativeName.ToString
+                    Return New RegionInfo(CultureInfo.InstalledUICulture.Name).NativeName
                 End If
             Catch ex As Exception
                 StaticClasses.CommonFunction.PrintLogError(ex, "")
@@ -118,7 +118,7 @@ Namespace UI.Language
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID, LocaleSengcountry)
                 Else
-                    Return CultureInfo.InstalledUICulture.EnglishName.ToString
+                    Return New RegionInfo(CultureInfo.InstalledUICulture.Name).EnglishName
                 End If
             Catch ex As Exception
                 StaticClasses.CommonFunction.PrintLogError(ex, "")
@@ -131,7 +131,7 @@ Namespace UI.Language
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID, LocaleSenglanguage)
                 Else
-                    Return CultureInfo.InstalledUICulture.DisplayName.ToString
+                    Return CultureInfo.GetCultureInfo(CultureInfo.InstalledUICulture.TwoLetterISOLanguageName).EnglishName
                 End If
             Catch ex As Exception
                 StaticClasses.CommonFunction.PrintLogError(ex, "")
@@ -184,7 +184,7 @@ Namespace UI.Language
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID, LocaleSabbrevlangname)
                 Else
-                    Return CultureInfo.InstalledUICulture.CultureTypes.ToString
+                    Return CultureInfo.InstalledUICulture.ThreeLetterWindowsLanguageName
                 End If
             Catch ex As Exception
                 StaticClasses.CommonFunction.PrintLogError(ex, "")
@@ -241,7 +241,7 @@ Namespace UI.Language
         End Function
 
         ''' <seealso cref="GetLocaleInfo">GetLocaleInfo</seealso>
-        Private Declare Ansi Function GetLocaleInfo Lib "kernel32" Alias "GetLocaleInfoA" (ByVal locale As Integer, _
+        Private Declare Unicode Function GetLocaleInfo Lib "kernel32" Alias "GetLocaleInfoW" (ByVal locale As Integer, _
                                                                                         ByVal lcType As Integer, _
                                                                                         ByVal lpLcData As String, _
                                                                                         ByVal cchData As Integer) As Integer
