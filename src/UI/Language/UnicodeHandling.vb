@@ -22,12 +22,13 @@ Namespace UI.Language
 
 
         Public Sub UnicodeFile_Write(ByVal fileName As String, ByVal text As String, Optional ByVal isInsertedBom As Boolean = False)
+            Dim fileNum As Integer
             Try
                 ' Binary mode does not truncate, so the old file is deleted first; otherwise the
                 ' tail of a longer old file would remain.
                 KillFile(fileName)
 
-                Dim fileNum = FreeFile()
+                fileNum = FreeFile()
                 FileOpen(fileNum, fileName, OpenMode.Binary, OpenAccess.Write)
 
                 Dim pBytes() As Byte
@@ -52,6 +53,7 @@ Namespace UI.Language
 
             Catch ex As Exception
                 PrintLogError(ex, "")
+                If fileNum <> 0 Then FileClose(fileNum)
             End Try
         End Sub
 
