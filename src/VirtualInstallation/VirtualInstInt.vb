@@ -233,7 +233,7 @@ Public Class VirtualInstIni
             _begade.ProdCode = item
             _begade.Duration = _iniFile.GetString("Duration", _defaultDuration, False)
             _begade.ExitCode = _iniFile.GetString("ExitCode", _defaultExitCode, False)
-            _begade.OpFileReturn = homePath & _iniFile.GetString("OPFileReturn", _defaultOpFileReturn, False)
+            _begade.OpFileReturn = homePath & _iniFile.GetString("OPFileReturn", Mid(_defaultOpFileReturn, Len(homePath) + 1), False)
             _begade.InstalledTechVersion = _iniFile.GetString("InstalledTechVersion", "", False)
             _begade.InstalledMsiProductCode = _iniFile.GetString("InstalledMsiProductCode", "", False)
             ' A code listed twice, even in another letter case, makes Add throw and ends the read.
@@ -257,9 +257,9 @@ Public Class VirtualInstIni
             _begade = New VirtualInstIniComponentItem
 
             _begade.ProdCode = item
-            _begade.Duration = _iniFile.GetString("Duration", _defaultDuration, False)
-            _begade.ExitCode = _iniFile.GetString("ExitCode", _defaultExitCode, False)
-            _begade.RegFileReturn = homePath & _iniFile.GetString("RegFileReturn", _defaultOpFileReturn, False)
+            _begade.Duration = _iniFile.GetString("Duration", _defaultDurationComponent, False)
+            _begade.ExitCode = _iniFile.GetString("ExitCode", _defaultExitCodeComponent, False)
+            _begade.RegFileReturn = homePath & _iniFile.GetString("RegFileReturn", Mid(_defaultRegFileReturn, Len(homePath) + 1), False)
             _begade.InstalledTechVersion = _iniFile.GetString("InstalledTechVersion", "", False)
             _begade.InstalledMsiProductCode = _iniFile.GetString("InstalledMsiProductCode", "", False)
             ' As with products, a repeated component code throws here.
