@@ -146,6 +146,7 @@ Public Class uscTermAssistant
 
             ' Returns the panel to builder mode with the tab control disabled.
             DisableAssistantControls(True)
+            Return True
         Catch ex As Exception
             StaticClasses.CommonFunction.PrintLogError(ex, "")
         End Try
@@ -775,7 +776,7 @@ Public Class uscTermAssistant
             If Me.CanAddOROperator Then
                 ' OR always goes on the last item, the one CanAddOROperator checked.
                 Me._actualTermStructurList(Me._actualTermStructurList.Count - 1).OROperator = True
-                Me.ListBoxTermStructur.Items(Me.ListBoxTermStructur.SelectedIndex) = Me.ListBoxTermStructur.Items(Me.ListBoxTermStructur.SelectedIndex).ToString & " OR"
+                Me.ListBoxTermStructur.Items(Me.ListBoxTermStructur.Items.Count - 1) = Me.ListBoxTermStructur.Items(Me.ListBoxTermStructur.Items.Count - 1).ToString & " OR"
                 Me.CanButtonsEnable()
             Else
                 MsgBox("You can't add an OR operator!", MsgBoxStyle.Information, "RS Editor")
@@ -806,7 +807,7 @@ Public Class uscTermAssistant
         Try
             If Me.CanAddWarning Then
                 Me._actualTermStructurList(Me._actualTermStructurList.Count - 1).IsWarning = True
-                Me.ListBoxTermStructur.Items(Me.ListBoxTermStructur.SelectedIndex) = "WARNING " & Me.ListBoxTermStructur.Items(Me.ListBoxTermStructur.SelectedIndex).ToString
+                Me.ListBoxTermStructur.Items(Me.ListBoxTermStructur.Items.Count - 1) = "WARNING " & Me.ListBoxTermStructur.Items(Me.ListBoxTermStructur.Items.Count - 1).ToString
                 Me.CanButtonsEnable()
             Else
                 MsgBox("You can't add warning to the term!", MsgBoxStyle.Information, "RS Editor")
@@ -915,16 +916,22 @@ Public Class uscTermAssistant
             If TabControlTerm.SelectedIndex = e.Index Then
                 br = New SolidBrush(Color.White)
                 g.FillRectangle(br, e.Bounds)
+                br.Dispose()
                 br = New SolidBrush(tp.ForeColor)
                 g.DrawString(s, TabControlTerm.Font, br, r, sf)
+                br.Dispose()
             Else
                 br = New SolidBrush(tp.BackColor)
                 g.FillRectangle(br, e.Bounds)
+                br.Dispose()
                 br = New SolidBrush(Color.Black)
                 g.DrawString(s, TabControlTerm.Font, br, r, sf)
+                br.Dispose()
             End If
         Catch ex As Exception
             StaticClasses.CommonFunction.PrintLogError(ex, "")
+        Finally
+            sf.Dispose()
         End Try
     End Sub
 
