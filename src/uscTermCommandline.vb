@@ -57,13 +57,14 @@ Public Class uscTermCommandline
         Try
             If Not String.IsNullOrEmpty(value) Then
                 ' RemoveEmptyEntries drops empty pieces, so an empty command name shifts "EXIST"
-                ' into index 1 and index 2 then throws, which the catch turns into False.
+                ' into index 1 and leaves fewer than three parts, which returns False.
                 terms = value.Split(New String() {"]-["}, StringSplitOptions.RemoveEmptyEntries)
+                If terms.Length < 3 OrElse terms(0).ToUpper() <> "COMMANDLINE" Then Return False
                 termDetail = terms(1)
                 If Not String.IsNullOrEmpty(termDetail) Then
                     Me.TextBoxCommandName.Text = terms(1)
-                    ' TextBoxCommandName is already overwritten when a missing third part throws
-                    ' here. ToUpper lets both "Exist" and "EXIST" match; any unknown value
+                    ' A missing third part is rejected before this point. ToUpper lets both
+                    ' "Exist" and "EXIST" match; any unknown value
                     ' unchecks, like NOTEXIST.
                     Select Case terms(2).ToUpper()
                         Case "EXIST"
