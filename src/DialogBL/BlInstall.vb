@@ -1263,7 +1263,7 @@ Err_Renamed:
                             ' is not added when a bundle product has the same file and parameters,
                             ' or when an entry of the product's or Setups.ini's deny list occurs
                             ' in its name.
-                            For i = 0 To _optionFileProduct.StartOnEndProgramCount()
+                            For i = 0 To _optionFileProduct.StartOnEndProgramCount() - 1
                                 'only acceptable Files 
                                 If Not String.IsNullOrEmpty(_optionFileProduct.StartOnEndProgram(i)) Then
                                     setupProductCode = _actualProductCode
@@ -1380,7 +1380,10 @@ Err_Renamed:
                 ' the length shrinks by one to match.
                 index = _runningSetupFileName.IndexOf(".exe", StringComparison.OrdinalIgnoreCase)
 
-                If _runningSetupFileName.Length - 1 >= (index + 4) AndAlso _
+                If index = -1 Then
+                    ' Without ".exe" the whole name, without surrounding quotes, is tested.
+                    runningSetupFile = _runningSetupFileName.Trim(""""c)
+                ElseIf _runningSetupFileName.Length - 1 >= (index + 4) AndAlso _
                     String.Equals(_runningSetupFileName.Substring(index + 4, 1), """", StringComparison.OrdinalIgnoreCase) Then
                     runningSetupCmdLine = _runningSetupFileName.Substring(0, _runningSetupFileName.Length - 1)
                     If _runningSetupFileName.StartsWith("""") Then
@@ -1973,7 +1976,7 @@ Err_Renamed:
             Try
                 If Not String.IsNullOrEmpty(pathWithParameter) Then
                     Dim firstInt As Int16 = 4
-                    Dim index As Integer = pathWithParameter.Trim.IndexOf(".exe", StringComparison.OrdinalIgnoreCase)
+                    Dim index As Integer = pathWithParameter.IndexOf(".exe", StringComparison.OrdinalIgnoreCase)
                     If Not index <= -1 Then
                         fileFullPath = pathWithParameter.Substring(0, index + 4)
                         If fileFullPath.StartsWith("""", StringComparison.OrdinalIgnoreCase) Then
@@ -2704,7 +2707,7 @@ Err_Renamed:
                                 If Not _ssfProductActual.DeinstallParam = "/OR" Then
                                     curPos = uninstallParameter.IndexOf(" -f", StringComparison.OrdinalIgnoreCase)
                                     If curPos > -1 Then
-                                        uninstallParameter = uninstallParameter.Substring(0, curPos) & "-a -y " & uninstallParameter.Substring(curPos + 1)
+                                        uninstallParameter = uninstallParameter.Substring(0, curPos) & If(curPos > 0, " ", "") & "-a -y " & uninstallParameter.Substring(curPos + 1)
                                     Else
                                         curPos = uninstallFile.IndexOf("MsiExec.exe", StringComparison.OrdinalIgnoreCase)
                                         If curPos > -1 Then
