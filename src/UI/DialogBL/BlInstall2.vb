@@ -351,6 +351,7 @@ Partial Friend NotInheritable Class BlInstall
 
                     _actualSSFCode = _ssfMain.ActionList(RunningSetupIndex)
                     _ssfProductActual = _ssfProducts.ListSsfParams.Item(_actualSSFCode)
+                    _process = Nothing
                     _mainTemplateData.ActualInstallSsfProduct = _ssfProductActual
                     Placeholder2.ActualSsfProduct = _ssfProductActual
 
