@@ -39,10 +39,17 @@ Namespace DialogBL
                 Dim isStandard As Boolean
 
                 ' If USERDEF does not exist, both flags stay False and the else branch applies.
-                ' isStandard is True only when USERDEF exists but is not selected.
+                ' isStandard is True when USERDEF exists but is not selected, or when another
+                ' package is selected alongside it.
                 If _ssfPackages.ListPackages.ContainsKey("USERDEF") Then
                     If _ssfPackages.Key("USERDEF").Selected Then
                         isUser = True
+                        For Each key As String In _ssfPackages.ListPackages.Keys
+                            If Not String.Equals(key, "USERDEF", StringComparison.OrdinalIgnoreCase) AndAlso _ssfPackages.ListPackages(key).Selected Then
+                                isStandard = True
+                                Exit For
+                            End If
+                        Next
                     Else
                         isStandard = True
                     End If
@@ -133,9 +140,8 @@ Namespace DialogBL
         End Sub
         Public Sub TriStateTreeViewChangeStatus(treeNodeItem As TreeNode, ByRef intStatus As CheckBoxState)
             Try
-                ' The state is applied to the tree's SelectedNode, not to treeNodeItem.
-                If _triStateTreeView.SelectedNode.Tag IsNot Nothing Then
-                    _selectedPackage = CType(_triStateTreeView.SelectedNode.Tag, SsfPackage).ProductCode
+                If treeNodeItem.Tag IsNot Nothing Then
+                    _selectedPackage = CType(treeNodeItem.Tag, SsfPackage).ProductCode
 
                     ' Gray states leave Selected unchanged. Only plain Checked and Unchecked write
                     ' the choice back to the package.
