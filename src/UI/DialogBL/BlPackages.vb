@@ -134,10 +134,9 @@ Namespace UI.DialogBL
         End Sub
         Public Sub TriStateTreeViewChangeStatus(ByVal treeNodeItem As TreeNode, ByRef intStatus As CheckBoxState)
             Try
-                ' Both tree handlers read the tree's SelectedNode, not the node passed in. Folder
-                ' nodes carry no Tag and are ignored.
-                If _triStateTreeView.SelectedNode.Tag IsNot Nothing Then
-                    _selectedPackage = DirectCast(_triStateTreeView.SelectedNode.Tag, SsfPackages2.SsfPackageParams).Unit.SsfCode
+                ' Folder nodes carry no Tag and are ignored.
+                If treeNodeItem.Tag IsNot Nothing Then
+                    _selectedPackage = DirectCast(treeNodeItem.Tag, SsfPackages2.SsfPackageParams).Unit.SsfCode
                     ' Only Checked and Unchecked are written to the package. A gray state leaves
                     ' CheckBox and Selected as they were, but dependencies and the tree are still
                     ' refreshed.
@@ -216,18 +215,18 @@ Namespace UI.DialogBL
                     split = tag.Split("\"c)
 
 
-                    ' Entries ending in a backslash are folder paths. Only root nodes are searched
-                    ' by key, so a segment not found at the root is added under the previous
-                    ' segment's node. For "A\B\", a root A is made or reused, then B is added
-                    ' beneath it.
+                    ' Entries ending in a backslash are folder paths. Each segment is looked up
+                    ' under the previous segment's node, the first one at the root, and added there
+                    ' if not found. For "A\B\", a root A is made or reused, then B beneath it.
                     If tag.Substring(tag.Length - 1) = "\" Then ' -> Foldername, no package
                         ' In this case all can be ignored just the lat one has to be created as node (child of the one before)
 
                         For Each childname As String In split
 
                             If Not String.IsNullOrEmpty(childname) Then
-                                If _triStateTreeView.Nodes.ContainsKey(childname) Then
-                                    parentnode = _triStateTreeView.Nodes(childname)
+                                Dim levelNodes As TreeNodeCollection = If(parentnode Is Nothing, _triStateTreeView.Nodes, parentnode.Nodes)
+                                If levelNodes.ContainsKey(childname) Then
+                                    parentnode = levelNodes(childname)
                                 Else
                                     If parentnode Is Nothing Then
                                         parentnode = _triStateTreeView.Nodes.Add(childname, childname, 1, 1)
