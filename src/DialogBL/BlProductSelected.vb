@@ -236,10 +236,11 @@ Friend Class BlProductSelected
                                     item = New StringItem()
                                     'find all for the distance of i
                                     item.Value = _ssfProducts.[Key](currentPath).ArrangementStructur
-                                    ' Two products with the same arrangement structure reach the
-                                    ' same i. Add then throws, and the rest of the list is lost,
-                                    ' with the error only logged.
-                                    _listProductOrder.Add(i, item)
+                                    ' A second product with the same arrangement structure reaches
+                                    ' the same i and is not added again.
+                                    If Not _listProductOrder.ContainsKey(i) Then
+                                        _listProductOrder.Add(i, item)
+                                    End If
                                     Exit For
                                 End If
                             Next
