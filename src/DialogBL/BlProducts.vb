@@ -510,7 +510,7 @@ Namespace DialogBL
                 If selectedNode.Tag IsNot Nothing Then
                     ' The changed product also becomes the current one, so the dependency check
                     ' works on it.
-                    _actualProductCode = CType(_triStateTreeView.SelectedNode.Tag, SsfProduct).ProductCode
+                    _actualProductCode = CType(selectedNode.Tag, SsfProduct).ProductCode
 
                     If PublicInstances.PCommandline.LogCheckBoxStatus = True Then
                         logText = "Class 'BlProducts' Function 'TriStateTreeView1ChangeStatus' is executed."
@@ -992,16 +992,18 @@ Namespace DialogBL
 
                     arrangementStringProduct = arrangementString.Split(New Char() {"\"c}, System.StringSplitOptions.RemoveEmptyEntries)
 
-                    ' A folder line turns each segment into a folder node with image 1. Only root
-                    ' keys are checked for reuse, so "Tools\Extras\" reuses an existing root
-                    ' "Tools" but always adds a new "Extras" beneath it.
+                    ' A folder line turns each segment into a folder node with image 1. Each
+                    ' segment is reused where it already exists under the previous one, so
+                    ' "Tools\Extras\" reuses an existing root "Tools" and its "Extras".
                     If Not String.IsNullOrEmpty(arrangementString) AndAlso arrangementString.EndsWith("\", StringComparison.OrdinalIgnoreCase) Then
                         ' Is just a path, no productCode
 
                         For intTmp1 = 0 To arrangementStringProduct.Length - 1
                             If Not String.IsNullOrEmpty(arrangementStringProduct(intTmp1)) Then
-                                If _triStateTreeView.Nodes.ContainsKey(arrangementStringProduct(intTmp1)) Then
+                                If nodeRoot Is Nothing AndAlso _triStateTreeView.Nodes.ContainsKey(arrangementStringProduct(intTmp1)) Then
                                     nodeRoot = _triStateTreeView.Nodes.Item(arrangementStringProduct(intTmp1))
+                                ElseIf nodeRoot IsNot Nothing AndAlso nodeRoot.Nodes.ContainsKey(arrangementStringProduct(intTmp1)) Then
+                                    nodeRoot = nodeRoot.Nodes.Item(arrangementStringProduct(intTmp1))
                                 Else
                                     If nodeRoot Is Nothing Then
                                         nodeRoot = _triStateTreeView.Nodes.Add(arrangementStringProduct(intTmp1), arrangementStringProduct(intTmp1), 1, 1)
@@ -1474,8 +1476,10 @@ Namespace DialogBL
                                     'Create node path
                                     For intTmp1 = 0 To arrangementStringProduct.Length - 1
                                         If Not String.IsNullOrEmpty(arrangementStringPrevious(intTmp1)) Then
-                                            If _triStateTreeView.Nodes.ContainsKey(arrangementStringPrevious(intTmp1)) Then
+                                            If nodeRoot Is Nothing AndAlso _triStateTreeView.Nodes.ContainsKey(arrangementStringPrevious(intTmp1)) Then
                                                 nodeRoot = _triStateTreeView.Nodes.Item(arrangementStringPrevious(intTmp1))
+                                            ElseIf nodeRoot IsNot Nothing AndAlso nodeRoot.Nodes.ContainsKey(arrangementStringPrevious(intTmp1)) Then
+                                                nodeRoot = nodeRoot.Nodes.Item(arrangementStringPrevious(intTmp1))
                                             Else
                                                 If nodeRoot Is Nothing Then
                                                     nodeRoot = _triStateTreeView.Nodes.Add(arrangementStringPrevious(intTmp1), arrangementStringPrevious(intTmp1), 1, 1)
