@@ -299,6 +299,7 @@ Namespace UI.DialogBL
 						_dialogWordpadWait.Resources = _resources
 						_dialogWordpadWait.DocumentFullpath = readMe
 						_dialogWordpadWait.ShowDialog()
+						_dialogWordpadWait.Dispose()
 					ElseIf IO.Directory.Exists(readMe) Then
 						Process.Start(readMe)
 					End If
@@ -651,11 +652,12 @@ Namespace UI.DialogBL
 					If (Not String.IsNullOrEmpty([structure])) AndAlso String.Equals([structure].Substring([structure].Length - 1, 1), "\", StringComparison.OrdinalIgnoreCase) Then '  IsDirectory
 						For subLastLevel = 0 To (subStringsLevel.Length - 1) Step 1
 							If Not String.IsNullOrEmpty(subStringsLevel(subLastLevel)) Then
-								' ContainsKey looks only at top-level nodes, so only a first
-								' segment is reused across entries. Deeper segments are added
-								' under tnRoot.
-								If _triStateTreeView.Nodes.ContainsKey(subStringsLevel(subLastLevel)) Then
+								' Each segment is looked up under tnRoot, the first one at the
+								' root, and added there if not found.
+								If tnRoot Is Nothing AndAlso _triStateTreeView.Nodes.ContainsKey(subStringsLevel(subLastLevel)) Then
 									tnRoot = _triStateTreeView.Nodes(subStringsLevel(subLastLevel))
+								ElseIf tnRoot IsNot Nothing AndAlso tnRoot.Nodes.ContainsKey(subStringsLevel(subLastLevel)) Then
+									tnRoot = tnRoot.Nodes(subStringsLevel(subLastLevel))
 								Else
 									If tnRoot Is Nothing Then
 										tnRoot = _triStateTreeView.Nodes.Add(subStringsLevel(subLastLevel), subStringsLevel(subLastLevel), TVImageIndex.Folder, TVImageIndex.Folder)
