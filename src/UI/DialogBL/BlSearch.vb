@@ -98,6 +98,7 @@ Namespace UI.DialogBL
                 ' No product files found: the message box only appears in interactive runs with a
                 ' dialog, but the log entry is always written.
                 If _ssfRead.ListProductData.Count = 0 Then
+                    _searchMessageNoFoundSsfFiles = _resources.GetResource(ResourceId.Searchmsg)
                     If Not PublicInstances.PCommandline.InvisibleMode AndAlso
                        Not withoutDialog Then
                         CustomMessageBox.Show(_searchMessageNoFoundSsfFiles, "", MsgBoxStyle.OkOnly, MessageBoxIcon.Exclamation, MsgBoxStyle.OkOnly) 'No *.ssf-files
