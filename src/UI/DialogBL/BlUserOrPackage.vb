@@ -84,6 +84,7 @@ Friend NotInheritable Class BlUserOrPackage
             ' Every Initialize starts in package mode with no application or package selected.
             PublicVariable.PIsDontShowTerm = False
             PublicVariable.PIsPackageInstallSelected = True
+            PublicVariable.PIsUserInstallSelected = False
             PublicVariable.PIsBackProductSelection = False
             _ssfProducts.ResetApplicationSelect()
             mainTemplateData.SsfMain.SsfPackages.ResetPackageSelect()
