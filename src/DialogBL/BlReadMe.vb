@@ -109,6 +109,7 @@ Friend NotInheritable Class BlReadMe
             dialogWordpadWait.Resources = _resources
             dialogWordpadWait.DocumentFullpath = readMeFile
             dialogWordpadWait.ShowDialog()
+            dialogWordpadWait.Dispose()
         Catch ex As Exception
             ' Errors are logged under "ReadmeFormBtnClick", not under the handler's name.
             CommonFunction.PrintLogError("BlReadMe", "ReadmeFormBtnClick", "", ex)
