@@ -102,6 +102,7 @@ Friend NotInheritable Class BlLicense
             dialogWordpadWait.Resources = _resources
             dialogWordpadWait.DocumentFullpath = licenseFile
             dialogWordpadWait.ShowDialog()
+            dialogWordpadWait.Dispose()
         Catch ex As Exception
             CommonFunction.PrintLogError("BlLicense", "ButtonOpenSourceClick", "", ex)
         End Try
