@@ -72,14 +72,14 @@ Namespace DialogBL
 
                     'If the mark Instance is not a 64 bit, find the next 64 Bit Instance
                     If Not is64BitInstance Then
-                        ' There is no Exit For, so the last 64-bit instance in ini order wins, not
-                        ' the first.
+                        ' The first 64-bit instance in ini order wins.
                         For Each instanceName As String In _mainTemplateData.Setupsini.ListSQLInstanceName.GetList
                             If PublicInstances.PSqlDialogInfos.ListInstanzNames.ContainsKey(instanceName) Then
                                 Dim namedInstance As ShellClass.SqlInstanceNameItem = PublicInstances.PSqlDialogInfos.ListInstanzNames.Item(instanceName)
                                 If namedInstance.Sql64Bit Then
                                     markedInstancename = instanceName
                                     is64BitInstance = namedInstance.Sql64Bit
+                                    Exit For
                                 End If
                             End If
                         Next
