@@ -120,6 +120,18 @@ Public Class WizardJobTests
         Assert.False(Directory.Exists(run.PathOf("registry\LocalMachine\software\microsoft\windows\currentversion\runonce")))
     End Sub
 
+    ''' <summary>The network check is on by default; a setup file without ".exe" is tested as it is named.</summary>
+    <Fact>
+    Public Sub SetupFileWithoutExeRunsWhenTheNetworkCheckIsOn()
+        Dim run = WriteBundle(answers:=True)
+        run.Write("A\A.ssf", "[UNIT]" & vbCrLf & "FileType=PRODUCT" & vbCrLf & "SsfCode=PRODA" & vbCrLf & "SsfVersion=1.0" & vbCrLf &
+                  "[ENGLISH]" & vbCrLf & "Title=Product A" & vbCrLf & "SetupFile=setup.sh" & vbCrLf)
+
+        Assert.Equal(0, run.Start("/nooscheck /invisiblemode /silent=" & run.SwitchPathOf("answers\Ra_Auto.ini")))
+
+        Assert.Equal("A", Installed(run))
+    End Sub
+
     <Fact>
     Public Sub VirtualInstallationRunsTheDummyInsteadOfTheSetup()
         Dim run = WriteBundle(answers:=True)
