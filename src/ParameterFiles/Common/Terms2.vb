@@ -1466,8 +1466,8 @@ Namespace ParameterFiles.Common
 
                 If Me._arrActualTerm(0).IndexOf("term", StringComparison.OrdinalIgnoreCase) = -1 Then
                     ' If field 0 contains "term" anywhere, the key, operator, compare value and
-                    ' must-exist flag all shift one position to the right. The bit-view and dialog
-                    ' fields read below use the fixed indexes 6 and 7 and do not shift.
+                    ' must-exist flag all shift one position to the right, and so does the bit-view
+                    ' field. The dialog field read below uses the fixed index 7 and does not shift.
                     tempReducePos = 0
                 Else
                     tempReducePos = 1
@@ -1507,7 +1507,7 @@ Namespace ParameterFiles.Common
 
                 If (Me._arrActualTerm.Length - 1) >= (6 + tempReducePos) Then
                     ' Registry Position 6 contains the bit information
-                    If Me._arrActualTerm(6).ToString = "64Bit" Then
+                    If Me._arrActualTerm(6 + tempReducePos).ToString = "64Bit" Then
                         ' The match on "64Bit" is case-sensitive. Any other text, or a missing
                         ' field, leaves is64Bit False for SetRegView.
                         is64Bit = True
@@ -1517,7 +1517,7 @@ Namespace ParameterFiles.Common
                 If (Me._arrActualTerm.Length - 1) >= (7 + tempReducePos) Then
                     ' Read 64 Bit Registry option
                     Me._registryReduceSize = 3
-                    If Me._arrActualTerm(6).ToString = "64Bit" Then
+                    If Me._arrActualTerm(6 + tempReducePos).ToString = "64Bit" Then
                         is64Bit = True
                     End If
                 End If
@@ -1752,9 +1752,9 @@ Namespace ParameterFiles.Common
                         Return CommonFunction.CompareVersion(versionCompare, versionInstalled, RsEnums.CompareOperator.Smaller, Me._mainTemplateData.Setupsini2.Params.Checks.ChkVersion8Digits)
 
                     Case "<>", "!="
-                        ' "=" and "<>" use CompareVersion only when the configured value is
-                        ' exactly ".". Otherwise they compare the strings as text, ignoring case,
-                        ' so "6.1" and "6.01" are unequal.
+                        ' "<>" uses CompareVersion only when the configured value is exactly
+                        ' ".". Otherwise it compares the strings as text, ignoring case, so "6.1"
+                        ' and "6.01" are unequal. "=" uses CompareVersion for any dotted value.
                         If (String.Equals(versionCompare, ".", StringComparison.OrdinalIgnoreCase)) Then
                             Return Not CommonFunction.CompareVersion(versionCompare, versionInstalled, RsEnums.CompareOperator.Equal, Me._mainTemplateData.Setupsini2.Params.Checks.ChkVersion8Digits)
                         ElseIf Not (String.Equals(versionCompare, versionInstalled, StringComparison.OrdinalIgnoreCase)) Then
@@ -1764,7 +1764,7 @@ Namespace ParameterFiles.Common
                         End If
 
                     Case "="
-                        If (String.Equals(versionCompare, ".", StringComparison.OrdinalIgnoreCase)) Then
+                        If (versionCompare.IndexOf("."c) <> -1) Then
                             Return CommonFunction.CompareVersion(versionCompare, versionInstalled, RsEnums.CompareOperator.Equal, Me._mainTemplateData.Setupsini2.Params.Checks.ChkVersion8Digits)
                         ElseIf (String.Equals(versionCompare, versionInstalled, StringComparison.OrdinalIgnoreCase)) Then
                             Return True
