@@ -336,8 +336,9 @@ Namespace ParameterFiles.SSFFiles
                     End If
                 Next
 
-                ' The silent-mode ini file is written only when at least one message was found.
-                If Not String.IsNullOrEmpty(breakMessage) Then
+                ' The silent-mode ini file is written only under SMC control and when at least
+                ' one message was found.
+                If Not String.IsNullOrEmpty(breakMessage) AndAlso PublicInstances.PCommandline.UnderSmcControl Then
                     SilentModeUnicode.SaveIniFile()
                 End If
                 Return breakMessage
