@@ -460,9 +460,8 @@ Namespace ParameterFiles.Common
 		''' Object is used to read G_OSTerm Sections V12 and higher
 		''' </summary>
 		Public Sub GetOsSection(ByRef iniFile As IniFile, Optional ByRef defaultOSTerm As OsTermItem = Nothing)
-			' Any exception ends the whole read and is only logged. Properties assigned before the
-			' failure keep their new values and the rest keep what they had, so the object can end
-			' up partly updated.
+			' Any exception ends the whole read, is logged and passed on, so the caller knows the
+			' section was read only in part.
 			Try
 				' iniFile is passed ByRef and its SectionName is still "OS" after this call
 				' returns, so a caller reading another section afterwards must set it again.
@@ -649,9 +648,8 @@ Namespace ParameterFiles.Common
 				End If
 
 			Catch ex As Exception
-				' The exception does not reach the caller, and the empty message means the log
-				' holds only the exception itself.
 				CommonFunction.PrintLogError(ex, "")
+				Throw
 			End Try
 		End Sub
 
