@@ -753,15 +753,16 @@ Friend Class CheckBoxLogic
                                         CommonFunction.PrintLog("-----Case RsEnums.SetupDependenceType.SetReset")
                                     End If
                                     ' SharedCount counts the active SetReset links of a product
-                                    ' and is never lowered below zero here.
-                                    If dependItem.SharedCount > 0 Then
+                                    ' and is never lowered below zero here. The dependency is only
+                                    ' touched by an owner whose own count shows that it raised one.
+                                    If dependItem.SharedCount > 0 And selectedItem.SharedCount > 0 Then
                                         dependItem.SharedCount = dependItem.SharedCount - 1
                                     End If
 
                                     ' Example: A and B both SetReset C, so C.SharedCount is 2.
                                     ' Deselecting A gives 1 and C stays; deselecting B gives 0 and
                                     ' C is unchecked, provided the owner's IsCheckTerm is True.
-                                    If dependItem.SharedCount = 0 And selectedItem.IsCheckTerm Then
+                                    If dependItem.SharedCount = 0 And selectedItem.IsCheckTerm And selectedItem.SharedCount > 0 Then
                                         dependItem.CheckBox = RsEnums.CheckBoxStatus.Unchecked
                                         dependItem.Selected = False
                                         dependItem.ListSubjectToAppProductCode.RemoveString(selectedItem.SSFCode)
