@@ -62,9 +62,9 @@ Namespace UI.Language
             Try
                 _content = File.ReadAllText(fileName, System.Text.Encoding.Unicode)
                 If isRemovedBom Then
-                    ' Every occurrence of these two characters is removed, not only a leading one.
-                    If _content.IndexOf("ÿþ", StringComparison.OrdinalIgnoreCase) <> -1 Then
-                        _content = Replace(_content, "ÿþ", String.Empty)
+                    ' Only a leading pair of these two characters is removed.
+                    If _content.StartsWith("ÿþ", StringComparison.Ordinal) Then
+                        _content = _content.Substring(2)
                     End If
                 End If
 
