@@ -72,15 +72,15 @@ Namespace UI.Language
         Private Const LangSystemDefault As Short = 40S
 
         ''' <summary>
-        ''' The False branch returns the installed UI culture's LCID in decimal, e.g. "1031" for
-        ''' de-DE. Only the True branch queries the ANSI code page.
+        ''' The False branch returns the ANSI code page of the installed UI culture, e.g. "1252" for
+        ''' de-DE.
         ''' </summary>
         Public Function GetAnsiCodePage(Optional ByRef isUserLcid As Boolean = False) As String
             Try
                 If isUserLcid Then
                     Return GetInfo(GetUserDefaultLCID, LocaleIdefaultansicodepage)
                 Else
-                    Return CultureInfo.InstalledUICulture.LCID.ToString
+                    Return CultureInfo.InstalledUICulture.TextInfo.ANSICodePage.ToString
                 End If
             Catch ex As Exception
                 StaticClasses.CommonFunction.PrintLogError(ex, "")
