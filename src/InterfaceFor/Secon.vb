@@ -218,11 +218,12 @@ Namespace InterfaceFor
         ''' <summary>
         ''' Lists the features of all products in the action list with ReturnFeatures. With
         ''' canSaveCurrentFw the tool gets SaveCurrentFirewall=ON, and neither the results nor the
-        ''' report are read. Earlier results are not reset here.
+        ''' report are read. Earlier results are reset first.
         ''' </summary>
         Public Function CheckAllFeaturesOfProducts(Optional ByVal canSaveCurrentFw As Boolean = False) As Boolean
             Dim result As Boolean
             Try
+                ResetVariables()
                 _showSeconDialog = False
                 ' This makes XMLs marked OnlyExecuteFromProductSetup count as well, for this run.
                 _showAllChanges = True
@@ -345,11 +346,10 @@ Namespace InterfaceFor
                 PrintLog("Exe:" & _SeconExe & "MaskUnicodeCharacters FirstParam:""" & _messageFullPath & """ SecondParam: """ & _messageFullPath & ".xml""")
                 _shellAdapter.CallShellExeAndWait(0, _SeconExe, "MaskUnicodeCharacters """ & _messageFullPath & """ """ & _messageFullPath & ".xml""", True, , , True, , True)
                 Application.DoEvents()
-                ' The report is deleted before the masked copy is checked for. If the tool wrote
-                ' no .xml, no report is left at _messageFullPath.
-                FileDisk.KillFile(_messageFullPath)
-
+                ' The report is replaced only when the masked copy exists. If the tool wrote no
+                ' .xml, the report stays at _messageFullPath.
                 If PublicInstances.PFileDisk.FileExists(_messageFullPath & ".xml") Then
+                    FileDisk.KillFile(_messageFullPath)
                     PublicInstances.PFileDisk.CopyFile(_messageFullPath & ".xml", _messageFullPath)
                     FileDisk.KillFile(_messageFullPath & ".xml")
                 Else
