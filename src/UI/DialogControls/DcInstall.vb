@@ -101,7 +101,7 @@ Public NotInheritable Class DcInstall
         ' The designer code never creates this timer, so it is built here. Because the field is
         ' WithEvents, this assignment also attaches the Tick handler below. Without it
         ' TimerEnableCancelButton would return Nothing.
-        Me.TimerEnableCancelButton1 = New System.Windows.Forms.Timer()
+        Me.TimerEnableCancelButton1 = New System.Windows.Forms.Timer(Me.components)
     End Sub
 
     Private Sub InstallListView1_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles InstallListView1.ItemSelectionChanged
