@@ -124,8 +124,12 @@ Partial Friend Class DialogBackground
         Try
             If (Not String.IsNullOrEmpty(fullPath)) Then
                 If (System.IO.File.Exists(fullPath)) Then
-                    ' Image.FromFile keeps the file open for as long as the image is alive.
-                    Me.Background.Image = System.Drawing.Image.FromFile(fullPath)
+                    ' A copy of the file's image is shown so the file is not kept open.
+                    Dim oldImage As System.Drawing.Image = Me.Background.Image
+                    Using fileImage As System.Drawing.Image = System.Drawing.Image.FromFile(fullPath)
+                        Me.Background.Image = New System.Drawing.Bitmap(fileImage)
+                    End Using
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
                     Return True
                 End If
             End If
