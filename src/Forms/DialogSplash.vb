@@ -41,6 +41,9 @@ Friend Class DialogSplash
         If Not _isFirsttime Then
             _isFirsttime = True
             SetTimer(3)
+            Dim welcomeImage As System.Drawing.Image = Image1.Image
+            Image1.Image = Nothing
+            If welcomeImage IsNot Nothing Then welcomeImage.Dispose()
             Me.Close()
         End If
     End Sub
