@@ -26,7 +26,13 @@ Public Class DcSplash
     ''' missing or not a valid image.
     ''' </summary>
     Public Sub SetImage(ByRef picturePath As String)
+        Dim oldImage As Image = Image1.Image
         Image1.Image = Bitmap.FromFile(picturePath)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+    End Sub
+
+    Private Sub ReleaseImageOnDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Image1.Image IsNot Nothing Then Image1.Image.Dispose()
     End Sub
 
     Public Function CancelDialogAction() As Boolean Implements IDialogUserControl.CancelDialogAction
