@@ -70,8 +70,7 @@ Friend Class DcCustomSetupHelp
         ' first lookup throws and SetTexts logs it.
         _resources = mainTemplateData.Resources
         SetTexts()
-        ' Returns False on every call, as the three dialog actions do.
-        Return False
+        Return True
     End Function
 
     Private Sub SetTexts()
