@@ -39,6 +39,20 @@ Public Class WizardPageTests
     End Sub
 
     <Fact>
+    Public Sub IdentificationPageKeepsATypedLetterOutsideTheAnsiCodePage()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Pages" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Pages" & vbCrLf &
+                     "[DIALOG_IDENTIFICATION]" & vbCrLf & "ShowDialog=1" & vbCrLf)
+        Dim page As New DcIdentification
+        page.Initialize(bundle.ReadSetupsIni())
+        ' The last letter of the name "Michał", typed into the name box.
+        Dim key As New Windows.Forms.KeyPressEventArgs(ChrW(&H142))
+        GetType(Windows.Forms.Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(page.TextBoxName, {key})
+        Assert.Equal(ChrW(&H142), key.KeyChar)
+        Assert.False(key.Handled)
+    End Sub
+
+    <Fact>
     Public Sub LicenseNeededPageListsTheKeyOfEachSelectedProductThatHasOne()
         Dim bundle As New TestBundle
         bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Keys" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Keys" & vbCrLf)
