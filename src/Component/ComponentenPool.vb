@@ -174,11 +174,11 @@ Friend NotInheritable Class ComponentenPool
     Private Sub CheckComponentToUninstall(ByRef componentRegItem As ComponentRegItem)
         Try
             If Not String.IsNullOrEmpty(componentRegItem.RegKeyName) Then
-                If Not _NoStartComponents Then
-                    ' Throws KeyNotFoundException if the component was not in the start snapshot.
-                    ' The catch below then skips both removal and uninstall. Uninstall happens
-                    ' only if the component had client values at start and is not in
-                    ' ListNotUninstall.
+                ' A component absent from the start snapshot is handled like the case without
+                ' start components.
+                If Not _NoStartComponents AndAlso _listOfStartComponents.ContainsKey(componentRegItem.RegKeyName) Then
+                    ' Uninstall happens only if the component had client values at start and is
+                    ' not in ListNotUninstall.
                     If (_listOfStartComponents(componentRegItem.RegKeyName).HasNoClient = False) And ListNotUninstall.FindString(componentRegItem.RegKeyName) = -1 Then
                         ' The RAHMENSETUP value is removed in every branch; only the uninstall
                         ' depends on the checks.
