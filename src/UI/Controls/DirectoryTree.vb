@@ -151,8 +151,9 @@ Public Class DirectorySelectedEventArgs : Inherits EventArgs
   ''' <param name="dirName">Name of the directory.</param>
   Public Sub New(ByVal dirName As String)
     ' The root text is the drive itself, so FullPath doubles the separator: "C:\" plus "Windows"
-    ' gives "C:\\Windows", which becomes "C:\Windows".
-    DirectoryName = dirName.Replace("\\", "\")
+    ' gives "C:\\Windows", which becomes "C:\Windows". A leading network share prefix stays.
+    Dim prefix As String = If(dirName.StartsWith("\\"), "\\", String.Empty)
+    DirectoryName = prefix & dirName.Substring(prefix.Length).Replace("\\", "\")
   End Sub
 
 End Class
