@@ -18,8 +18,8 @@ Public Partial Class InstallListView : Inherits ListView
   Private _actualListViewItem As ListViewItem
 
   ''' <summary>
-  ''' When set, PositionSuccesfull2 records the Ok icon on this product instead of looking the code
-  ''' up in ListSsfParams.
+  ''' When set and of the given code, PositionSuccesfull2 records the Ok icon on this product instead
+  ''' of looking the code up in ListSsfParams.
   ''' </summary>
   Private _actualProduct As SsfProductParams
 
@@ -315,7 +315,7 @@ Public Partial Class InstallListView : Inherits ListView
         Dim listViewitem As ListViewItem = Me.Items.Find(ssfCode, True)(0)
         listViewitem.ImageIndex = 2
 
-        If _actualProduct IsNot Nothing Then
+        If _actualProduct IsNot Nothing AndAlso _actualProduct.Unit.SsfCode = ssfCode Then
           _actualProduct.DuringInstall.IconInstall = RsEnums.CheckBoxIcons.Ok
         Else
           _mainTemplateData.SsfMain.SsfProducts2.ListSsfParams(ssfCode).DuringInstall.IconInstall = RsEnums.CheckBoxIcons.Ok
