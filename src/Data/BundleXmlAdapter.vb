@@ -152,6 +152,7 @@ Namespace Data
                     isDoubleColumn = True
                 End If
                 For Each row As DataRow In dataTable.Rows
+                    If row.RowState = DataRowState.Deleted Then Continue For
                     If isDoubleColumn Then
                         If row(columnName).ToString.ToLowerInvariant = compareValue.ToLowerInvariant AndAlso
                             row(columnName2).ToString.ToLowerInvariant = compareValue2.ToLowerInvariant Then
