@@ -13,6 +13,7 @@ Public Class AddDepEditor
             ' Each assignment appends to the source list without clearing it; every row needs an
             ' SSFCode column.
             For Each ssfCodeDataRow As DataRow In _ssfCodesTable.Rows
+                If ssfCodeDataRow.RowState = DataRowState.Deleted Then Continue For
                 ListBoxSSFCodeSource.Items.Add(ssfCodeDataRow.Item("SSFCode").ToString)
             Next
         End Set
