@@ -14,14 +14,14 @@ Public Class ConvertTests
     ''' Setups.cfg) and converts it with the steps of MainConvert.Initialize, without its message
     ''' boxes and its end of the process.
     ''' </summary>
-    Private Shared Function ConvertOldBundle() As TestBundle
+    Private Shared Function ConvertOldBundle(Optional ByVal moreProductA As String = "") As TestBundle
         Dim bundle As New TestBundle
         bundle.Write("Setups.ini", "[SETTINGS]" & vbCrLf & "CdTitle=Old bundle" & vbCrLf & "Level=3" & vbCrLf &
                      "[ENGLISH]" & vbCrLf & "AppTitle=Old bundle EN" & vbCrLf &
                      "[NOTSTARTONEND]" & vbCrLf & "notepad.exe" & vbCrLf & "[UNINSTALLORDER]" & vbCrLf & "PRODB" & vbCrLf & "PRODA" & vbCrLf)
         bundle.Write("A/ProdA.ssf", "[General]" & vbCrLf & "FileType=ssf" & vbCrLf & "ProductCode=PRODA" & vbCrLf &
                      "[LANGUAGES]" & vbCrLf & "LanguageB=ENGLISH" & vbCrLf &
-                     "[ENGLISH]" & vbCrLf & "Description=Product A" & vbCrLf & "SetupFile=setupA.exe" & vbCrLf &
+                     "[ENGLISH]" & vbCrLf & "Description=Product A" & vbCrLf & "SetupFile=setupA.exe" & vbCrLf & moreProductA &
                      "[SETUP_DEPENDENCIES]" & vbCrLf & "ProductCode1=PRODB" & vbCrLf & "Type1=force" & vbCrLf)
         bundle.Write("B/ProdB.ssf", "[General]" & vbCrLf & "FileType=component" & vbCrLf & "ProductCode=PRODB" & vbCrLf &
                      "[LANGUAGES]" & vbCrLf & "LanguageB=ENGLISH" & vbCrLf & "[ENGLISH]" & vbCrLf & "Description=Component B" & vbCrLf)
@@ -97,6 +97,13 @@ Public Class ConvertTests
         Dim setupsCfg As String = File.ReadAllText(Path.Combine(folder, "Setups.cfg"))
         Assert.Contains("FileName1=Other.ini", setupsCfg)
         Assert.DoesNotContain("%CD%", setupsCfg)
+    End Sub
+
+    <Fact>
+    Public Sub ConversionKeepsAnUnknownPathTokenWithItsCaseAndBackslash()
+        Dim folder As String = ConvertOldBundle("SetupFileParameters=/log=%ProgramData%\Vendor\a.log" & vbCrLf).Folder
+
+        Assert.Contains("SetupFileParameters=/log=%ProgramData%\Vendor\a.log", File.ReadAllText(Path.Combine(folder, "A", "ProdA.ssf")))
     End Sub
 
 End Class
