@@ -40,6 +40,20 @@ Public Class AnswerFileTests
     End Sub
 
     <Fact>
+    Public Sub ProductsAfterOneWithoutDestinationPathAreRecordedToo()
+        Dim bundle = TwoProducts()
+        Dim recorded = bundle.ReadProducts()
+        recorded.SsfMain.SsfProducts2.ListSsfParams("PRODA").DefaultPath.DestinationPath = ""
+        recorded.SsfMain.SsfProducts2.ListSsfParams("PRODB").Selected = True
+        SilentModeUnicode.CreateAutoIni(bundle.Folder, recorded)
+
+        Dim silent = bundle.ReadProducts()
+        Assert.True(SilentModeUnicode.ReadAutoIni(Path.Combine(bundle.Folder, "Ra_Auto.ini"), silent, False))
+
+        Assert.True(silent.SsfMain.SsfProducts2.ListSsfParams("PRODB").Selected)
+    End Sub
+
+    <Fact>
     Public Sub OptionFileCarriesTheSetupRequestsAndReturnsTheSetupResults()
         Dim bundle = TwoProducts()
         Dim data = bundle.ReadProducts()
