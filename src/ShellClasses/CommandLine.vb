@@ -967,7 +967,7 @@ Namespace ShellClasses
       Try
         ' With "/recordmode=path" the path is normalized, published through
         ' PublicVariable.PRecordFilePath, and the folder is created if missing. A failure to
-        ' create it ends in the Catch with the flag already set.
+        ' create it is logged and record mode still clears silent mode.
         If Command().IndexOf("/recordmode=", StringComparison.OrdinalIgnoreCase) <> -1 Then
           Dim arrayCmdLine() As String = Command().Split("/"c)
           For Each item As String In arrayCmdLine
@@ -981,7 +981,11 @@ Namespace ShellClasses
                   _logMessages = _logMessages + Now.ToString("HH:mm:ss") + ": RecordMode=" & _isRecordMode & Environment.NewLine
                   _logMessages = _logMessages + Now.ToString("HH:mm:ss") + ": RecordPath=" & _recordPath & Environment.NewLine
                   If Not IO.Directory.Exists(_recordPath) Then
-                    IO.Directory.CreateDirectory(_recordPath)
+                    Try
+                      IO.Directory.CreateDirectory(_recordPath)
+                    Catch ex As Exception
+                      SetLogErrorMsg("SetRecordMode")
+                    End Try
                   End If
                 End If
               End If
