@@ -93,11 +93,12 @@ Namespace ShellClasses
         Public Function CallShellExeAndWait(mainHWnd As Integer, fileFullPath As String, parameter As String, Optional isHide As Boolean = False, Optional isShowWait As Boolean = False, Optional workDir As String = "", Optional isLogExitCode As Boolean = False,
                                             Optional isComponentSetup As Boolean = False, Optional ByRef isHideInvisibleMode As Boolean = True) As Boolean
             Dim i As Integer = 0
+            Dim process As Process = Nothing
             Try
                 ' isShowWait is passed as False so the dialog is shown once, below. Because
                 ' CallShellExe takes fileFullPath ByRef, the local copy gets the resolved path,
                 ' and the exit code log shows that path, e.g. DummySetup in virtual mode.
-                Dim process As Process = CallShellExe(mainHWnd, fileFullPath, parameter, isHide, False, workDir, isComponentSetup, isHideInvisibleMode)
+                process = CallShellExe(mainHWnd, fileFullPath, parameter, isHide, False, workDir, isComponentSetup, isHideInvisibleMode)
                 If (process Is Nothing) Then
                     Return False
                 End If
@@ -125,6 +126,10 @@ Namespace ShellClasses
             Catch ex As Exception
                 CommonFunction.PrintLogError(ex, "")
                 Return False
+            Finally
+                If process IsNot Nothing Then
+                    process.Dispose()
+                End If
             End Try
         End Function
 
