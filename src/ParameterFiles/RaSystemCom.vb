@@ -634,6 +634,7 @@ Namespace ShellClass
             Dim path As New Registry(Registry.KnownRegPath.WordPad)
             Dim wordPadPath As String = String.Empty
             Dim extension As String = IO.Path.GetExtension(document)
+            _process = Nothing
             Try
 
                 If IsNothing(hWnd) Then hWnd = 0
