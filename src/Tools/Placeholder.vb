@@ -315,9 +315,10 @@ Namespace Tools
                     Case ListPlaceHolder(PlaceHolderValues.IeMinimumCondition), ListPlaceHolderPercent(PlaceHolderValues.IeMinimumCondition)
                         returnvalue = MainTemplateData.Setupsini.IeMinimumCondition
                     Case ListPlaceHolder(PlaceHolderValues.SharedRoot), ListPlaceHolderPercent(PlaceHolderValues.SharedRoot)
-                        ' First two characters of the shared path, e.g. "D:\Shared" gives "D:". A
-                        ' path shorter than two characters throws, and the token stays in place.
-                        returnvalue = StaticClasses.PublicInstances.PFileDisk.GetSharedPath(False).Substring(0, 2)
+                        ' First two characters of the shared path, e.g. "D:\Shared" gives "D:",
+                        ' followed by the matched backslash if any. A path shorter than two
+                        ' characters throws, and the token stays in place.
+                        returnvalue = StaticClasses.PublicInstances.PFileDisk.GetSharedPath(False).Substring(0, 2) & m.Groups(2).Value
                     Case ListPlaceHolder(PlaceHolderValues.AppSsfSourcePath), _
                     ListPlaceHolderPercent(PlaceHolderValues.AppSsfSourcePath)
                         ' Directory of the SSF file with a trailing backslash, e.g.
