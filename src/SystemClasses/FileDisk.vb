@@ -67,8 +67,7 @@ Public NotInheritable Class FileDisk
             tokens = Split(fullPathCommonProgMenue, "\")
             appName = ".\" & tokens(tokens.Length - 1)
             PrintLogHeader("Autostart Link=" & appFullPath, False)
-            ' That relative folder becomes the shortcut target, and appFullPath is where the
-            ' shortcut file is saved.
+            ' The shortcut named linkName is saved in that folder, with appFullPath as its target.
             CreateLink(appName, linkName, appFullPath, String.Empty)
         Catch ex As Exception
             PrintLogError(ex, "")
@@ -271,12 +270,11 @@ Public NotInheritable Class FileDisk
             'Now we know all directories to search for files
             progressBarControl = Nothing
             ' GetDirsEx returns every folder below BundlePath down to SsfSearchLevel, each with a
-            ' trailing backslash. With no subfolders at all, nothing is copied, not even the root
-            ' files.
+            ' trailing backslash. With no subfolders at all, only the root folder is searched.
             listDirectory = GetDirsEx(setupsini.Params.Bundle.BundlePath, setupsini.Params.Bundle.SsfSearchLevel, progressBarControl)
 
-            If (listDirectory Is Nothing) OrElse (listDirectory.Count <= 0) Then
-                Return
+            If listDirectory Is Nothing Then
+                listDirectory = New ArrayString
             End If
 
             'In the source path only file with the extension ssf will search
@@ -466,11 +464,10 @@ Public NotInheritable Class FileDisk
                 PrintLogTest("FileDisk", "CreateLink", "fCreateShellLink")
             End If
 
-            ' linkPath is where the shortcut file is written, and WshShell.CreateShortcut requires
-            ' it to end in ".lnk" or ".url". folderName becomes the target and linkName the
-            ' description.
-            shortcut = shell.CreateShortcut(linkPath)
-            shortcut.TargetPath = folderName
+            ' The shortcut file is folderName\linkName.lnk; WshShell.CreateShortcut requires the
+            ' ".lnk" or ".url" ending. linkPath becomes the target and linkName the description.
+            shortcut = shell.CreateShortcut(Path.Combine(folderName, linkName & ".lnk"))
+            shortcut.TargetPath = linkPath
             shortcut.Description = linkName
             shortcut.Save()
 
@@ -687,13 +684,18 @@ Public NotInheritable Class FileDisk
             ' them.
             _maxSearchDepth = maxSearchDepth
             _progressBarControl = progressBarControl
+            _recursiveSearchCounter = 0
+            Dim firstIndex As Integer = _listDirectory.Count
             GetDirs(folder)
 
-            ' _listDirectory is only ever added to, so it holds the folders of every GetDirsEx
-            ' call on this instance. The field itself is returned, not a copy, and Nothing is
-            ' returned while it is empty.
-            If _listDirectory.Count > 0 Then
-                Return _listDirectory
+            ' Only the folders added by this search are returned, and Nothing is returned when
+            ' there are none.
+            Dim foundList As New ArrayString
+            For atIndex As Integer = firstIndex To _listDirectory.Count - 1
+                foundList.Add(_listDirectory(atIndex))
+            Next
+            If foundList.Count > 0 Then
+                Return foundList
             Else
                 Return Nothing
             End If
@@ -1273,10 +1275,9 @@ Public NotInheritable Class FileDisk
             For i As Short = 65 To 90
                 localPath = GetUncPath(Chr(i) & ":")
                 If Not String.IsNullOrEmpty(localPath) Then
-                    ' Each mapped drive's remote name is compared with the same-length start of
-                    ' fullPath, ignoring case. If fullPath is shorter, the Substring fails and the
-                    ' catch returns False.
-                    If String.Equals(localPath, fullPath.Substring(0, localPath.Length), StringComparison.OrdinalIgnoreCase) Then
+                    ' Each mapped drive's remote name is compared with the start of fullPath,
+                    ' ignoring case.
+                    If fullPath.StartsWith(localPath, StringComparison.OrdinalIgnoreCase) Then
                         Return True
                     End If
                 End If
@@ -1533,7 +1534,7 @@ Public NotInheritable Class FileDisk
                     'Get directory attributes
                     If IsAttrSet(startFolder & tempString, CType(FileAttribute.Directory, Integer)) Then
 
-                        If IsAttrSet(startFolder, CType(FileAttribute.Hidden, Integer)) Then
+                        If IsAttrSet(startFolder & tempString, CType(FileAttribute.Hidden, Integer)) Then
                             hasAccess = isIncludeHidden
                         End If
 
