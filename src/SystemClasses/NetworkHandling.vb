@@ -63,8 +63,12 @@ Friend NotInheritable Class NetworkHandling
         ' An empty or null name returns False without a DNS lookup.
         If Not String.IsNullOrEmpty(serverName) Then
             '　获取IP地址
-            strIP = GetIPFromHostName(serverName)
-            retValue = My.Computer.Network.Ping(strIP)
+            Try
+                strIP = GetIPFromHostName(serverName)
+                retValue = My.Computer.Network.Ping(strIP)
+            Catch ex As Sockets.SocketException
+                retValue = False
+            End Try
         Else
 
         End If
@@ -74,8 +78,8 @@ Friend NotInheritable Class NetworkHandling
 
     Private Function GetIPFromHostName(ByVal strHostName As String) As String
 
-        ' A name that DNS cannot resolve throws here, and the exception reaches PingServer's
-        ' caller.
+        ' A name that DNS cannot resolve throws here, and PingServer reports the server as not
+        ' available.
         Dim ipList As IPHostEntry = Dns.GetHostEntry(strHostName)
 
         ' Only the first address is used, even when the host has several.
