@@ -87,15 +87,15 @@ Namespace SystemClass
         End Function
 
         ''' <summary>
-        ''' Returns the multi-line text that FileVersionInfo.ToString builds from all its fields,
-        ''' not only the version number. Returns an empty string when the file cannot be read.
+        ''' Returns the file version string of the file. Returns an empty string when the file
+        ''' cannot be read.
         ''' </summary>
         Public Function GetFileVersion(ByVal fullPath As String) As String
             Dim tmpVersionInfo As FileVersionInfo
 
             Try
                 tmpVersionInfo = FileVersionInfo.GetVersionInfo(fullPath)
-                Return tmpVersionInfo.ToString()
+                Return tmpVersionInfo.FileVersion
             Catch ex As System.Exception
                 StaticClasses.CommonFunction.PrintLogError("VersionInfo", "GetFileVersion")
                 Return String.Empty
