@@ -20,12 +20,17 @@ Namespace SystemClass
                 ' matches no row.
                 Dim escapedHotFixId As String = If(hotFixId, String.Empty).Replace("\", "\\").Replace("'", "\'")
 
-                Dim searchQuery As ManagementObjectSearcher = _
+                Using searchQuery As ManagementObjectSearcher = _
                                 New ManagementObjectSearcher( _
                                     String.Format("SELECT * FROM Win32_QuickFixEngineering WHERE HotFixID = '{0}'", escapedHotFixId))
 
-                ' True as soon as one row matches. No row, or any WMI error below, gives False.
-                result = searchQuery.Get.GetEnumerator.MoveNext()
+                    ' True as soon as one row matches. No row, or any WMI error below, gives False.
+                    Using queryResult As ManagementObjectCollection = searchQuery.Get
+                        Using queryEnumerator As ManagementObjectCollection.ManagementObjectEnumerator = queryResult.GetEnumerator
+                            result = queryEnumerator.MoveNext()
+                        End Using
+                    End Using
+                End Using
 
 
                 If result Then
