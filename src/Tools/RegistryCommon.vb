@@ -27,7 +27,7 @@ Namespace Tools
                 If PCommandline.AutoReboot Then cmdLine &= " /AutoReboot"
                 ' PHomePath is joined directly to "Setup.exe", so it must end with a path
                 ' separator.
-                regEntry = PublicVariable.PHomePath & "Setup.exe /wait=0 /RebootMode" & cmdLine & " /SetupsIniPath=" & setupsIniPath
+                regEntry = """" & PublicVariable.PHomePath & "Setup.exe"" /wait=0 /RebootMode" & cmdLine & " /SetupsIniPath=""" & setupsIniPath & """"
                 ' path: Software\Microsoft\Windows\CurrentVersion\RunOnce    Name: ZZZ_RahmenSetup
 
                 reg.SetRegView(False)
