@@ -8,18 +8,19 @@ Imports System.Text
 Public Class UnattendedJobTests
 
     ''' <summary>
-    ''' Setups.ini, a text resource and two products A and B (release 2.0). Each product setup, and
+    ''' Setups.ini, a text resource and the products of letters, A and B by default (release 2.0). Each product setup, and
     ''' the dummy setup of the virtual installation, adds its product's letter to installed.txt. A
     ''' harmless ShutDown stand-in comes first in the folder and notes any restart in shutdown.txt.
     ''' productAMore ends A's file, after its [VERSION_SETTINGS] keys.
     ''' </summary>
-    Private Shared Function WriteBundle(Optional ByVal productAMore As String = "") As SetupRun
+    Private Shared Function WriteBundle(Optional ByVal productAMore As String = "", Optional ByVal letters As String = "AB") As SetupRun
         Dim run As New SetupRun
+        Dim codes = String.Concat(letters.Select(Function(letter) "PROD" & letter & vbCrLf))
         run.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Unattended Test" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Unattended Test" & vbCrLf &
                   "[DIALOG_SETUPLANGUAGE]" & vbCrLf & "English=1" & vbCrLf & "[DIALOG_SETTINGS]" & vbCrLf & "DialogSplashTimeOut=0" & vbCrLf &
-                  "[INSTALL_ORDER]" & vbCrLf & "PRODA" & vbCrLf & "PRODB" & vbCrLf & "[PRODUCT_TREEVIEW]" & vbCrLf & "PRODA" & vbCrLf & "PRODB" & vbCrLf)
+                  "[INSTALL_ORDER]" & vbCrLf & codes & "[PRODUCT_TREEVIEW]" & vbCrLf & codes)
         run.Write("Setup\en-US.rulf", "100=Administrator rights needed" & vbCrLf, unicode:=True)
-        For Each letter As String In {"A", "B"}
+        For Each letter As String In letters.Select(Function(c) c.ToString())
             run.Write(letter & "\" & letter & ".ssf", "[UNIT]" & vbCrLf & "FileType=PRODUCT" & vbCrLf & "SsfCode=PROD" & letter & vbCrLf & "SsfVersion=2.0" & vbCrLf &
                       "[ENGLISH]" & vbCrLf & "Title=Product " & letter & vbCrLf & "SetupFile=setup.sh" & vbCrLf & "SetupFileParameters=/OF:""[OPFILEFULLPATH]""" & vbCrLf &
                       "[OPFILE]" & vbCrLf & "OPFileFullPath=" & run.SwitchPathOf(letter & "\OPFILE.TXT") & vbCrLf &
@@ -119,6 +120,27 @@ Public Class UnattendedJobTests
         Assert.Equal(1641 And &HFF, run.Start("/RebootMode /virtualinstinifilename=virtual.ini /nooscheck"))
         Assert.Equal("AB", Installed(run))
         Assert.False(IO.File.Exists(run.PathOf("shutdown.txt")))
+    End Sub
+
+    ''' <summary>
+    ''' After the restart only the first setup applies its exception: C, the second, gets the
+    ''' default answer (no restart) instead of its own restart request.
+    ''' </summary>
+    <Fact>
+    Public Sub RebootModeAppliesTheExceptionOnlyToTheFirstSetupAfterTheRestart()
+        Dim run = WriteBundle(letters:="ABC")
+        run.Write("virtual.ini", "[Settings]" & vbCrLf & "DummySetup=dummy.sh" & vbCrLf & "DefaultDuration=0" & vbCrLf & "DefaultOPFileReturn=none.txt" & vbCrLf &
+                  "ExceptionProductCodes=PRODA;PRODB;PRODC" & vbCrLf & "[PRODA]" & vbCrLf & "OPFileReturn=restartnow.txt" & vbCrLf & "[PRODB]" & vbCrLf & "OPFileReturn=restartlater.txt" & vbCrLf &
+                  "[PRODC]" & vbCrLf & "OPFileReturn=restartnow.txt" & vbCrLf)
+        run.Write("restartnow.txt", "[RESULTS]" & vbCrLf & "SetupSucceeded=1" & vbCrLf & "RebootRequested=3" & vbCrLf)
+        run.Write("restartlater.txt", "[RESULTS]" & vbCrLf & "SetupSucceeded=1" & vbCrLf & "RebootRequested=1" & vbCrLf)
+        run.Write("Ra_Auto.ini", AnswerAOnly.Replace("[PRODB]" & vbCrLf & "Selected=False", "[PRODB]" & vbCrLf & "Selected=True" & vbCrLf & "[PRODC]" & vbCrLf & "Selected=True"))
+
+        Assert.Equal(11641 And &HFF, run.Start("/virtualinstinifilename=virtual.ini /nooscheck"))
+        Assert.Equal("A", Installed(run))
+
+        Assert.Equal(1641 And &HFF, run.Start("/RebootMode /virtualinstinifilename=virtual.ini /nooscheck"))
+        Assert.Equal("ABC", Installed(run))
     End Sub
 
     <Fact>
