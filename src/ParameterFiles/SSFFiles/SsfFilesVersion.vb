@@ -38,10 +38,10 @@ Namespace ParameterFiles.SSFFiles
 		Private Sub Start()
 
 			Try
-				Dim aa As String
+				Dim logMessage As String
 				If (_ssfProduct.Unit.SsfCode = "LICENSEMANAGER") Then
-					aa = ""
-					CommonFunction.PrintLog(aa, True)
+					logMessage = ""
+					CommonFunction.PrintLog(logMessage, True)
 				End If
 
 				GetInstalledversion()
@@ -74,17 +74,17 @@ Namespace ParameterFiles.SSFFiles
 					' _versionCounter still points at the entry matched in FoundVersions.
 					_ssfProduct.ActualVersionItem.ActualVersionActionItem = _ssfProduct.ActualVersionItem.ListVersionAction.Item(_versionCounter)
 					If (PublicInstances.PCommandline.LogCheckBoxStatus = True) Then
-						aa = "Class SSFFilesVersionV6 Function CheckVersionsSection is executed."
-						CommonFunction.PrintLogHeader(aa)
-						aa = "If IsSameVersion Then"
-						CommonFunction.PrintLog(aa)
-						aa = "---Change Checkbox Icon: " + EnumFunctions.GetStringCheckBoxStatus(_ssfProduct.CheckBox) & " Terms: IsSameVersion"
-						CommonFunction.PrintLog(aa)
+						logMessage = "Class SSFFilesVersionV6 Function CheckVersionsSection is executed."
+						CommonFunction.PrintLogHeader(logMessage)
+						logMessage = "If IsSameVersion Then"
+						CommonFunction.PrintLog(logMessage)
+						logMessage = "---Change Checkbox Icon: " + EnumFunctions.GetStringCheckBoxStatus(_ssfProduct.CheckBox) & " Terms: IsSameVersion"
+						CommonFunction.PrintLog(logMessage)
 					End If
 				Else
 					If (_ssfProduct.InstalledVersion = String.Empty) Then
-						aa = "FirstInstAction: " & _ssfProduct.ActualVersionItem.FirstInstAction.ActionString
-						CommonFunction.PrintLog(aa)
+						logMessage = "FirstInstAction: " & _ssfProduct.ActualVersionItem.FirstInstAction.ActionString
+						CommonFunction.PrintLog(logMessage)
 						_ssfProduct.VersionType = SsfProducts2.SsfProductParams.InstallStatus.NotInstalled
 						_ssfProduct.ActualVersionItem.ActualVersionActionItem = _ssfProduct.ActualVersionItem.FirstInstAction
 					Else
@@ -96,13 +96,13 @@ Namespace ParameterFiles.SSFFiles
 						End If
 
 						If checkVersionIsOnlyCheck Then
-							aa = "The installed version is newer." & Environment.NewLine & "DefaultAction: " & _ssfProduct.ActualVersionItem.DefaultAction.ActionString
-							CommonFunction.PrintLog(aa)
+							logMessage = "The installed version is newer." & Environment.NewLine & "DefaultAction: " & _ssfProduct.ActualVersionItem.DefaultAction.ActionString
+							CommonFunction.PrintLog(logMessage)
 							_ssfProduct.VersionType = SsfProducts2.SsfProductParams.InstallStatus.Smaller
 							_ssfProduct.ActualVersionItem.ActualVersionActionItem = _ssfProduct.ActualVersionItem.DefaultAction
 						ElseIf ((String.IsNullOrEmpty(Me._ssfProduct.VersionSettings.Release))) Then
-							aa = "Abort: [VERSION_SETTINGS] Release is empty for product :" + _ssfProduct.Unit.SsfCode
-							CommonFunction.PrintLog(aa)
+							logMessage = "Abort: [VERSION_SETTINGS] Release is empty for product :" + _ssfProduct.Unit.SsfCode
+							CommonFunction.PrintLog(logMessage)
 
 							CustomMessageBox.Show(CommonFunction.MakeMultipleLine(MainTemplateData.Resources.GetResource(ResourceId.DiscCheckMessage2)), MainTemplateData.Setupsini2.Params.ActualLanguageDepent.AppTitle, MsgBoxStyle.OkOnly, MessageBoxIcon.Warning)
 							CommonFunction.KillApplication(0)
@@ -127,8 +127,8 @@ Namespace ParameterFiles.SSFFiles
 									End If
 									_ssfProduct.ActualVersionItem.ActualVersionActionItem = _ssfProduct.ActualVersionItem.ListVersionAction.Item(_versionCounter)
 								Else
-									aa = "FirstInstAction: " & _ssfProduct.ActualVersionItem.FirstInstAction.ActionString
-									CommonFunction.PrintLog(aa)
+									logMessage = "FirstInstAction: " & _ssfProduct.ActualVersionItem.FirstInstAction.ActionString
+									CommonFunction.PrintLog(logMessage)
 									_ssfProduct.VersionType = SsfProducts2.SsfProductParams.InstallStatus.NotInstalled
 									_ssfProduct.ActualVersionItem.ActualVersionActionItem = _ssfProduct.ActualVersionItem.FirstInstAction
 								End If
@@ -140,8 +140,8 @@ Namespace ParameterFiles.SSFFiles
 				' process ends. If only the actual action is missing, it falls back to
 				' DefaultAction.
 				If ((_ssfProduct.ActualVersionItem.ActualVersionActionItem Is Nothing) And (_ssfProduct.ActualVersionItem.DefaultAction Is Nothing)) Then
-					aa = "Abort: [VERSION] section is not defined for product :" + _ssfProduct.Unit.SsfCode
-					CommonFunction.PrintLog(aa)
+					logMessage = "Abort: [VERSION] section is not defined for product :" + _ssfProduct.Unit.SsfCode
+					CommonFunction.PrintLog(logMessage)
 
 					CustomMessageBox.Show(CommonFunction.MakeMultipleLine(MainTemplateData.Resources.GetResource(ResourceId.DiscCheckMessage2)), MainTemplateData.Setupsini2.Params.ActualLanguageDepent.AppTitle, MsgBoxStyle.OkOnly, MessageBoxIcon.Warning)
 					CommonFunction.KillApplication(0)
@@ -185,10 +185,10 @@ Namespace ParameterFiles.SSFFiles
 		End Sub
 
 		Private Sub GetInstalledversion()
-			Dim cc As String
-			Dim dd() As String
-			Dim ee As String = String.Empty
-			Dim fd = String.Empty
+			Dim logMessage As String
+			Dim words() As String
+			Dim productPath As String = String.Empty
+			Dim installedVersionComponent = String.Empty
 
 			Try
 				' Sources are tried in this order: the exception list of the virtual installation
@@ -198,17 +198,17 @@ Namespace ParameterFiles.SSFFiles
 					If (_ssfProduct.Unit.FileType = SsfBaseUnitParams.FileTypes.Component) Then
 						If (PublicInstances.PMainTemplateData.VirtualInstIni.ExistComponentInExceptionList(_ssfProduct.Unit.SsfCode)) Then
 
-							fd = PublicInstances.PMainTemplateData.VirtualInstIni.GetComponent(_ssfProduct.Unit.SsfCode).InstalledTechVersion
+							installedVersionComponent = PublicInstances.PMainTemplateData.VirtualInstIni.GetComponent(_ssfProduct.Unit.SsfCode).InstalledTechVersion
 						End If
 					Else
 						If (PublicInstances.PMainTemplateData.VirtualInstIni.ExistProductInExceptionList(_ssfProduct.Unit.SsfCode)) Then
 
-							fd = PublicInstances.PMainTemplateData.VirtualInstIni.GetProdCode(_ssfProduct.Unit.SsfCode).InstalledTechVersion
+							installedVersionComponent = PublicInstances.PMainTemplateData.VirtualInstIni.GetProdCode(_ssfProduct.Unit.SsfCode).InstalledTechVersion
 						End If
 					End If
 				End If
-				If (Not (String.IsNullOrEmpty(fd))) Then
-					_ssfProduct.InstalledVersion = fd
+				If (Not (String.IsNullOrEmpty(installedVersionComponent))) Then
+					_ssfProduct.InstalledVersion = installedVersionComponent
 				ElseIf ((_ssfProduct.Unit.SsfCode).Equals("ACROREAD", StringComparison.OrdinalIgnoreCase)) Then
 
 					_ssfProduct.InstalledVersion = CommonFunction.GetAcrobatReaderVersion
@@ -216,18 +216,18 @@ Namespace ParameterFiles.SSFFiles
 
 					If (Not (PublicInstances.PCommandline.FirstInstall)) Then
 
-						For Each xx As SsfProducts2.SsfProductParams.VersionRegItem In _ssfProduct.VersionSettings.ListVersionReg.Values
+						For Each versionItem As SsfProducts2.SsfProductParams.VersionRegItem In _ssfProduct.VersionSettings.ListVersionReg.Values
 							If (MainTemplateData.CheckClientIni IsNot Nothing) Then
-								ee = MainTemplateData.CheckClientIni(_ssfProduct.Unit.SsfCode)
-								If ((Not (String.IsNullOrEmpty(ee)))) Then
+								productPath = MainTemplateData.CheckClientIni(_ssfProduct.Unit.SsfCode)
+								If ((Not (String.IsNullOrEmpty(productPath)))) Then
 
 									' The entry is split on ";": field 1 is the version, field 2
 									' the install path, and field 0 is not used. Example:
 									' "X;2.1;C:\Prog" gives "2.1" and "C:\Prog". Fewer than three
 									' fields throws, and the Catch below then skips the rest of
 									' the detection.
-									_ssfProduct.InstalledVersion = Split(ee, ";", -1, CompareMethod.Text)(1)
-									_ssfProduct.DefaultPath.RegDefaultDestPath = Split(ee, ";", -1, CompareMethod.Text)(2)
+									_ssfProduct.InstalledVersion = Split(productPath, ";", -1, CompareMethod.Text)(1)
+									_ssfProduct.DefaultPath.RegDefaultDestPath = Split(productPath, ";", -1, CompareMethod.Text)(2)
 									If (Not (String.IsNullOrEmpty(_ssfProduct.DefaultPath.RegDefaultDestPath))) Then
 										_ssfProduct.AlreadyInstalled = True
 
@@ -238,7 +238,7 @@ Namespace ParameterFiles.SSFFiles
 							End If
 
 							If (MainTemplateData.CheckClientIni Is Nothing) Then
-								_ssfProduct.InstalledVersion = xx.RegKeyValue
+								_ssfProduct.InstalledVersion = versionItem.RegKeyValue
 
 							End If
 							' When a package check is configured and its registry result differs
@@ -253,12 +253,12 @@ Namespace ParameterFiles.SSFFiles
 
 							' Cut keeps the part before the first "_", so "2.1_3" becomes "2.1".
 							' Otherwise every "_" becomes ".", so "2_1_3" becomes "2.1.3".
-							If (xx.Cut) Then
+							If (versionItem.Cut) Then
 
 								If (Not (_ssfProduct.InstalledVersion.IndexOf("_", StringComparison.OrdinalIgnoreCase) = -1)) Then
 
-									dd = Split(_ssfProduct.InstalledVersion, "_", -1, CompareMethod.Text)
-									_ssfProduct.InstalledVersion = dd(0)
+									words = Split(_ssfProduct.InstalledVersion, "_", -1, CompareMethod.Text)
+									_ssfProduct.InstalledVersion = words(0)
 								End If
 							Else
 
@@ -274,7 +274,7 @@ Namespace ParameterFiles.SSFFiles
 
 								If (MainTemplateData.CheckClientIni Is Nothing) Then
 
-									_ssfProduct.InstalledVersionString = GetKeyValueInRegistry(xx.RegKeyPath, "VersionString", xx.Is64Bit)
+									_ssfProduct.InstalledVersionString = GetKeyValueInRegistry(versionItem.RegKeyPath, "VersionString", versionItem.Is64Bit)
 									If (String.IsNullOrEmpty(_ssfProduct.InstalledVersionString)) Then
 
 										_ssfProduct.InstalledVersionString = String.Empty
@@ -289,11 +289,11 @@ Namespace ParameterFiles.SSFFiles
 				End If
 
 				If (Not (String.IsNullOrEmpty(_ssfProduct.InstalledVersion))) Then
-					cc = "Installed Version: " & _ssfProduct.InstalledVersion
-					CommonFunction.PrintLog(cc, True)
+					logMessage = "Installed Version: " & _ssfProduct.InstalledVersion
+					CommonFunction.PrintLog(logMessage, True)
 				Else
-					cc = "No Installed Version."
-					CommonFunction.PrintLog(cc, True)
+					logMessage = "No Installed Version."
+					CommonFunction.PrintLog(logMessage, True)
 				End If
 
 			Catch e As Exception
@@ -314,14 +314,14 @@ Namespace ParameterFiles.SSFFiles
 		End Function
 
 		Private Function IsSameVersion() As Boolean
-			Dim aa As String
+			Dim logMessage As String
 
 			Try
 
 				' An empty installed version never counts as the same version.
 				If CommonFunction.CompareVersion(_ssfProduct.VersionSettings.Release, _ssfProduct.InstalledVersion, CompareOperator.Equal, MainTemplateData.Setupsini2.Params.Checks.ChkVersion8Digits) AndAlso Not String.IsNullOrEmpty(_ssfProduct.InstalledVersion) Then
-					aa = "The product " + _ssfProduct.Unit.SsfCode + ":" + _ssfVersionString + " has the same version."
-					CommonFunction.PrintLog(aa)
+					logMessage = "The product " + _ssfProduct.Unit.SsfCode + ":" + _ssfVersionString + " has the same version."
+					CommonFunction.PrintLog(logMessage)
 					Return True
 				End If
 				Return False
@@ -333,8 +333,8 @@ Namespace ParameterFiles.SSFFiles
 		End Function
 
 		Private Function FoundVersions() As Boolean
-			Dim bb As String
-			Dim dd As Boolean = False
+			Dim logMessage As String
+			Dim isFound As Boolean = False
 
 			Try
 				Do
@@ -347,14 +347,14 @@ Namespace ParameterFiles.SSFFiles
 					If (Not (String.IsNullOrEmpty(_ssfVersionString))) AndAlso (Not (String.IsNullOrEmpty(_ssfProduct.InstalledVersion))) Then
 
 						If CommonFunction.CompareVersion(_ssfVersionString, _ssfProduct.InstalledVersion, CompareOperator.Equal, MainTemplateData.Setupsini2.Params.Checks.ChkVersion8Digits) Then
-							bb = "The product " + _ssfProduct.Unit.SsfCode + ":" + _ssfVersionString + " has the version" & _versionCounter
-							CommonFunction.PrintLog(bb)
-							dd = True
+							logMessage = "The product " + _ssfProduct.Unit.SsfCode + ":" + _ssfVersionString + " has the version" & _versionCounter
+							CommonFunction.PrintLog(logMessage)
+							isFound = True
 						End If
 					End If
-				Loop Until String.IsNullOrEmpty(_ssfVersionString) = True Or dd = True
+				Loop Until String.IsNullOrEmpty(_ssfVersionString) = True Or isFound = True
 
-				Return dd
+				Return isFound
 			Catch e As Exception
 				CommonFunction.PrintLogError(e)
 				Return False
@@ -362,7 +362,7 @@ Namespace ParameterFiles.SSFFiles
 		End Function
 
 		Private Function GetSsfVersion() As String
-			Dim aa As String = String.Empty
+			Dim ssfVersionString As String = String.Empty
 
 			Try
 
@@ -371,19 +371,19 @@ Namespace ParameterFiles.SSFFiles
 				' IsVersionBiggerThanInst. An entry with an empty Version ends those loops early
 				' as well.
 				If (_ssfProduct.ActualVersionItem.ListVersionAction.Count >= _versionCounter) Then
-					aa = _ssfProduct.ActualVersionItem.ListVersionAction(_versionCounter).Version
+					ssfVersionString = _ssfProduct.ActualVersionItem.ListVersionAction(_versionCounter).Version
 
 					' Both placeholders stand for the product's Release.
-					If ((aa.Equals("[BUILD]", StringComparison.OrdinalIgnoreCase))) Then
-						aa = _ssfProduct.VersionSettings.Release
+					If ((ssfVersionString.Equals("[BUILD]", StringComparison.OrdinalIgnoreCase))) Then
+						ssfVersionString = _ssfProduct.VersionSettings.Release
 					End If
 
-					If ((aa.Equals("[RELEASE]", StringComparison.OrdinalIgnoreCase))) Then
-						aa = _ssfProduct.VersionSettings.Release
+					If ((ssfVersionString.Equals("[RELEASE]", StringComparison.OrdinalIgnoreCase))) Then
+						ssfVersionString = _ssfProduct.VersionSettings.Release
 					End If
 				End If
 
-				Return aa
+				Return ssfVersionString
 			Catch e As Exception
 				CommonFunction.PrintLogError(e)
 				Return String.Empty
@@ -391,7 +391,7 @@ Namespace ParameterFiles.SSFFiles
 		End Function
 
 		Private Function IsVersionBiggerThanInst() As Boolean
-			Dim aa As String
+			Dim logMessage As String
 			Dim found As Boolean
 
 			Try
@@ -407,8 +407,8 @@ Namespace ParameterFiles.SSFFiles
 						_ssfVersionString = CommonFunction.MakeVersionString(_ssfVersionString, MainTemplateData.Setupsini2.Params.Checks.ChkVersion8Digits)
 
 						If CommonFunction.CompareVersion(_ssfProduct.InstalledVersion, _ssfVersionString, CompareOperator.Bigger, MainTemplateData.Setupsini2.Params.Checks.ChkVersion8Digits) Then
-							aa = "For the product " + _ssfProduct.Unit.SsfCode + " there is a version in the SSF-Files, but this is bigger then the installed version. Installed Version=" + _ssfProduct.InstalledVersion
-							CommonFunction.PrintLog(aa)
+							logMessage = "For the product " + _ssfProduct.Unit.SsfCode + " there is a version in the SSF-Files, but this is bigger then the installed version. Installed Version=" + _ssfProduct.InstalledVersion
+							CommonFunction.PrintLog(logMessage)
 							found = True
 						End If
 					End If
