@@ -342,11 +342,11 @@ Namespace ParameterFiles.SSFFiles
     Private Sub IniUpdateDependenciesSection()
       Try
         ' The last argument selects the 64-bit rows only when the unit is marked for 64-bit.
-        Dim key11 As DataRow() = BundleXmlAdapter.GetSSFCodeDataRows(BundleXmlAdapter.DataTableNames.UpdateDependencies, _activeProductData.Unit.SsfCode, CBool(IIf(_activeProduct.Unit.ForOsArchitectur = SsfProductParams.ForOSArchitectur._64Bit, True, False))) ' Bitness-allgemein
-        If key11 IsNot Nothing AndAlso key11.Length > 0 Then
-          For i As Integer = 0 To key11.GetUpperBound(0)
+        Dim rows As DataRow() = BundleXmlAdapter.GetSSFCodeDataRows(BundleXmlAdapter.DataTableNames.UpdateDependencies, _activeProductData.Unit.SsfCode, CBool(IIf(_activeProduct.Unit.ForOsArchitectur = SsfProductParams.ForOSArchitectur._64Bit, True, False))) ' Bitness-allgemein
+        If rows IsNot Nothing AndAlso rows.Length > 0 Then
+          For i As Integer = 0 To rows.GetUpperBound(0)
             ' The third column of each matching row holds the dependency that gets added.
-            _activeProduct.ListUpdateDependencies.Add(key11(i).Item(2).ToString)
+            _activeProduct.ListUpdateDependencies.Add(rows(i).Item(2).ToString)
           Next
         End If
       Catch ex As Exception
