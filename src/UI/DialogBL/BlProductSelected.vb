@@ -152,7 +152,7 @@ Friend Class BlProductSelected
 
             estimatedTimeInMinutes = CInt(Me._estimatedTime - Int(Me._estimatedTime / 60) * 60)
             If estimatedTimeInMinutes < 0 Then
-                estimatedTimeInMinutes *= CInt(-1)
+                estimatedTimeInMinutes *= -1
             End If
             ' Hours are the floored quotient and minutes the rest. For example, 135 minutes gives
             ' "02:15", and 6000 minutes gives "100:00" because 00 is only a minimum width. CUInt
