@@ -38,13 +38,13 @@ Partial Friend NotInheritable Class BlInstall
     Dim ssfProductParams = New SsfProductParams
     ' This defaults to True. Only in invisible mode does the product's HideWindowInvisibleMode
     ' setting decide it.
-    Dim hihePriority = True
+    Dim isHideInvisibleMode = True
 
     Try
       ssfProductParams = _ssfProducts.ListSsfParams(ssfCode)
 
       If PCommandline.InvisibleMode Then
-        hihePriority = ssfProductParams.DuringInstall.HideWindowInvisibleMode
+        isHideInvisibleMode = ssfProductParams.DuringInstall.HideWindowInvisibleMode
       End If
 
       ' With no 32-bit setup file, all four 64-bit fields are copied over together so path and
@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class BlInstall
           _shellAdapter.CallShellExeAndWait(_mainHWnd, setupPath, setupParameters,
                                             ssfProductParams.DuringInstall.HideWindow,
                                             ssfProductParams.DuringInstall.ShowDialogWait,
-                                            ssfProductParams.WorkDir, False, True, hihePriority)
+                                            ssfProductParams.WorkDir, False, True, isHideInvisibleMode)
         Else
           'Start all installationfiles(GeneralStarter, MSI, RA-Package)
           'do not wait for setups like:MSDTC , WCU
@@ -127,14 +127,14 @@ Partial Friend NotInheritable Class BlInstall
             _shellAdapter.CallShellExeAndWait(_mainHWnd, setupPath, setupParameters,
                                               ssfProductParams.DuringInstall.HideWindow,
                                               ssfProductParams.DuringInstall.ShowDialogWait,
-                                              ssfProductParams.WorkDir, False, False, hihePriority)
+                                              ssfProductParams.WorkDir, False, False, isHideInvisibleMode)
           Else
             ' Only this path returns a process. It does not wait, and the two-second pause gives
             ' the started setup time to come up.
             ps = _shellAdapter.CallShellExe(_mainHWnd, setupPath, setupParameters,
                                             ssfProductParams.DuringInstall.HideWindow,
                                             ssfProductParams.DuringInstall.ShowDialogWait,
-                                            ssfProductParams.WorkDir, False, hihePriority)
+                                            ssfProductParams.WorkDir, False, isHideInvisibleMode)
             CommonFunction.Wait(2)
           End If
         End If
