@@ -418,15 +418,15 @@ Namespace StaticClasses
 
                                 'Generate IniFile
                                 If (listStartAppOnItem(setupsIniIndex).SaveExeNeedIniFile) Then
-                                    Dim PIniDailog2 As New IniFile
+                                    Dim iniFileSaveExe As New IniFile
                                     ' The ini file is named after the main file plus ".ini", so
                                     ' "tool.exe" gives "tool.exe.ini" next to the copied file.
-                                    PIniDailog2.FullPath = saveExeTo + fileName + ".ini"
-                                    PIniDailog2.SectionName = "General"
+                                    iniFileSaveExe.FullPath = saveExeTo + fileName + ".ini"
+                                    iniFileSaveExe.SectionName = "General"
                                     'RegistryKey
-                                    PIniDailog2.PutString("RegistryKey", listStartAppOnItem(setupsIniIndex).RegistryKey + "\" + listStartAppOnItem(setupsIniIndex).RegistryValueName)
+                                    iniFileSaveExe.PutString("RegistryKey", listStartAppOnItem(setupsIniIndex).RegistryKey + "\" + listStartAppOnItem(setupsIniIndex).RegistryValueName)
                                     'AutoStartLink
-                                    PIniDailog2.PutString("AutoStartLink", IO.Path.Combine(GetSystemFolder(SpecialFolders.CommonStartup), listStartAppOnItem(setupsIniIndex).SaveExeLinkToAutoStart) + ".lnk")
+                                    iniFileSaveExe.PutString("AutoStartLink", IO.Path.Combine(GetSystemFolder(SpecialFolders.CommonStartup), listStartAppOnItem(setupsIniIndex).SaveExeLinkToAutoStart) + ".lnk")
 
                                     PIniStartOn = saveExeTo + fileName + ".ini"
                                 End If
