@@ -94,8 +94,8 @@ Public NotInheritable Class DcFreeDriveSpace
         Dim dataTarget As String = String.Empty
         Dim dataFreeSpace() As String
         Dim driveArray As New Tools.ArrayString
+        Dim capacityArray As New Tools.ArrayString
         Dim freeSpaceArray As New Tools.ArrayString
-        Dim maxCapacityArray As New Tools.ArrayString
 
         Dim Item As ListViewItem
 
@@ -111,8 +111,8 @@ Public NotInheritable Class DcFreeDriveSpace
                     ' before any column is added, and the list stays empty.
                     dataFreeSpace = dataTarget.Split(";"c)
                     driveArray.Add(dataFreeSpace(0))
-                    freeSpaceArray.Add(dataFreeSpace(1).Trim)
-                    maxCapacityArray.Add(dataFreeSpace(2).Trim)
+                    capacityArray.Add(dataFreeSpace(1).Trim)
+                    freeSpaceArray.Add(dataFreeSpace(2).Trim)
                     i = i + 1
                 Else
                     Exit Do
@@ -129,8 +129,8 @@ Public NotInheritable Class DcFreeDriveSpace
                     ' The drive text is shown exactly as stored in the client file; no colon is
                     ' appended here.
                     Item.Text = driveArray(i)
+                    Item.SubItems.Add(capacityArray(i))
                     Item.SubItems.Add(freeSpaceArray(i))
-                    Item.SubItems.Add(maxCapacityArray(i))
                     ListView1.Items.Add(Item)
                 End If
             Next
