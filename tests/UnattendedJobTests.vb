@@ -80,6 +80,18 @@ Public Class UnattendedJobTests
         Assert.Equal("A", Installed(run))
     End Sub
 
+    ''' <summary>A's first term line fails (a file that must exist is missing); the AND line after it holds.</summary>
+    <Fact>
+    Public Sub SilentInstallLeavesOutAProductWhoseFirstTermLineFailsThoughTheNextHolds()
+        Dim run = WriteBundle("[TERMS]" & vbCrLf & "FILE]-[[RSEXEFOLDER]missing.txt]-[Exist]-[_]-[TermMsg0]-[1" & vbCrLf &
+                              "FILE]-[[RSEXEFOLDER]Setups.ini]-[Exist]-[_]-[TermMsg0]-[1 AND FILE]-[[RSEXEFOLDER]dummy.sh]-[Exist]-[_]-[TermMsg0]-[1" & vbCrLf)
+        run.Write("answers\Ra_Auto.ini", AnswerAOnly)
+
+        run.Start("/silent=" & run.SwitchPathOf("answers\Ra_Auto.ini") & " /nooscheck")
+
+        Assert.Equal("", Installed(run))
+    End Sub
+
     <Fact>
     Public Sub SilentInstallEndsWith1001AndNotesItInTheAnswerFileWhenTheDriveIsTooSmall()
         Dim run = WriteBundle("[MEASUREMENT]" & vbCrLf & "ProgramDiskspace=999999999" & vbCrLf)
