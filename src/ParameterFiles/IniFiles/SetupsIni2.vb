@@ -2686,7 +2686,7 @@ Namespace ParameterFiles.IniFiles
                         Params.Background.CaptionColor = SetupsIniParams.BackgroundCaptionColor.White
 
                     Case "black", "1"
-                        Params.Background.CaptionColor = SetupsIniParams.BackgroundCaptionColor.DarkGray
+                        Params.Background.CaptionColor = SetupsIniParams.BackgroundCaptionColor.Black
 
                     Case "darkgray", "2"
                         Params.Background.CaptionColor = SetupsIniParams.BackgroundCaptionColor.DarkGray
