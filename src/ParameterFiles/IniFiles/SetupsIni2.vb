@@ -745,7 +745,7 @@ Namespace ParameterFiles.IniFiles
         ''' <summary>
         ''' Selects the language section and the language-specific files from a language name. A
         ''' null or empty name changes nothing. A section missing from the file falls back to
-        ''' English.
+        ''' English; without an English section the selection stays as it was.
         ''' </summary>
         Public Sub SetLanguageDepent(language As String)
 
@@ -786,7 +786,7 @@ Namespace ParameterFiles.IniFiles
 
                             Params.ActualLanguageDepent = Params.ListLanguageDependentSections(item)
                             ActualSetupLanguage = item
-                        Else
+                        ElseIf Params.ListLanguageDependentSections.ContainsKey(LanguageDependentSections.English) Then
                             Params.ActualLanguageDepent = Params.ListLanguageDependentSections(LanguageDependentSections.English)
                             ActualSetupLanguage = LanguageDependentSections.English
 
@@ -801,10 +801,12 @@ Namespace ParameterFiles.IniFiles
 
                 End If
             Catch ex As Exception
-                ' On failure English is forced. The four language-specific file paths keep their
-                ' previous values.
-                Params.ActualLanguageDepent = Params.ListLanguageDependentSections(LanguageDependentSections.English)
-                ActualSetupLanguage = LanguageDependentSections.English
+                ' On failure English is forced when the file has an English section. The four
+                ' language-specific file paths keep their previous values.
+                If Params.ListLanguageDependentSections.ContainsKey(LanguageDependentSections.English) Then
+                    Params.ActualLanguageDepent = Params.ListLanguageDependentSections(LanguageDependentSections.English)
+                    ActualSetupLanguage = LanguageDependentSections.English
+                End If
                 CommonFunction.PrintLogError(ex, "")
             End Try
         End Sub
