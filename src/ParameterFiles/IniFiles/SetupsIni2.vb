@@ -1765,8 +1765,8 @@ Namespace ParameterFiles.IniFiles
                         startApp.SetupFileHideWindow = CBool(GetParameterValueInList("SetupFileHideWindow_" + CStr(nextIndex), listStartAppOn, "False"))
 
                         ' A missing InstallType_n defaults to "-1". Both the number and the word
-                        ' forms are accepted, and any other text means All.
-                        Select Case GetParameterValueInList("InstallType_" + CStr(nextIndex), listStartAppOn, CStr(-1))
+                        ' forms (in any case) are accepted, and any other text means All.
+                        Select Case GetParameterValueInList("InstallType_" + CStr(nextIndex), listStartAppOn, CStr(-1)).ToLowerInvariant
                             Case "0", "onlyinst"
                                 startApp.InstallType = RsEnums.InstallType.OnlyInst
                             Case "1", "onlyupdate"
