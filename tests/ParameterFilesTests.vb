@@ -33,4 +33,34 @@ Public Class ParameterFilesTests
         Assert.Equal("New bundle", data.Setupsini2.Params.Bundle.Title)
     End Sub
 
+    <Fact>
+    Public Sub SetupsIniBackgroundCaptionColorBlackIsBlack()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Colour" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Colour" & vbCrLf &
+                     "[BACKGROUND]" & vbCrLf & "CaptionColor=Black" & vbCrLf)
+
+        Assert.Equal(SetupsIni2.SetupsIniParams.BackgroundCaptionColor.Black, bundle.ReadSetupsIni().Setupsini2.Params.Background.CaptionColor)
+    End Sub
+
+    <Fact>
+    Public Sub SetupsIniWithoutEnglishKeepsTheSectionWhenTheChosenLanguageIsMissing()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=German only" & vbCrLf & "[GERMAN]" & vbCrLf & "AppTitle=Deutsch" & vbCrLf)
+        Dim setupsIni = bundle.ReadSetupsIni().Setupsini2
+        setupsIni.SetLanguageDepent("German")
+
+        setupsIni.SetLanguageDepent("French")
+
+        Assert.Equal("Deutsch", setupsIni.Params.ActualLanguageDepent.AppTitle)
+    End Sub
+
+    <Fact>
+    Public Sub SetupsIniStartAppInstallTypeIsReadAsTheConverterWritesIt()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Start" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Start" & vbCrLf &
+                     "[STARTAPP_ONEND]" & vbCrLf & "SetupFile_1=tool.exe" & vbCrLf & "InstallType_1=OnlyUpdate" & vbCrLf)
+
+        Assert.Equal(Siemens.Automation.Setup.RaSetup.Tools.RsEnums.InstallType.OnlyUpdate, bundle.ReadSetupsIni().Setupsini2.Params.ListStartAppOnEnd.Single().InstallType)
+    End Sub
+
 End Class
