@@ -767,6 +767,8 @@ Namespace ParameterFiles.IniFiles
                     Select Case temp
                         Case "Englishusa", "Englishuk"
                             item = LanguageDependentSections.English
+                        Case "China"
+                            item = LanguageDependentSections.Chinese
                         Case "Chinatraditional"
                             item = LanguageDependentSections.Taiwanese
                         Case "Spanishmodernsort"
