@@ -63,4 +63,17 @@ Public Class ParameterFilesTests
         Assert.Equal(Siemens.Automation.Setup.RaSetup.Tools.RsEnums.InstallType.OnlyUpdate, bundle.ReadSetupsIni().Setupsini2.Params.ListStartAppOnEnd.Single().InstallType)
     End Sub
 
+    <Fact>
+    Public Sub SetupsIniChineseSectionIsChosenByTheChineseLocaleName()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Chinese" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=English" & vbCrLf &
+                     "[CHINESE]" & vbCrLf & "AppTitle=Chinese" & vbCrLf)
+        Dim setupsIni = bundle.ReadSetupsIni().Setupsini2
+
+        ' As the unattended setup passes the Chinese setup language.
+        setupsIni.SetLanguageDepent(Siemens.Automation.Setup.RaSetup.UI.Language.LanguageEnums.LanguageApiValues.China.ToString)
+
+        Assert.Equal("Chinese", setupsIni.Params.ActualLanguageDepent.AppTitle)
+    End Sub
+
 End Class
