@@ -76,4 +76,13 @@ Public Class ParameterFilesTests
         Assert.Equal("Chinese", setupsIni.Params.ActualLanguageDepent.AppTitle)
     End Sub
 
+    <Fact>
+    Public Sub ProductStartAppInstallTypeIsReadAsTheConverterWritesIt()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Start" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Start" & vbCrLf)
+        bundle.Write("A/ProductA.ssf", TestBundle.Product("PRODA", "Product A", "1.0", more:="[STARTAPP_ONEND]" & vbCrLf & "SetupFile_1=tool.exe" & vbCrLf & "InstallType_1=OnlyUpdate" & vbCrLf))
+
+        Assert.Equal(Siemens.Automation.Setup.RaSetup.Tools.RsEnums.InstallType.OnlyUpdate, bundle.ReadProducts().SsfMain.SsfProducts2.ListSsfParams("PRODA").ListStartAppOnEnd.Single().InstallType)
+    End Sub
+
 End Class

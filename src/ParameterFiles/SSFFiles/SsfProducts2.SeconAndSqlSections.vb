@@ -38,9 +38,8 @@ Namespace ParameterFiles.SSFFiles
                         sItem.SetupFile = currentValue
                         sItem.SetupFileParameters = GetParameterValueInList("SetupFileParameters_" & i, listStartAppOn, "")
                         sItem.SetupFileHideWindow = CBool(GetParameterValueInList("SetupFileHideWindow_" & i, listStartAppOn, "False"))
-                        ' The match is case-sensitive, so "OnlyInst" falls through to Case Else.
-                        ' Unknown text gives InstallType.All.
-                        Select Case GetParameterValueInList("InstallType_" & i, listStartAppOn, CStr(CInt(Tools.RsEnums.InstallType.All)))
+                        ' The words are matched in any case. Unknown text gives InstallType.All.
+                        Select Case GetParameterValueInList("InstallType_" & i, listStartAppOn, CStr(CInt(Tools.RsEnums.InstallType.All))).ToLowerInvariant
                             Case "all", "-1"
                                 sItem.InstallType = Tools.RsEnums.InstallType.All
                             Case "onlyinst", "0"
