@@ -85,4 +85,18 @@ Public Class ParameterFilesTests
         Assert.Equal(Siemens.Automation.Setup.RaSetup.Tools.RsEnums.InstallType.OnlyUpdate, bundle.ReadProducts().SsfMain.SsfProducts2.ListSsfParams("PRODA").ListStartAppOnEnd.Single().InstallType)
     End Sub
 
+    <Fact>
+    Public Sub OsDefaultKeyAlsoSupportsWin11AndWin2022WithoutABaseConfiguration()
+        Dim bundle As New TestBundle
+        bundle.Write("Os.ini", "[OS]" & vbCrLf & "Default=1" & vbCrLf)
+        Dim iniFile As New Siemens.Automation.Setup.RaSetup.Tools.IniFile With {.FullPath = Path.Combine(bundle.Folder, "Os.ini")}
+        Dim osTerm As New Siemens.Automation.Setup.RaSetup.ParameterFiles.Common.OsTermItem
+
+        osTerm.GetOsSection(iniFile)
+
+        Assert.True(osTerm.Win10X64)
+        Assert.True(osTerm.Win11)
+        Assert.True(osTerm.Win2022)
+    End Sub
+
 End Class

@@ -798,6 +798,8 @@ Namespace ParameterFiles.Common
 			_isDefaultWin10X64 = DefaultValue
 			_isDefaultWin2016 = DefaultValue
 			_isDefaultWin2019 = DefaultValue
+			_isDefaultWin11 = DefaultValue
+			_isDefaultWin2022 = DefaultValue
 		End Sub
 	End Class
 End Namespace
