@@ -43,4 +43,30 @@ Public Class UninstallTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Selecting a product for removal selects the components it removes with it, also after the
+    ''' products page's dependency pass has handled a setup dependency of another type.
+    ''' </summary>
+    <Fact>
+    Public Sub SelectingAProductForRemovalSelectsItsUninstallDependencyAfterADependencyPass()
+        PublicInstances.PCommandline = New Siemens.Automation.Setup.RaSetup.ShellClasses.CommandLine
+        Dim products As New SsfProducts2
+        For Each code As String In {"OWNER", "GREYED", "REMOVER", "COMPONENT"}
+            Dim product As New SsfProducts2.SsfProductParams With {.IsCheckTerm = True}
+            product.Unit.SsfCode = code
+            products.AddItem(product)
+        Next
+        products.ListSsfParams("OWNER").Selected = True
+        products.ListSsfParams("OWNER").ListDependencies.Add(New SsfBaseParams.DependenciesItem With {.SSFCode = "GREYED", .Command = RsEnums.DependencyType.UncheckGrey})
+        products.ListSsfParams("REMOVER").ListUninstallDependencies.Add("COMPONENT")
+        Dim logic As New Siemens.Automation.Setup.RaSetup.UI.CheckBoxLogic With {.ListSsfFile = products}
+        logic.CheckAllSetupDependencies()
+
+        products.ListSsfParams("REMOVER").Selected = True
+        logic.CheckUninstallDependencies("REMOVER", Nothing)
+
+        Assert.True(products.ListSsfParams("COMPONENT").Selected)
+        Assert.Equal(RsEnums.CheckBoxStatus.GreyChecked, products.ListSsfParams("COMPONENT").CheckBox)
+    End Sub
+
 End Class

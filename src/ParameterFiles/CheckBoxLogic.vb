@@ -94,6 +94,7 @@ Friend NotInheritable Class CheckBoxLogic
   Public Sub CheckDeInstallDependencies(ByVal productCode As String, ByVal mainTemplateData As MainTemplateData)
     Try
       SelectedProduct = productCode
+      _actualSetupDependenceType = RsEnums.SetupDependenceType.Force
       Dim strBuffer As String = "Check " & ListSsfFile.Item(SelectedProduct).ProductCode & " ComponentToDeinstallCount " & ListSsfFile.Item(SelectedProduct).ListComponentToDeinstall.Count.ToString
       Call PrintLog(strBuffer)
       If ListSsfFile.Item(SelectedProduct).ListComponentToDeinstall.Count > 0 Then
@@ -113,8 +114,7 @@ Friend NotInheritable Class CheckBoxLogic
               _actualSetupDependenceId = String.Empty
             End If
           End If
-          ' CheckModus and UnCheckModus are called without setting _actualSetupDependenceType, so
-          ' their Select Case uses the type from the last FindSetupDependencies pass.
+          ' CheckModus and UnCheckModus handle each entry as a Force dependency.
           If Not String.IsNullOrEmpty(_actualSetupDependenceId) Then
             If ListSsfFile.Item(SelectedProduct).Selected = True Then
               Call CheckModus()
@@ -951,8 +951,8 @@ Friend NotInheritable Class CheckBoxLogic
         _actualSetupDependenceId = setupDependencie.ProductCode.ToUpperInvariant
         If ListSsfFile.Items.ContainsKey(_actualSetupDependenceId) Then
           If CheckAdditionalRequirements() AndAlso CheckAdditionalNoAction() Then
-            ' _actualSetupDependenceType is set only on this path. The ElseIf path and
-            ' CheckDeInstallDependencies use whatever value an earlier pass left.
+            ' In this loop _actualSetupDependenceType is set only on this path. The ElseIf path uses
+            ' whatever value an earlier pass left.
             _actualSetupDependenceType = setupDependencie.DependenceType
             If ListSsfFile.Item(SelectedProduct).Selected = True Then
               Call CheckModus()

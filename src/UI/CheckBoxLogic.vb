@@ -146,6 +146,7 @@ Friend Class CheckBoxLogic
         Try
             SelectedSSFCode = ssfCode
             SelectedISSFFile = ListSsfFile.Item(SelectedSSFCode)
+            _actualSetupDependenceType = RsEnums.DependencyType.Force
             If PublicInstances.PCommandline.LogCheckBoxStatus Then
                 CommonFunction.PrintLog("Check " & ssfCode & " ComponentToUninstallCount " & SelectedISSFFile.ListUninstallDependencies.Count, True)
             End If
@@ -172,9 +173,7 @@ Friend Class CheckBoxLogic
                         End If
                     End If
 
-                    ' CheckModus and UnCheckModus read _actualSetupDependenceType, which this
-                    ' method never sets. The type left by the most recent FindSetupDependencies
-                    ' step is the one that applies here.
+                    ' CheckModus and UnCheckModus handle each entry as a Force dependency.
                     If Not String.IsNullOrEmpty(_actualDependenceId) Then
                         If SelectedISSFFile.Selected Then
                             CheckModus()
@@ -406,7 +405,8 @@ Friend Class CheckBoxLogic
     ''' </summary>
     Protected _actualDependenceId As String
     ''' <summary>
-    ''' Set only in FindSetupDependencies, just before CheckModus or UnCheckModus runs.
+    ''' Set in FindSetupDependencies and CheckUninstallDependencies, before CheckModus or
+    ''' UnCheckModus runs.
     ''' </summary>
     Protected _actualSetupDependenceType As RsEnums.DependencyType
     Private _checkBoxStatus As RsEnums.CheckBoxStatus
