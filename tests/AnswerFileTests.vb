@@ -146,4 +146,22 @@ Public Class AnswerFileTests
         Assert.Equal({"[B]", "2=x", "1=y", "[C]", "Item", "[A]", "Z=z"}, IO.File.ReadAllLines(file))
     End Sub
 
+    ''' <summary>SeCon answers in its OPFILE.INI: a stand-in writes the RESULTS section with two numbered feature messages.</summary>
+    <Fact>
+    Public Sub SeconFeatureMessagesAreTakenFromTheNumberedResultKeys()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Secon bundle" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Secon" & vbCrLf)
+        bundle.Write("A/ProductA.ssf", TestBundle.Product("PRODA", "Product A", "1.0", more:="[SECON]" & vbCrLf & "XML_1=firewall.xml" & vbCrLf))
+        bundle.Write("A/firewall.xml", "<Security/>")
+        bundle.Write("SeCon.sh", "#!/bin/sh" & vbLf & "printf '[RESULTS]\r\nCriticalError=0\r\nCriticalErrorMessage=\r\nCriticalFeatureErrorMessage1=Port 102 stays closed\r\nCriticalFeatureErrorMessage2=Share stays off\r\n' > ""$1""" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(bundle.Folder, "SeCon.sh") & """").WaitForExit()
+        Dim data = bundle.ReadProducts()
+        StaticClasses.PublicInstances.PSecon.SeconExe = Path.Combine(bundle.Folder, "SeCon.sh")
+
+        Assert.True(StaticClasses.PublicInstances.PSecon.CheckAfterBeforFeatures(data.SsfMain.SsfProducts2.ListSsfParams("PRODA"), Secon.SeconInstallationMoment.Before))
+
+        Assert.Equal("Port 102 stays closed", StaticClasses.PublicInstances.PSecon(0))
+        Assert.Equal("Share stays off", StaticClasses.PublicInstances.PSecon(1))
+    End Sub
+
 End Class

@@ -425,14 +425,14 @@ Friend NotInheritable Class Secon
             _isContainCriticalFeatures = _iniFile.GetBoolean(ListOpFileStrings(SeconOpFileStrings.ResultsContainCriticalFeatuers), False)
             CommonFunction.PrintLog("  " & ListOpFileStrings(SeconOpFileStrings.ResultsContainCriticalFeatuers) & "=" & _isContainCriticalFeatures)
 
-            ' Reads CriticalErrorMessage1, 2, ... and stops at the first missing or empty key. For
+            ' Reads CriticalFeatureErrorMessage1, 2, ... and stops at the first missing or empty key. For
             ' example, keys 1, 2 and 4 yield two messages.
             i = 1
             Do
-                errorMessage = _iniFile.GetString(ListOpFileStrings(SeconOpFileStrings.ResultsCriticalErrorMessage) & i, "", False)
+                errorMessage = _iniFile.GetString(ListOpFileStrings(SeconOpFileStrings.ResultsCriticalFeatureErrorMessage) & i, "", False)
                 If Not String.IsNullOrEmpty(errorMessage) Then
                     _listCriticalFeatureErrorMsg.Add(errorMessage)
-                    CommonFunction.PrintLog("  " & ListOpFileStrings(SeconOpFileStrings.ResultsCriticalErrorMessage) & i & "=" & errorMessage)
+                    CommonFunction.PrintLog("  " & ListOpFileStrings(SeconOpFileStrings.ResultsCriticalFeatureErrorMessage) & i & "=" & errorMessage)
                 Else : Exit Do : End If
                 i = i + 1
             Loop

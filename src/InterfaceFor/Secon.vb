@@ -108,7 +108,7 @@ Namespace InterfaceFor
         End Property
 
         ''' <summary>
-        ''' The messages CheckResult collected from the numbered CriticalErrorMessage keys, in their
+        ''' The messages CheckResult collected from the numbered CriticalFeatureErrorMessage keys, in their
         ''' order.
         ''' </summary>
         Default Public ReadOnly Property CriticalFeatureErrorMessage(ByVal index As Short) As String
@@ -409,15 +409,15 @@ Namespace InterfaceFor
                 _isContainCriticalFeatures = _iniFile.GetBoolean(ListOpFileStrings(SeconOpFileStrings.ResultsContainCriticalFeatuers), False)
                 PrintLog("  " & ListOpFileStrings(SeconOpFileStrings.ResultsContainCriticalFeatuers) & "=" & _isContainCriticalFeatures)
 
-                ' Numbered messages CriticalErrorMessage1, CriticalErrorMessage2, ... are read
+                ' Numbered messages CriticalFeatureErrorMessage1, 2, ... are read
                 ' until the first empty or missing key. With 1 and 2 set and 3 missing, two
                 ' messages are kept and a later 4 is never read.
                 Dim index As Integer = 1
                 Do
-                    esstring = _iniFile.GetString(ListOpFileStrings(SeconOpFileStrings.ResultsCriticalErrorMessage) & index, "", False)
+                    esstring = _iniFile.GetString(ListOpFileStrings(SeconOpFileStrings.ResultsCriticalFeatureErrorMessage) & index, "", False)
                     If Not String.IsNullOrEmpty(esstring) Then
                         _listCriticalFeatureErrorMsg.Add(esstring)
-                        PrintLog("  " & ListOpFileStrings(SeconOpFileStrings.ResultsCriticalErrorMessage) & index & "=" & esstring)
+                        PrintLog("  " & ListOpFileStrings(SeconOpFileStrings.ResultsCriticalFeatureErrorMessage) & index & "=" & esstring)
                     Else
                         Exit Do
                     End If
