@@ -221,4 +221,26 @@ Public Class UnattendedJobTests
         Assert.Matches("\[TARGETDRIVES\]\r\nDrive0=C:;[1-9]", client)
     End Sub
 
+    ''' <summary>
+    ''' Before the restart A asks for, the two values named in [REBOOT_REGISTRY_SAVE_RESTORE] are moved
+    ''' to the saved copies; they share a value name but sit in different keys.
+    ''' </summary>
+    <Fact>
+    Public Sub RestartKeepsASavedCopyOfEachListedValueThoughTwoShareAName()
+        Dim run = WriteBundle(letters:="A")
+        IO.File.AppendAllText(run.PathOf("Setups.ini"), "[REBOOT_REGISTRY_SAVE_RESTORE]" & vbCrLf & "SOFTWARE\ToolA\Run\Start" & vbCrLf & "SOFTWARE\ToolB\Run\Start" & vbCrLf)
+        run.Write("virtual.ini", "[Settings]" & vbCrLf & "DummySetup=dummy.sh" & vbCrLf & "DefaultDuration=0" & vbCrLf & "DefaultOPFileReturn=restartnow.txt" & vbCrLf & "ExceptionProductCodes=PRODA" & vbCrLf)
+        run.Write("restartnow.txt", "[RESULTS]" & vbCrLf & "SetupSucceeded=1" & vbCrLf & "RebootRequested=3" & vbCrLf)
+        run.Write("Ra_Auto.ini", AnswerAOnly)
+        For Each tool As String In {"a", "b"}
+            run.Write("registry\LocalMachine\software\tool" & tool & "\run\values.xml", "<values>" & vbLf & "<value name=""Start"" type=""string"">" & tool & ".exe</value>" & vbLf & "</values>" & vbLf)
+        Next
+
+        Assert.Equal(11641 And &HFF, run.Start("/virtualinstinifilename=virtual.ini /nooscheck"))
+
+        Dim saved = IO.File.ReadAllText(run.PathOf("registry\LocalMachine\software\siemens\rahmensetup\saveother\values.xml"))
+        Assert.Contains("a.exe%%SOFTWARE\ToolA\Run\Start", saved)
+        Assert.Contains("b.exe%%SOFTWARE\ToolB\Run\Start", saved)
+    End Sub
+
 End Class

@@ -55,9 +55,9 @@ Namespace SystemClass
 
                     If Not String.IsNullOrEmpty(valueEntry) Then
                         ' The saved data is the value, then "%%", then the full item, so the
-                        ' original location is kept with it. Entries are saved under the value
-                        ' name alone, so equal names from different keys overwrite each other.
-                        SaveOtherEntry(newName, valueEntry & "%%" & rebootOtherEntriesObject(countNumber))
+                        ' original location is kept with it. Entries are saved under the full
+                        ' item, so equal value names from different keys are kept apart.
+                        SaveOtherEntry(rebootOtherEntriesObject(countNumber), valueEntry & "%%" & rebootOtherEntriesObject(countNumber))
                         regObject.DeleteValue(newName)
                     End If
                 Next

@@ -52,7 +52,7 @@ Friend NotInheritable Class RebootRun
                 If Not String.IsNullOrEmpty(value) Then
                     ' The saved entry also carries the full source path, so it can be traced back
                     ' to where it was read.
-                    SaveOtherEntry(name, value & "%%" & registryLine) 'generate key: runentry%%registrypath
+                    SaveOtherEntry(registryLine, value & "%%" & registryLine) 'generate key: runentry%%registrypath
                     reg.DeleteValue(name) 'prevent unwanted triggers for our app when user is logged in
                 End If
             Next
