@@ -93,7 +93,7 @@ Namespace UI.Forms
 					'copied from the medium to the hard disk (temporary). WINWORD.EXE otherwise will not start the file ".chm" viewer.
 					'No need to delete the temporary file because of the reboot.
 					If String.Equals(Path.GetExtension(DocumentFullpath), ".CHM", StringComparison.OrdinalIgnoreCase) Then
-						strFullPathTemp = Path.Combine(NativeFunctions.GetSystemFolder(NativeFunctions.SpecialFolders.Temp), Path.GetFileName(DocumentFullpath))
+						strFullPathTemp = Path.Combine(NativeFunctions.GetSystemFolder(NativeFunctions.SpecialFolders.Temp), Path.ChangeExtension(Path.GetFileName(DocumentFullpath), ".htm"))
 						Try
 							If File.Exists(strFullPathTemp) Then
 								Dim mfi As New FileInfo(strFullPathTemp)
@@ -109,8 +109,8 @@ Namespace UI.Forms
 							' file, which may then be missing or older.
 							CommonFunction.PrintLogError(exio, "")
 						End Try
-						' The copy keeps the .chm name, so CallDocument still treats it as a help
-						' file and does not wait.
+						' The copy has the .htm name, which CallDocument also treats as a help file
+						' and does not wait for.
 						DocumentFullpath = strFullPathTemp
 					End If
 					CallDocument()
