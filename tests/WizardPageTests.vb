@@ -70,4 +70,17 @@ Public Class WizardPageTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DocumentDialogOpensACompiledHelpFileFromATempCopyNamedHtm()
+        Dim bundle As New TestBundle
+        Dim name As String = "help-" & Guid.NewGuid().ToString("N")
+        bundle.Write(name & ".chm", "Compiled help")
+        Using dialog As New Siemens.Automation.Setup.RaSetup.UI.Forms.DialogWordpadWait
+            dialog.DocumentFullpath = Path.Combine(bundle.Folder, name & ".chm")
+            ' Showing the dialog opens the document; it closes itself when the call returns.
+            dialog.ShowDialog()
+        End Using
+        Assert.True(IO.File.Exists(Path.Combine(Path.GetTempPath(), name & ".htm")))
+    End Sub
+
 End Class
