@@ -593,9 +593,9 @@ Friend NotInheritable Class DumpFile
                     _iniFile.PutString(SsfGetsetupdependencAllaor & iCount & "\" & counter1, setupDependenceItem.AdditionalRequirementOrList.GetString("~"))
                     counter1 += 1
                 Next
-                _iniFile.PutString(SsfVersionActioncount & iCount, CStr(product.ListFirstInstActions.Count))
+                _iniFile.PutString(SsfVersionActioncount & iCount, CStr(product.ListVersionActions.Count))
                 counter1 = 1
-                For Each listItem In product.ListFirstInstActions.GetList
+                For Each listItem In product.ListVersionActions.GetList
                     _iniFile.PutString(SsfGetaction & iCount & "\" & counter1, listItem)
                     counter1 += 1
                 Next
@@ -1082,7 +1082,7 @@ Friend NotInheritable Class DumpFile
 
             counter1 = _iniFile.GetInt(SsfFirstinstActionscount & _productCounter, 0)
             For iCount = 1 To counter1
-                mySsfProduct.AddAction(_iniFile.GetString(SsfGetfirstinstaction & _productCounter & "\" & iCount, String.Empty))
+                mySsfProduct.ListFirstInstActions.Add(_iniFile.GetString(SsfGetfirstinstaction & _productCounter & "\" & iCount, String.Empty))
             Next iCount
             counter1 = _iniFile.GetInt(SsfDeinstallDelproductcodeinlistcount & _productCounter, 0)
             For iCount = 1 To counter1
