@@ -103,8 +103,9 @@ Friend Module Placeholder2
     ''' <summary>
     ''' Group 1 is the bracketed token and group 2 is one optional backslash after it. The backslash
     ''' is part of the match, so it is dropped when a value is substituted, except after
-    ''' [SHAREDRIVE]. Most folder values already end in "\", so "[WINDOWSFOLDER]\inf" gives
-    ''' "C:\Windows\inf". Token names allow word characters and "=" only.
+    ''' [SHAREDRIVE] and an unknown token. Most folder values already end in "\", so
+    ''' "[WINDOWSFOLDER]\inf" gives "C:\Windows\inf". Token names allow word characters and "="
+    ''' only.
     ''' </summary>
     Private ReadOnly _regex As New Regex("(\[[\w0-9=]+])(\\?)")
     Private ReadOnly _myEvaluator As New MatchEvaluator(AddressOf MatchEval)
@@ -162,7 +163,7 @@ Friend Module Placeholder2
     ''' <summary>
     ''' Returns the value for one matched token. Any exception, such as ActualSsfProduct not having
     ''' been set, is logged and the token is returned upper-cased, so the text keeps a visible
-    ''' placeholder. Unknown tokens are also returned upper-cased, without their following
+    ''' placeholder. Unknown tokens are also returned upper-cased, with their following
     ''' backslash.
     ''' </summary>
     Private Function MatchEval(m As Match) As String
@@ -309,7 +310,7 @@ Friend Module Placeholder2
                     Case ListPlaceHolder.Item(PlaceHolderValues.FileName)
                         Return FileNameProperty
 
-                    Case Else : Return _placeholder
+                    Case Else : Return _placeholder & m.Groups(2).Value
 
                 End Select
             End If

@@ -157,7 +157,7 @@ Namespace Tools
 
         ''' <summary>
         ''' Same shape for percent tokens. Any %NAME% matches, including names not in the list;
-        ''' those come back uppercased and without the backslash that followed them.
+        ''' those come back uppercased and with the backslash that followed them.
         ''' </summary>
         Private Shared ReadOnly RegexPercent As _
            New Regex("(\%[\w0-9]+%)(\\?)")
@@ -435,7 +435,7 @@ Namespace Tools
                         Return _FileNameProperty
                     Case Else
                         'No valid placeholder present
-                        Return _placeholder
+                        Return _placeholder & m.Groups(2).Value
                 End Select
 
                 Return returnvalue
