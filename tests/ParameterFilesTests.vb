@@ -99,4 +99,10 @@ Public Class ParameterFilesTests
         Assert.True(osTerm.Win2022)
     End Sub
 
+    <Fact>
+    Public Sub PlaceholderKeepsTheBackslashAfterATokenItDoesNotKnow()
+        ' The system-root token of old bundles; the built placeholders name it [SYSTEMDRIVE].
+        Assert.Equal("[SYSTEMROOT]\Data", Siemens.Automation.Setup.RaSetup.StaticClasses.Placeholder2.CheckForPlaceholder("[SYSTEMROOT]\Data"))
+    End Sub
+
 End Class
