@@ -105,4 +105,16 @@ Public Class ParameterFilesTests
         Assert.Equal("[SYSTEMROOT]\Data", Siemens.Automation.Setup.RaSetup.StaticClasses.Placeholder2.CheckForPlaceholder("[SYSTEMROOT]\Data"))
     End Sub
 
+    <Fact>
+    Public Sub PlaceholderKeepsTheBackslashAfterTheInstallFolder()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Folder" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Folder" & vbCrLf)
+        bundle.Write("A/ProductA.ssf", TestBundle.Product("PRODA", "Product A", "1.0"))
+        Dim product = bundle.ReadProducts().SsfMain.SsfProducts2.ListSsfParams("PRODA")
+        product.DefaultPath.DestinationPath = "C:\Prog"
+        Siemens.Automation.Setup.RaSetup.StaticClasses.Placeholder2.ActualSsfProduct = product
+
+        Assert.Equal("C:\Prog\bin", Siemens.Automation.Setup.RaSetup.StaticClasses.Placeholder2.CheckForPlaceholder("[INSTALLFOLDER]\bin"))
+    End Sub
+
 End Class

@@ -103,7 +103,7 @@ Friend Module Placeholder2
     ''' <summary>
     ''' Group 1 is the bracketed token and group 2 is one optional backslash after it. The backslash
     ''' is part of the match, so it is dropped when a value is substituted, except after
-    ''' [SHAREDRIVE] and an unknown token. Most folder values already end in "\", so
+    ''' [SHAREDRIVE], [INSTALLFOLDER] and an unknown token. Most folder values already end in "\", so
     ''' "[WINDOWSFOLDER]\inf" gives "C:\Windows\inf". Token names allow word characters and "="
     ''' only.
     ''' </summary>
@@ -296,7 +296,7 @@ Friend Module Placeholder2
                     ' folder.
                     Case ListPlaceHolder.Item(PlaceHolderValues.OpFileOld) : Return "C:\Temp\" & InterfaceFor.OptionFileProduct.ListOptionFileString(InterfaceFor.OptionFileProduct.OptionFileString.OpFileTxt)
 
-                    Case ListPlaceHolder.Item(PlaceHolderValues.InstallFolder) : Return _actualSsfProduct.DefaultPath.DestinationPath
+                    Case ListPlaceHolder.Item(PlaceHolderValues.InstallFolder) : Return _actualSsfProduct.DefaultPath.DestinationPath & m.Groups(2).Value
 
                     Case ListPlaceHolder.Item(PlaceHolderValues.Release) : Return _actualSsfProduct.VersionSettings.Release
                     Case ListPlaceHolder.Item(PlaceHolderValues.MediaName)

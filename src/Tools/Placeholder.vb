@@ -149,7 +149,8 @@ Namespace Tools
         ''' Group 1 is the bracketed token and group 2 an optional backslash right after it. The
         ''' whole match is replaced by what MatchEval returns, so that backslash is consumed:
         ''' "[SYSTEMROOT]\Data" becomes the system drive value followed directly by "Data". A
-        ''' resolved value has to carry its own trailing separator where one is wanted. \w already
+        ''' resolved value has to carry its own trailing separator where one is wanted; the shared
+        ''' root and the install folder, which have none, get the backslash back. \w already
         ''' covers digits and underscore, so "[CD_]" matches.
         ''' </summary>
         Private Shared ReadOnly Regex As _
@@ -418,7 +419,7 @@ Namespace Tools
                         'End Ssf
                     Case ListPlaceHolder(PlaceHolderValues.InstallDir), ListPlaceHolderPercent(PlaceHolderValues.InstallDir)
                         'Begin PRs
-                        Return _actualSsfProduct.DestPath
+                        Return _actualSsfProduct.DestPath & m.Groups(2).Value
                         'End PRs
                         'Begin SSF
                     Case ListPlaceHolder(PlaceHolderValues.ProductBuild), ListPlaceHolderPercent(PlaceHolderValues.ProductBuild)
