@@ -188,4 +188,25 @@ Public Class WizardJobTests
         Assert.Equal("", Installed(run))
     End Sub
 
+    ''' <summary>
+    ''' An uninstall record stored under an upgrade code stands for the product its virtual section names
+    ''' with ExistProdCode: the record is kept, not deleted as one whose product is gone.
+    ''' </summary>
+    <Fact>
+    Public Sub VirtualInstallationKeepsTheUninstallRecordOfTheProductItsSectionNames()
+        Dim run = WriteBundle(answers:=True)
+        IO.File.AppendAllText(run.PathOf("Setups.ini"), "[UNINSTALL]" & vbCrLf & "PersistUninstallInfo=1" & vbCrLf & "PersistRegKey=Software\WizardTest" & vbCrLf &
+                              "[UNINSTALL_ORDER]" & vbCrLf & "UPGX" & vbCrLf)
+        run.Write("virtual.ini", "[Settings]" & vbCrLf & "DummySetup=dummy.sh" & vbCrLf & "DefaultDuration=0" & vbCrLf & "DefaultOPFileReturn=none.txt" & vbCrLf &
+                  "[SettingsUninstall]" & vbCrLf & "Count=1" & vbCrLf & "UpgradeCode1=UPGX" & vbCrLf & "[UPGX]" & vbCrLf & "ExistProdCode=EXISTX" & vbCrLf)
+        Script(run, "dummy.sh", "true")
+        Dim records = "home\.mono\registry\CurrentUser\software\wizardtest\values.xml"
+        run.Write(records, "<values>" & vbLf & "<value name=""ProdCode_UPGX"" type=""string"">1.0</value>" & vbLf &
+                  "<value name=""UPGX_Uninstall_UpgradeCode"" type=""string"">UPGX</value>" & vbLf & "</values>" & vbLf)
+
+        Assert.Equal(0, run.Start("/nooscheck /invisiblemode /silent=" & run.SwitchPathOf("answers\Ra_Auto.ini") & " /virtualinstinifilename=virtual.ini"))
+
+        Assert.Contains("ProdCode_UPGX", IO.File.ReadAllText(run.PathOf(records)))
+    End Sub
+
 End Class

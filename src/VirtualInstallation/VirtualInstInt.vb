@@ -280,7 +280,7 @@ Public Class VirtualInstIni
             uninstallList = New VirtualInstIniUninstallItem
 
             uninstallList.ProdCode = item
-            uninstallList.ExistProdCode = _iniFile.GetString("ExistProductCode", "", False)
+            uninstallList.ExistProdCode = _iniFile.GetString("ExistProdCode", "", False)
             uninstallList.DisplayName = _iniFile.GetString("DisplayName", "", False)
             ' A repeated upgrade code throws here and stops initialization.
             _listUninstallItem.Add(item, uninstallList)
