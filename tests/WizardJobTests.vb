@@ -209,4 +209,25 @@ Public Class WizardJobTests
         Assert.Contains("ProdCode_UPGX", IO.File.ReadAllText(run.PathOf(records)))
     End Sub
 
+    ''' <summary>A package of bundle.xml whose select term holds (Setups.ini exists) is the one selected.</summary>
+    <Fact>
+    Public Sub AutoSystemTestShowsThePackageWhoseSelectTermHoldsSelected()
+        Dim run = WriteBundle()
+        run.Write("bundle.xml", "<ProductXML xmlns=""http://tempuri.org/ProductXML.xsd""><SSFCodes><Id>1</Id><SSFCode>PACK</SSFCode><IsPackage>true</IsPackage></SSFCodes>" &
+                  "<PackageUnit><Id>1</Id><SSFCodeId>1</SSFCodeId><SelectTerm>FILE]-[[RSEXEFOLDER]Setups.ini]-[Exist]-[_]-[TermMsg0]-[1</SelectTerm></PackageUnit>" &
+                  "<PackageLanguageDependent><Id>1</Id><SSFCodeId>1</SSFCodeId><Language>English</Language><Title>Package</Title></PackageLanguageDependent></ProductXML>")
+        Using setup = run.Launch("/nooscheck /NoBackground /bundlepath=" & run.SwitchPathOf("") & " /autosystemtest=" & run.SwitchPathOf("status.xml"))
+            Try
+                WaitFor(run.PathOf("status.xml"))
+                Threading.Thread.Sleep(500)
+            Finally
+                setup.Kill()
+            End Try
+        End Using
+
+        Dim item = XDocument.Load(run.PathOf("status.xml")).Root.Element("Packages").Element("ListProducts").Element("Item")
+        Assert.Equal("PACK", item.Element("ProductCode").Value)
+        Assert.Equal("True", item.Element("Selected").Value)
+    End Sub
+
 End Class

@@ -161,6 +161,10 @@ Public Class SsfPackages2
             IniDependenciesSection()
             IniIncludeSSFCodeSection()
             IniLanguageDepentSection()
+            ' An empty select term is not evaluated, and SelectTermResult stays False.
+            If Not String.IsNullOrEmpty(_actualPackage.Unit.SelectTerm) Then
+                CheckSelectTerm()
+            End If
             IniOSSection()
             IniTreeview()
             IniTerms()
@@ -899,10 +903,6 @@ Public Class SsfPackages2
                         _actualPackage.Unit.PreSelect = SsfPackageParams.Preselect.None
                 End Select
                 _actualPackage.Unit.SelectTerm = mParams(0).Item(3).ToString
-                ' An empty select term is not evaluated, and SelectTermResult stays False.
-                If Not String.IsNullOrEmpty(_actualPackage.Unit.SelectTerm) Then
-                    CheckSelectTerm()
-                End If
                 _actualPackage.Unit.SetupLanguageDefault = GetLanguage(mParams(0).Item(4).ToString)
             End If
         Catch ex As Exception
