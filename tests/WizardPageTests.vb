@@ -83,4 +83,26 @@ Public Class WizardPageTests
         Assert.True(IO.File.Exists(Path.Combine(Path.GetTempPath(), name & ".htm")))
     End Sub
 
+    <Fact>
+    Public Sub SelectedProductsPageListsAProductAfterOneOutsideThePackageTree()
+        Dim bundle As New TestBundle
+        bundle.Write("Setups.ini", "[BUNDLE]" & vbCrLf & "Title=Order" & vbCrLf & "[ENGLISH]" & vbCrLf & "AppTitle=Order" & vbCrLf)
+        bundle.Write("A/ProductA.ssf", TestBundle.Product("PRODA", "Product A", "1.0"))
+        bundle.Write("B/ProductB.ssf", TestBundle.Product("PRODB", "Product B", "1.0"))
+        ' The package's tree view: the master folder, then product B. Product A is in no entry.
+        bundle.Write("bundle.xml", "<ProductXML xmlns=""http://tempuri.org/ProductXML.xsd""><SSFCodes><Id>1</Id><SSFCode>PACK</SSFCode><IsPackage>true</IsPackage></SSFCodes>" &
+                     "<TreeView><Id>1</Id><SSFCodeId>1</SSFCodeId><Sequence>1</Sequence><Hierarchy>Pack\</Hierarchy></TreeView>" &
+                     "<TreeView><Id>2</Id><SSFCodeId>1</SSFCodeId><Sequence>2</Sequence><Hierarchy>Pack\PRODB</Hierarchy></TreeView></ProductXML>")
+        Dim data = bundle.ReadProducts()
+        ' As the packages and products pages leave it: the package ticked, B placed at its tree entry.
+        data.SsfMain.SsfPackages2.ListSsfParams("PACK").Selected = True
+        data.SsfMain.SsfProducts2.ListSsfParams("PRODB").ArrangementStructur = "Pack\PRODB"
+        data.SsfMain.ActionList.Add("PRODA")
+        data.SsfMain.ActionList.Add("PRODB")
+        Using page As New DcProductsSelected
+            page.Initialize(data)
+            Assert.Equal({"Product B"}, page.TreeListView.Items.Cast(Of Windows.Forms.ListViewItem).Select(Function(item) item.Text))
+        End Using
+    End Sub
+
 End Class

@@ -165,8 +165,8 @@ Friend Class BlProductSelected
 
     ''' <summary>
     ''' The order comes from one of two sources. If the setups ini lists tree view entries, their
-    ''' order wins. Otherwise positions 1 to Count of the actual package's ListTreeView are matched
-    ''' against each unit's ArrangementStructur.
+    ''' order wins. Otherwise positions 1 to Count - 1 of the actual package's ListTreeView are
+    ''' matched against each unit's ArrangementStructur; position 0 is the master and is skipped.
     ''' </summary>
     Public Sub OrderApplication()
         '   This sub is not clear just an workaround to get right order
@@ -231,7 +231,7 @@ Friend Class BlProductSelected
                 For Each ssfSoftWareUnit As String In Me._ssfMain.ActionList.GetList
                     ' Find first the suggested package...
                     If Not String.IsNullOrEmpty(ssfSoftWareUnit) Then
-                        For counterInsertValue = 1 To countTreeListInsert
+                        For counterInsertValue = 1 To countTreeListInsert - 1
                             bResult = String.Equals(Me._ssfProducts.ListSsfParams(ssfSoftWareUnit).ArrangementStructur, ssfPackageParams.ListTreeView(CInt(counterInsertValue)), StringComparison.OrdinalIgnoreCase)
                             If bResult Then
                                 Dim tiemItem As New StringItem
