@@ -230,8 +230,8 @@ Friend Class BlProductSelected
                     While enumerator3.MoveNext()
                         currentPath = enumerator3.Current()
                         If (Not String.IsNullOrEmpty(currentPath)) Then
-                            ' Arrangement index 0 is skipped.
-                            For i As Integer = 1 To count
+                            ' Arrangement index 0, the master, is skipped; the last index is count - 1.
+                            For i As Integer = 1 To count - 1
                                 If String.Equals(_ssfProducts.[Key](currentPath).ArrangementStructur, ssfPackage.GetArrangement(i), StringComparison.OrdinalIgnoreCase) Then
                                     item = New StringItem()
                                     'find all for the distance of i
