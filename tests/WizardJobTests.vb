@@ -58,6 +58,19 @@ Public Class WizardJobTests
         End While
     End Sub
 
+    ''' <summary>Starts Setup.exe with /autosystemtest and more switches and returns the status file it writes; the run is then ended.</summary>
+    Private Shared Function AutoSystemTest(ByVal run As SetupRun, ByVal switches As String) As XDocument
+        Using setup = run.Launch("/nooscheck /NoBackground " & switches & "/autosystemtest=" & run.SwitchPathOf("status.xml"))
+            Try
+                WaitFor(run.PathOf("status.xml"))
+                Threading.Thread.Sleep(500)
+            Finally
+                setup.Kill()
+            End Try
+        End Using
+        Return XDocument.Load(run.PathOf("status.xml"))
+    End Function
+
     ''' <summary>Starts Setup.exe, does what the user does, and returns the exit code; a run that goes on is ended.</summary>
     Private Shared Function RunWithUser(ByVal run As SetupRun, ByVal switches As String, ByVal user As Action) As Integer
         Using setup = run.Launch(switches)
@@ -146,16 +159,7 @@ Public Class WizardJobTests
     <Fact>
     Public Sub AutoSystemTestWritesTheProductStatusWhenTheProductPageShows()
         Dim run = WriteBundle()
-        Using setup = run.Launch("/nooscheck /NoBackground /autosystemtest=" & run.SwitchPathOf("status.xml"))
-            Try
-                WaitFor(run.PathOf("status.xml"))
-                Threading.Thread.Sleep(500)
-            Finally
-                setup.Kill()
-            End Try
-        End Using
-
-        Dim products = XDocument.Load(run.PathOf("status.xml")).Root.Element("Products")
+        Dim products = AutoSystemTest(run, "").Root.Element("Products")
         Assert.Equal("1", products.Element("Count").Value)
         Dim item = products.Element("ListProducts").Element("Item")
         Assert.Equal("PRODA", item.Element("ProductCode").Value)
@@ -216,16 +220,7 @@ Public Class WizardJobTests
         run.Write("bundle.xml", "<ProductXML xmlns=""http://tempuri.org/ProductXML.xsd""><SSFCodes><Id>1</Id><SSFCode>PACK</SSFCode><IsPackage>true</IsPackage></SSFCodes>" &
                   "<PackageUnit><Id>1</Id><SSFCodeId>1</SSFCodeId><SelectTerm>FILE]-[[RSEXEFOLDER]Setups.ini]-[Exist]-[_]-[TermMsg0]-[1</SelectTerm></PackageUnit>" &
                   "<PackageLanguageDependent><Id>1</Id><SSFCodeId>1</SSFCodeId><Language>English</Language><Title>Package</Title></PackageLanguageDependent></ProductXML>")
-        Using setup = run.Launch("/nooscheck /NoBackground /bundlepath=" & run.SwitchPathOf("") & " /autosystemtest=" & run.SwitchPathOf("status.xml"))
-            Try
-                WaitFor(run.PathOf("status.xml"))
-                Threading.Thread.Sleep(500)
-            Finally
-                setup.Kill()
-            End Try
-        End Using
-
-        Dim item = XDocument.Load(run.PathOf("status.xml")).Root.Element("Packages").Element("ListProducts").Element("Item")
+        Dim item = AutoSystemTest(run, "/bundlepath=" & run.SwitchPathOf("") & " ").Root.Element("Packages").Element("ListProducts").Element("Item")
         Assert.Equal("PACK", item.Element("ProductCode").Value)
         Assert.Equal("True", item.Element("Selected").Value)
     End Sub
